@@ -1,0 +1,50 @@
+Partial Class FrmGas1Invoice
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtVRefNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtVSLNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtVDCNo As System.Windows.Forms.TextBox
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents TxtVVehicle As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents FrameView As System.Windows.Forms.Panel
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpFrDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents CmbEParty As System.Windows.Forms.ComboBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents ChkNil As System.Windows.Forms.CheckBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Msf As C1.Win.C1FlexGrid.C1FlexGrid
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents TxtDcNo As System.Windows.Forms.TextBox
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Friend WithEvents TxtRefNo As System.Windows.Forms.TextBox
+    Friend WithEvents CmbParty As System.Windows.Forms.ComboBox
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Friend WithEvents TxtSLNo As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents cmdMain As System.Windows.Forms.Button
+    Friend WithEvents DtpDcDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents CboCashCounter As System.Windows.Forms.ComboBox
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents CboBillType As System.Windows.Forms.ComboBox
+    Friend WithEvents CboDcType As System.Windows.Forms.ComboBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents DataSearch As System.Windows.Forms.DataGridView
+    Friend WithEvents TxtRno As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+End Class
