@@ -95,7 +95,7 @@ Partial Public Class MainForm
         eventArgs.Cancel = Cancel
     End Sub
 
-    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
 
         lblUserCode.Text = Val(conset.UserCode)
 
@@ -120,6 +120,10 @@ Partial Public Class MainForm
             End
         End If
     End Sub
+    Private Sub MainForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        ViewSet()
+    End Sub
+
     Sub ViewSet()
         If Trim(conset.MainStr) = "" Then Exit Sub
         Me.WindowState = FormWindowState.Maximized

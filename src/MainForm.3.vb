@@ -38,7 +38,7 @@ Partial Public Class MainForm
         End If
         ' A fresh instance is started minimised from the application folder, then End stops this
         ' process at once, so the new instance takes over.
-        Shell(SKCurDir() & "\RENRIVIK.EXE", AppWinStyle.MinimizedFocus)
+        Shell(SKCurDir & "\RENRIVIK.EXE", AppWinStyle.MinimizedFocus)
         End
         lblUserCode.Text = 0
         lblUserName.Text = ""
@@ -76,7 +76,7 @@ Partial Public Class MainForm
         If VFrmCylinderRemarks = True Then FrmCylinderRemarks.Close() : VFrmCylinderRemarks = False
         If VFrmRateMaster = True Then FrmCylinderRateMaster.Close() : VFrmRateMaster = False
         If VFrmGasDC = True Then FrmGasDC.Close() : VFrmGasDC = False
-        If VFrmGasDeposit = True Then FrmGasDeposit.Close() : VFrmGasDeposit = False
+        If VFrmGasDeposit = True Then FrmDepositNew.Close() : VFrmGasDeposit = False
         If VFrmGasInvoice = True Then FrmGasInvoice.Close() : VFrmGasInvoice = False
         If VfrmCustomerForm = True Then frmCustomerForm.Close() : VfrmCustomerForm = False
         If VfrmNewSavings = True Then VfrmNewSavings = False
@@ -104,7 +104,7 @@ Partial Public Class MainForm
         VISIBLES()
         ' In a single-line If, both statements after Else belong to it. A visible backup screen is
         ' restored and raised rather than shown again.
-        If FrmBackUp.Visible = False Then FrmBackUp.Show() Else FrmBackUp.WindowState = FormWindowState.Normal : FrmBackUp.BringToFront()
+        If FrmDataBaseUtilities.Visible = False Then FrmDataBaseUtilities.Show() Else FrmDataBaseUtilities.WindowState = FormWindowState.Normal : FrmDataBaseUtilities.BringToFront()
 
     End Sub
 
@@ -149,7 +149,7 @@ Partial Public Class MainForm
         frmOperator.WindowState = 0
     End Sub
 
-    Private Sub MnuParamControl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuParamControl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuParamControl.Click
         If VFrmParamControl = False Then
             'for menu options
             FormCode = FormCode + 1
@@ -167,7 +167,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub MnuBranch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuBranch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuBranch.Click
         ' Only the user named ADMINUSER.A with code 1 can open branches. Anyone else gets no
         ' screen and no message.
         If UserName = "ADMINUSER.A" And UserCode = 1 Then
@@ -186,7 +186,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub MnuCashCounter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuCashCounter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCashCounter.Click
         If VfrmCashCounter = False Then
             'for menu options
             FormCode = FormCode + 1

@@ -223,7 +223,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub MnuYearEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuYearEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuYearEnd.Click
 
 
         ' While VfrmYearEnd is True, further clicks skip the counters and the ViewMaster row. Only
@@ -253,7 +253,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub MnuDepartment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuDepartment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDepartment.Click
 
 
         ' Same guard as the year-end screen. The view is logged and the form is shown only while

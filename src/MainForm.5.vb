@@ -7,7 +7,7 @@ Partial Public Class MainForm
 
     Inherits System.Windows.Forms.Form
 
-    Private Sub MnuOperDepartment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuOperDepartment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOperDepartment.Click
 
         ' The open flag makes the first click record the screen in ViewMaster and show it. Later
         ' clicks only restore the window that is already open.
@@ -123,7 +123,11 @@ Partial Public Class MainForm
     End Sub
 
     Private Function MenuVisibleShow(ByVal StrUserCode As Double) As Boolean
-
+        On Error GoTo ERR_HAND
+        For Each Item As System.Windows.Forms.MenuItem In SKMainMenu.MenuItems
+            If Not MenuShow Then ScanSubItemsShow(Item, StrUserCode)
+        Next
+        Return MenuShow
         Exit Function
 ERR_HAND:
         MsgBox(Err.Description)
@@ -131,13 +135,21 @@ ERR_HAND:
     End Function
 
     Private Sub ScanSubItemsShow(ByVal menuItem As System.Windows.Forms.MenuItem, ByVal StrUserCode As Double)
-
+        On Error GoTo ERR_HAND
+        If UCase(Trim(menuItem.Tag & "")) = UCase(StrMenuName) And menuItem.Visible Then
+            MenuShow = True
+            menuItem.PerformClick()
+            Exit Sub
+        End If
+        For Each SubItem As System.Windows.Forms.MenuItem In menuItem.MenuItems
+            If Not MenuShow Then ScanSubItemsShow(SubItem, StrUserCode)
+        Next
         Exit Sub
 ERR_HAND:
         MsgBox(Err.Description)
     End Sub
 
-    Private Sub DataProduct_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DataProduct_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataProduct.DoubleClick
 
         With DataProduct
             MenuShow = False
@@ -152,7 +164,7 @@ ERR_HAND:
         End With
     End Sub
 
-    Private Sub DataProduct_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DataProduct_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataProduct.KeyDown
         If e.KeyCode = Keys.Enter Then
             With DataProduct
                 MenuShow = False
@@ -181,7 +193,7 @@ ERR_HAND:
 
     End Sub
 
-    Private Sub MnuAreaMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuAreaMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAreaMaster.Click
 
         If VAreaMaster = False Then
 
@@ -205,7 +217,7 @@ ERR_HAND:
     End Sub
 
 
-    Private Sub MnuCustomerMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuCustomerMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCustomerMaster.Click
 
         If VCustomerform = False Then
 
@@ -228,7 +240,7 @@ ERR_HAND:
         FrmCustomerHeadMaster.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuSupplierMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuSupplierMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSupplierMaster.Click
 
         If VFrmSupplierMaster = False Then
 
@@ -251,7 +263,7 @@ ERR_HAND:
         FrmSupplierMaster.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuAccountHead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuAccountHead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAccountHead.Click
 
         If VFrmAccountHead = False Then
 
@@ -275,7 +287,7 @@ ERR_HAND:
     End Sub
 
 
-    Private Sub MnuSuperMarketOutStandReceipts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuSuperMarketOutStandReceipts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSuperMarketOutStandReceipts.Click
 
         ' Clicks do nothing while this menu item is hidden.
         If MnuSuperMarketOutStandReceipts.Visible = True Then

@@ -1,7 +1,7 @@
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub MnuSuperMarketOutStandPayment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuSuperMarketOutStandPayment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSuperMarketOutStandPayment.Click
         ' Clicking does nothing while this menu item is hidden.
         If MnuSuperMarketOutStandPayment.Visible = False Then Exit Sub
         ' The ViewMaster row is written only on the first open, so reopening never advances
@@ -51,7 +51,7 @@ Partial Public Class MainForm
         ' Runs on every click, bringing a minimized or maximized form back to normal size.
         FrmOutStandingPayment.WindowState = FormWindowState.Normal
     End Sub
-    Private Sub MnuBankReceiptsPayments_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuBankReceiptsPayments_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuBankReceiptsPayments.Click
         If VFrmChequeReciptsPayments = False Then
             conset.FormCode = conset.FormCode + 1
             conset.ViewCode = conset.ViewCode + 1
@@ -67,7 +67,7 @@ Partial Public Class MainForm
         FrmChequeReciptsPayments.WindowState = FormWindowState.Normal
 
     End Sub
-    Private Sub MnuSuperMarketOutStandGeneral_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuSuperMarketOutStandGeneral_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSuperMarketOutStandGeneral.Click
         If VFrmOutStandingMulty = False Then
             conset.FormCode = conset.FormCode + 1
             conset.ViewCode = conset.ViewCode + 1
@@ -103,7 +103,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub MnuGasMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuGasMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuGasMaster.Click
         ' VFrmTagType is the open flag for FrmGasMaster.
         If VFrmTagType = False Then
             conset.FormCode = conset.FormCode + 1
@@ -119,7 +119,7 @@ Partial Public Class MainForm
         FrmGasMaster.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuCylinderType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuCylinderType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCylinderType.Click
         ' VfrmProduct is the open flag for FrmCylinderType.
         If VfrmProduct = False Then
             conset.FormCode = conset.FormCode + 1
@@ -135,7 +135,7 @@ Partial Public Class MainForm
         FrmCylinderType.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuCylinder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuCylinder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCylinder.Click
         ' VfrmSubProduct is the open flag for FrmCylinderMaster.
         If VfrmSubProduct = False Then
             conset.FormCode = conset.FormCode + 1
@@ -151,7 +151,7 @@ Partial Public Class MainForm
         FrmCylinderMaster.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuPCategory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuPCategory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPCategory.Click
         If VfrmCategory = False Then
             conset.FormCode = conset.FormCode + 1
             conset.ViewCode = conset.ViewCode + 1
@@ -165,7 +165,7 @@ Partial Public Class MainForm
         frmCategory.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuCylinderRemarks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuCylinderRemarks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCylinderRemarks.Click
         If VFrmCylinderRemarks = False Then
             conset.FormCode = conset.FormCode + 1
             conset.ViewCode = conset.ViewCode + 1
@@ -180,7 +180,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub MnuRateMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuRateMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRateMaster.Click
         ' VFrmRateMaster is the open flag for FrmCylinderRateMaster.
         If VFrmRateMaster = False Then
             conset.FormCode = conset.FormCode + 1

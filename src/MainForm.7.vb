@@ -3,22 +3,13 @@ Imports Microsoft.Win32
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Doubles every single quote so a value can sit inside a quoted SQL literal. For example,
-    ''' O'Neil becomes O''Neil. Menu Tag and Text values pass through here too, since they are
-    ''' joined into the same statements.
-    ''' </summary>
-    Private Shared Function SqlText(ByVal value As Object) As String
-        Return Replace(CStr(value), "'", "''")
-    End Function
-
 #Region " Button And Menu Click Events"
     ''' <summary>
     ''' Every menu handler below follows the same order. On the first open only, it logs the view.
     ''' It then hides Picture1, calls VISIBLES, shows the form if its flag is False, sets the flag,
     ''' and restores the window.
     ''' </summary>
-    Private Sub MnuDCEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuDCEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDCEntry.Click
         ' The flag is False only until this handler first sets it, so a repeat click writes no SQL
         ' and does not bump the counters.
         If VFrmGasDC = False Then
@@ -50,7 +41,7 @@ Partial Public Class MainForm
         FrmGasDC.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuDepositEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuDepositEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDepositEntry.Click
         If VFrmGasDeposit = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1
@@ -67,7 +58,7 @@ Partial Public Class MainForm
         FrmDepositNew.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuInvoices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuInvoices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuInvoices.Click
         If VFrmGasInvoice = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1
@@ -84,7 +75,7 @@ Partial Public Class MainForm
         FrmGasInvoice.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuDayBook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuDayBook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDayBook.Click
         If VFrmSavDayBook = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1
@@ -101,7 +92,7 @@ Partial Public Class MainForm
         FrmSavDayBook.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuSuperOutstandingReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuSuperOutstandingReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSuperOutstandingReport.Click
         ' The item's visibility decides access. A hidden item opens nothing and writes no
         ' ViewMaster row, even if its click is raised.
         If MnuSuperOutstandingReport.Visible = False Then Exit Sub
@@ -121,7 +112,7 @@ Partial Public Class MainForm
         FrmOutStandingReport.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuPartyLedger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuPartyLedger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPartyLedger.Click
         If VLedgerfrm = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1
@@ -138,7 +129,7 @@ Partial Public Class MainForm
         Ledgerfrm.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuBulkDC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuBulkDC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuBulkDC.Click
         If VFrmBulkDC = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1
@@ -155,7 +146,7 @@ Partial Public Class MainForm
         FrmBulkDC.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuBulkInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuBulkInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuBulkInvoice.Click
         If VFrmBulkInvoice = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1
@@ -172,7 +163,7 @@ Partial Public Class MainForm
         FrmBulkInvoice.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuCylinderHistroy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuCylinderHistroy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCylinderHistroy.Click
         If VFrmCylinderHistroy = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1
@@ -189,7 +180,7 @@ Partial Public Class MainForm
         FrmCylinderHistroy.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuAccountsReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuAccountsReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAccountsReport.Click
         If VFrmLedger = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1
@@ -208,7 +199,7 @@ Partial Public Class MainForm
 #End Region
 
 #Region " Link Labels Code Region Starts Here -------------------------------------------------------------------- #"
-    Private Sub LinkLabel2_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel2_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         ' Runs the updater in online mode and blocks this UI thread until it exits, so nothing
         ' below starts while the update is still running. If the updater cannot be started,
         ' Process.Start throws and neither the restart nor End is reached.
@@ -219,7 +210,7 @@ Partial Public Class MainForm
         End
     End Sub
 
-    Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         ' Same as the online update link, but the updater gets an empty argument. It is still
         ' awaited, then a new instance starts and this one ends.
         Process.Start(SKCurDir + "/SKUPDATE.Exe", "").WaitForExit()
@@ -229,7 +220,7 @@ Partial Public Class MainForm
 #End Region
 
 #Region " Rental Charges Code Region Starts here ------------------------------------------------------------------- #"
-    Private Sub MnuRentalCharges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuRentalCharges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRentalCharges.Click
         If VFrmRentalCharges = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1
@@ -248,7 +239,7 @@ Partial Public Class MainForm
 #End Region
 
 #Region " Repair Charges Code Region Starts here ------------------------------------------------------------------- #"
-    Private Sub MnuRepairCharges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuRepairCharges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRepairCharges.Click
         If VFrmRepairCharges = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1
@@ -265,7 +256,7 @@ Partial Public Class MainForm
         FrmRepairCharges.WindowState = FormWindowState.Normal
     End Sub
 
-    Private Sub MnuTrialBalance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuTrialBalance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTrialBalance.Click
         If VFrmSavTrialBalance = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1

@@ -5,7 +5,7 @@ Partial Public Class MainForm
     ''' Opens FrmGSTR2. The ViewMaster row is written only while conset.VFrmGSTR2 says the screen is
     ''' not open.
     ''' </summary>
-    Private Sub MnuGSTR2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuGSTR2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuGSTR2.Click
         ' Clicks on a hidden item are ignored, so hiding the item is enough to keep the screen
         ' closed.
         If MnuGSTR2.Visible = False Then Exit Sub
@@ -36,7 +36,7 @@ Partial Public Class MainForm
         ' normal size.
         FrmGSTR2.WindowState = FormWindowState.Normal
     End Sub
-    Private Sub MnuGSTR1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuGSTR1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuGSTR1.Click
         If MnuGSTR1.Visible = False Then Exit Sub
         If conset.VFrmGSTR1 = False Then
             FormCode = FormCode + 1
@@ -50,7 +50,7 @@ Partial Public Class MainForm
         conset.VFrmGSTR1 = True
         FrmGSTR1.WindowState = FormWindowState.Normal
     End Sub
-    Private Sub MnuGSTR3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuGSTR3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuGSTR3.Click
         If MnuGSTR3.Visible = False Then Exit Sub
         If conset.VFrmGSTR3 = False Then
             FormCode = FormCode + 1
@@ -64,7 +64,7 @@ Partial Public Class MainForm
         conset.VFrmGSTR3 = True
         FrmGSTR3.WindowState = FormWindowState.Normal
     End Sub
-    Private Sub MnuSalesTaxWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuSalesTaxWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSalesTaxWise.Click
         If MnuSalesTaxWise.Visible = False Then Exit Sub
         If conset.VFrmSalesReportsT = False Then
             FormCode = FormCode + 1
@@ -78,7 +78,7 @@ Partial Public Class MainForm
         conset.VFrmSalesReportsT = True
         FrmSalesReportsT.WindowState = FormWindowState.Normal
     End Sub
-    Private Sub MnuPurchase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuPurchase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPurchase.Click
         If MnuPurchase.Visible = False Then Exit Sub
         If conset.VFrmSuperMarketPurchase = False Then
             FormCode = FormCode + 1
@@ -88,13 +88,13 @@ Partial Public Class MainForm
         End If
         Picture1.Visible = False
         VISIBLES()
-        ' This screen's flag is VFrmSuperMarketPurchase, whose name does not match FrmPurchase.
+        ' This screen's flag is VFrmSuperMarketPurchase, whose name does not match FrmPurchaseOrder.
         ' Keep the two paired when renaming either one.
-        If conset.VFrmSuperMarketPurchase = False Then FrmPurchase.Show()
+        If conset.VFrmSuperMarketPurchase = False Then FrmPurchaseOrder.Show()
         conset.VFrmSuperMarketPurchase = True
-        FrmPurchase.WindowState = FormWindowState.Normal
+        FrmPurchaseOrder.WindowState = FormWindowState.Normal
     End Sub
-    Private Sub MnuEmptyEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuEmptyEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuEmptyEntry.Click
         If MnuEmptyEntry.Visible = False Then Exit Sub
         If conset.VFrmEmptyReceive = False Then
             FormCode = FormCode + 1
@@ -108,7 +108,7 @@ Partial Public Class MainForm
         conset.VFrmEmptyReceive = True
         FrmEmptyReceive.WindowState = FormWindowState.Normal
     End Sub
-    Private Sub MnuSparesSales_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuSparesSales_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSparesSales.Click
         If MnuSparesSales.Visible = False Then Exit Sub
         If conset.VFrmSparesSales = False Then
             FormCode = FormCode + 1
@@ -122,7 +122,7 @@ Partial Public Class MainForm
         conset.VFrmSparesSales = True
         FrmSparesSales.WindowState = FormWindowState.Normal
     End Sub
-    Private Sub MnuSales_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuSales_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSales.Click
         If MnuSales.Visible = False Then Exit Sub
         If conset.VFrmCamphorSales = False Then
             FormCode = FormCode + 1
@@ -138,7 +138,7 @@ Partial Public Class MainForm
         conset.VFrmCamphorSales = True
         FrmSales.WindowState = FormWindowState.Normal
     End Sub
-    Private Sub MnuCreditNote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuCreditNote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCreditNote.Click
         If MnuCreditNote.Visible = False Then Exit Sub
         If conset.VFrmCreditNote = False Then
             FormCode = FormCode + 1
@@ -154,7 +154,7 @@ Partial Public Class MainForm
         conset.VFrmCreditNote = True
         FrmCreditNotes.WindowState = FormWindowState.Normal
     End Sub
-    Private Sub MnuDebitNote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuDebitNote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDebitNote.Click
         If MnuDebitNote.Visible = False Then Exit Sub
         If conset.VFrmDebitNote = False Then
             FormCode = FormCode + 1
@@ -169,7 +169,7 @@ Partial Public Class MainForm
         conset.VFrmDebitNote = True
         FrmDebitNotes.WindowState = FormWindowState.Normal
     End Sub
-    Private Sub MnuPurchaseOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuPurchaseOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPurchaseOrder.Click
         If MnuPurchaseOrder.Visible = False Then Exit Sub
         If conset.VFrmPurchaseOrder = False Then
             FormCode = FormCode + 1
@@ -184,7 +184,7 @@ Partial Public Class MainForm
         conset.VFrmPurchaseOrder = True
         FrmPO.WindowState = FormWindowState.Normal
     End Sub
-    Private Sub MnuInvoicess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuInvoicess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuInvoicess.Click
         If conset.VFrmGas1Invoice = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1
@@ -199,7 +199,7 @@ Partial Public Class MainForm
         conset.VFrmGas1Invoice = True
         FrmGas1Invoice.WindowState = FormWindowState.Normal
     End Sub
-    Private Sub MnuBulkInvoices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuBulkInvoices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuBulkInvoices.Click
         If conset.VFrmBulk1Invoice = False Then
             FormCode = FormCode + 1
             ViewCode = ViewCode + 1

@@ -1,7 +1,7 @@
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub MnuProformaInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuProformaInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuProformaInvoice.Click
         ' Counters and the ViewMaster row change only on the first open; later clicks skip them.
         If conset.VFrmProformaInvoice = False Then
             conset.FormCode = conset.FormCode + 1

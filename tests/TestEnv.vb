@@ -1,0 +1,101 @@
+Imports System.Data.SqlClient
+Imports System.IO
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' What the job tests share: the SQL Server stand-in started in-process on a free port with a fresh
+''' data folder and the schema, a working folder with the program's text files, conset set as
+''' MainForm.Load and consett set it, and message boxes answered.
+''' </summary>
+Public Module TestEnv
+    Public Const MainDb As String = "TESTMAIN", TranDb As String = "TESTTRAN"
+    Private Server As SqlServer.TdsServer
+
+    ''' <summary>Starts the stand-in once and (re)sets the session as a logged-in operator would have it.</summary>
+    Public Sub Start()
+        If Server Is Nothing Then
+            Dim Root As String = AppDomain.CurrentDomain.BaseDirectory
+            While Not Directory.Exists(Path.Combine(Root, "src", "Schema"))
+                Root = Path.GetDirectoryName(Root)
+            End While
+            Dim Work As String = Path.Combine(Path.GetTempPath(), "renrivik-tests-" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(Work)
+            Server = New SqlServer.TdsServer(0, Path.Combine(Work, "data"),
+                MainDb & "=" & Path.Combine(Root, "src", "Schema", "MAINDB.sql"),
+                TranDb & "=" & Path.Combine(Root, "src", "Schema", "TRANDB.sql"))
+            Server.Start()
+            File.WriteAllLines(Path.Combine(Work, "SERVER.TXT"), {"SERVER     :127.0.0.1," & Server.Port, "MAINDB     :" & MainDb, "TRANDB     :" & TranDb, "USER       :sa", "PASSWORD   :test"})
+            File.WriteAllLines(Path.Combine(Work, "YEAR.TXT"), {"FROM DATE  :01/Apr/" & Year(Now), "TO DATE    :31/Mar/" & (Year(Now) + 1), "FOLDER     :" & Work})
+            Directory.SetCurrentDirectory(Work)
+            RENRIVIK.conset.SKCurDir = Work
+            RENRIVIK.conset.consett()
+        End If
+        With RENRIVIK.My.MyProject.Forms.MainForm
+            .DtpToDate.Value = Today.AddDays(30)
+            .DtpServerDate.Value = Today
+        End With
+        RENRIVIK.conset.compcode = "TEST"
+        RENRIVIK.conset.Node_Id = "0001"
+        RENRIVIK.conset.ServerDate = Today
+        RENRIVIK.conset.UserCode = 1
+        RENRIVIK.conset.UserName = "ADMIN"
+        RENRIVIK.My.MyProject.Forms.frmSKSUNMAIN.lblusercode.Text = "1"
+    End Sub
+
+    ''' <summary>The rows a query gives on the main (or another) database.</summary>
+    Public Function Rows(ByVal Sql As String, Optional ByVal Db As String = MainDb) As DataTable
+        Rows = New DataTable
+        Using Con As New SqlConnection(RENRIVIK.conset.MainStr.Replace("Initial Catalog=" & MainDb, "Initial Catalog=" & Db))
+            Call New SqlDataAdapter(Sql, Con).Fill(Rows)
+        End Using
+    End Function
+
+    Public Sub Exec(ByVal Sql As String, Optional ByVal Db As String = MainDb)
+        Using Con As New SqlConnection(RENRIVIK.conset.MainStr.Replace("Initial Catalog=" & MainDb, "Initial Catalog=" & Db))
+            Con.Open()
+            Call New SqlCommand(Sql, Con).ExecuteNonQuery()
+        End Using
+    End Sub
+End Module
+
+''' <summary>
+''' Answers the message boxes (and the program's FrmMsgBox) that open while a job runs, in order, and
+''' keeps their texts. An answer is the caption of the button to press ("Yes", "No", "OK"), or for
+''' FrmMsgBox with a text box, the text to enter. With no answer left, the first button is pressed.
+''' </summary>
+Public Class Dialogs
+    Implements IDisposable
+    Public ReadOnly Messages As New List(Of String)
+    Private ReadOnly Answers As Queue(Of String)
+    Private WithEvents Ticker As New Timer With {.Interval = 150}
+
+    Public Sub New(ParamArray Answer As String())
+        Answers = New Queue(Of String)(Answer)
+        Ticker.Start()
+    End Sub
+
+    Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        For Each Open As Form In Application.OpenForms.Cast(Of Form).ToList()
+            Dim Answer As String = If(Answers.Count > 0, Answers.Peek(), "")
+            If TypeOf Open Is RENRIVIK.FrmMsgBox Then
+                Dim Box As RENRIVIK.FrmMsgBox = Open
+                If Not Box.Visible Then Continue For
+                Messages.Add(Box.LblMessage.Text)
+                If Answers.Count > 0 Then Answers.Dequeue()
+                If Box.TxtInput.Visible Then Box.TxtInput.Text = Answer : Box.CmdYes.PerformClick() Else If Answer = "No" Then Box.CmdNo.PerformClick() Else Box.CmdYes.PerformClick()
+            ElseIf Open.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(Open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Open) & "")
+                If Answers.Count > 0 Then Answers.Dequeue()
+                Dim Buttons = Open.Controls.OfType(Of Button)().ToList()
+                Dim Press = Buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answer)
+                If Press Is Nothing Then Press = Buttons.First()
+                Press.PerformClick()
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ticker.Stop()
+    End Sub
+End Class
