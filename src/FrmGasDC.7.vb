@@ -130,7 +130,7 @@ Partial Public Class FrmGasDC
         Dim drGasDCF As SqlDataReader
         PhotoPictureV.Visible = True
         filepath = ""
-        PhotoPictureV.Load(SKCurDir & "\lantalor.jpg")
+        LoadPicture(PhotoPictureV, SKCurDir & "\lantalor.jpg")
         With MsfView
             ' Rows flagged as deleted and rows without a PictPath are excluded, so such records
             ' show the default image.
@@ -139,12 +139,12 @@ Partial Public Class FrmGasDC
                 If Trim(drGasDCF("PictPath") & "") <> "" Then
                     filepath = Trim(drGasDCF("PictPath") & "") & ".Jpg"
                     If Dir(Trim(TxtPictPath.Text) & "\" & "DC" & "\" & filepath) <> "" Then
-                        PhotoPictureV.Load(Trim(TxtPictPath.Text) & "\" & "DC" & "\" & filepath)
+                        LoadPicture(PhotoPictureV, Trim(TxtPictPath.Text) & "\" & "DC" & "\" & filepath)
                     Else
-                        PhotoPictureV.Load(SKCurDir & "\lantalor.jpg")
+                        LoadPicture(PhotoPictureV, SKCurDir & "\lantalor.jpg")
                     End If
                 Else
-                    PhotoPictureV.Load(SKCurDir & "\lantalor.jpg")
+                    LoadPicture(PhotoPictureV, SKCurDir & "\lantalor.jpg")
                 End If
             End If
         End With

@@ -97,18 +97,18 @@ Partial Public Class FrmGasDC
     Private Sub cmdFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFile.Click
         ' Both boxes go back to the placeholder first, so a rejected pick shows the placeholder
         ' and not the previous photo.
-        PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
-        PhotoPicture1.Load(SKCurDir & "\lantalor.jpg")
+        LoadPicture(PhotoPicture, SKCurDir & "\lantalor.jpg")
+        LoadPicture(PhotoPicture1, SKCurDir & "\lantalor.jpg")
         SKOpenFileDialog.ShowDialog()
         ' Dir returns an empty string for a path that does not exist. Either case falls back to
         ' the placeholder.
         If Trim(SKOpenFileDialog.FileName) = "" Or Dir(SKOpenFileDialog.FileName) = "" Then
-            PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
+            LoadPicture(PhotoPicture, SKCurDir & "\lantalor.jpg")
         Else
             ' The file is copied to the Node_Id name. cmdSnap_Click writes the same path, so both
             ' sources end up in one file.
             FileCopy(SKOpenFileDialog.FileName, SKCurDir & "\" & Node_Id & ".jpg")
-            PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
+            LoadPicture(PhotoPicture, SKCurDir & "\" & Node_Id & ".jpg")
         End If
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
@@ -118,8 +118,8 @@ Partial Public Class FrmGasDC
     End Sub
 
     Private Sub cmdCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCamara.Click
-        PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
-        PhotoPicture1.Load(SKCurDir & "\lantalor.jpg")
+        LoadPicture(PhotoPicture, SKCurDir & "\lantalor.jpg")
+        LoadPicture(PhotoPicture1, SKCurDir & "\lantalor.jpg")
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = True
         PhotoPicture1.Width = 625
@@ -142,7 +142,7 @@ Partial Public Class FrmGasDC
         SendMessage(hCap, 1074, 0, 0)
         WebC.SKWeb(hCap, 1049, 0, SKCurDir & "\" & Node_Id & ".jpg")
         SendMessage(hCap, 1074, -1, 0)
-        PhotoPicture.Load(SKCurDir & "\" & Node_Id & ".jpg")
+        LoadPicture(PhotoPicture, SKCurDir & "\" & Node_Id & ".jpg")
         ' Closing the camera hides the live window and leaves the snapshot showing in
         ' PhotoPicture.
         cmdCloseCamara_Click(cmdCloseCamara, e)
@@ -150,8 +150,8 @@ Partial Public Class FrmGasDC
     End Sub
 
     Private Sub cmdphotoclear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdphotoclear.Click
-        PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
-        PhotoPicture1.Load(SKCurDir & "\lantalor.jpg")
+        LoadPicture(PhotoPicture, SKCurDir & "\lantalor.jpg")
+        LoadPicture(PhotoPicture1, SKCurDir & "\lantalor.jpg")
     End Sub
 
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click

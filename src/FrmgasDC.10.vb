@@ -50,7 +50,7 @@ Partial Public Class FrmGasDC
                             FileCopy(PhotoPicture.ImageLocation, PICTPATH & "\" & SKPictName & ".jpg")
                         End If
                     Else
-                        PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
+                        LoadPicture(PhotoPicture, SKCurDir & "\lantalor.jpg")
                         MsgBox("InValid Image")
                         Exit Sub
                     End If

@@ -1,6 +1,5 @@
 ' TEMPORARY (not committed): classes of src/ screens not yet in the build.
 
-Public Class FrmGasDC : Inherits Form : End Class
 
 Public Class FrmGasInvoice : Inherits Form : End Class
 

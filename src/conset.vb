@@ -217,4 +217,17 @@ Public Module conset
         End Function
     End Class
 
+    ' <FrmGasDC>
+    ''' <summary>
+    ''' Box.Load(FileName) for the code's backslash paths: where the image loader cannot open the file
+    ''' (Mono's gets the path unmapped), the box keeps FileName as its ImageLocation, which Load sets
+    ''' first, and gets the image read through the file calls that take such paths.
+    ''' </summary>
+    Public Sub LoadPicture(ByVal Box As PictureBox, ByVal FileName As String)
+        Try
+            Box.Load(FileName)
+        Catch ex As OutOfMemoryException
+            Box.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(FileName)))
+        End Try
+    End Sub
 End Module

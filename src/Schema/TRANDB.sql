@@ -19,7 +19,7 @@ create table GasDC (CusCode numeric(18,2), RDate datetime, DCNo varchar(20), Bil
   RecdUpTime datetime, RecdRecIssNo int, RecdYearControl varchar(10), Adjt varchar(1), AdjtBillNo varchar(30),
   AdjtBranch int, AdjtRefNo numeric(18,2), AdjtDate datetime, AdjtUpDated datetime, AdjtUpTime datetime,
   AdjtRecIssNo int, AdjtYearControl varchar(10), Transfered varchar(1), DelReason varchar(100),
-  DeStaff numeric(18,2), DeDated datetime, DeTime datetime)
+  DeStaff numeric(18,2), DeDated datetime, DeTime datetime, EdiStaff numeric(18,2), EdiDated datetime, EdiTime datetime)
 GO
 create table GasEmptyDC (CusCode numeric(18,2), RDate datetime, DCNo varchar(20), BillNo varchar(30), DCType varchar(30),
   BType varchar(5), Flag varchar(5), RefNo numeric(18,2), RecIssNo int, YearControl varchar(10), Vehicle varchar(50),
