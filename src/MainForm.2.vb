@@ -157,10 +157,10 @@ Partial Public Class MainForm
             .Top = 150
             .Height = 550
             ' Column indexes follow the select list: 0 is Name, 1 is ViewName and 2 is ViewCode.
-            ' Reordering the query changes which column gets which width.
+            ' Only the name shows; ViewName and ViewCode stay hidden for the double-click.
             .Columns().Item(0).Width = 325
-            .Columns().Item(1).Width = 0
-            .Columns().Item(2).Width = 0
+            .Columns().Item(1).Visible = False
+            .Columns().Item(2).Visible = False
             .FirstDisplayedScrollingRowIndex = .RowCount - 1
             .Focus()
         End With

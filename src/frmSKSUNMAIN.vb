@@ -29,17 +29,18 @@ Public Class frmSKSUNMAIN
     End Sub
 
     Private Sub CmdLogin_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdLogin.Click
-        Dim Cmd As New SqlCommand("select Oper_Code,OperName,Lok from Operator where OperName=@Name and Password=@Password and isnull(Active,'')<>'N'", MainCon)
+        Dim Con As New SqlConnection(MainStr)
+        Con.Open()
+        Dim Cmd As New SqlCommand("select Oper_Code,OperName,Lok from Operator where OperName=@Name and Password=@Password and isnull(Active,'')<>'N'", Con)
         Cmd.Parameters.AddWithValue("@Name", Trim(TxtUserName.Text))
         Cmd.Parameters.AddWithValue("@Password", TxtPassword.Text)
-        If MainCon.State = ConnectionState.Closed Then MainCon.Open()
         Dim Rd As SqlDataReader = Cmd.ExecuteReader()
-        If Not Rd.Read Then Rd.Close() : MsgBox("Invalid User Name or Password") : Exit Sub
+        If Not Rd.Read Then Con.Close() : MsgBox("Invalid User Name or Password") : Exit Sub
         Dim Code As Double = Rd("Oper_Code"), Name As String = Rd("OperName") & "", Lok As String = Rd("Lok") & ""
         Rd.Close()
-        If Trim(Lok) = "Y" Then MsgBox("User Already Login") : Exit Sub
+        If Trim(Lok) = "Y" Then Con.Close() : MsgBox("User Already Login") : Exit Sub
 
-        Dim Log As New SqlCommand("Insert into OperatorLog (OperName,Oper_Code,ServerDate,UpDated,UpTime,Node_ID,INOUT,Remarks) values (@Name,@Code,@ServerDate,@UpDated,@UpTime,@Node,'I','LOGIN')", MainCon)
+        Dim Log As New SqlCommand("Insert into OperatorLog (OperName,Oper_Code,ServerDate,UpDated,UpTime,Node_ID,INOUT,Remarks) values (@Name,@Code,@ServerDate,@UpDated,@UpTime,@Node,'I','LOGIN')", Con)
         Log.Parameters.AddWithValue("@Name", Name)
         Log.Parameters.AddWithValue("@Code", Code)
         Log.Parameters.AddWithValue("@ServerDate", ServerDate.Date)
@@ -47,9 +48,10 @@ Public Class frmSKSUNMAIN
         Log.Parameters.AddWithValue("@UpTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second)
         Log.Parameters.AddWithValue("@Node", Trim(Node_Id))
         Log.ExecuteNonQuery()
-        Dim Lock As New SqlCommand("Update Operator set Lok='Y' where Oper_Code=@Code", MainCon)
+        Dim Lock As New SqlCommand("Update Operator set Lok='Y' where Oper_Code=@Code", Con)
         Lock.Parameters.AddWithValue("@Code", Code)
         Lock.ExecuteNonQuery()
+        Con.Close()
 
         UserCode = Code
         UserName = Name

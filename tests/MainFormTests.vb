@@ -1,6 +1,7 @@
+Imports System.IO
 Imports RENRIVIK
 
-''' <summary>MainForm's jobs: login, logout and exit, year selection, clear, the view list and the menus.</summary>
+''' <summary>MainForm's jobs: login, exit, year selection, clear, the view list and the menus.</summary>
 Public Class MainFormTests
     Private ReadOnly Main As MainForm = RENRIVIK.My.MyProject.Forms.MainForm
 
@@ -8,22 +9,132 @@ Public Class MainFormTests
         TestEnv.Start()
     End Sub
 
+    Private Sub Operator7()
+        Exec("delete from Operator")
+        Exec("delete from OperatorLog")
+        Exec("insert into Operator (Oper_Code,OperName,Password,Active,Lok) values (7,'RAVI','pw','Y','')")
+    End Sub
+
     <Fact>
     Public Sub LoginLocksTheOperatorAndLogsIt()
-        Exec("delete from Operator")
-        Exec("insert into Operator (Oper_Code,OperName,Password,Active,Lok) values (7,'RAVI','pw','Y','')")
-        Dim Box As New Dialogs()
-        With RENRIVIK.My.MyProject.Forms.frmSKSUNMAIN
-            .Show()
-            .TxtUserName.Text = "RAVI"
-            .TxtPassword.Text = "pw"
-            .CmdLogin.PerformClick()
-            Assert.Equal("", String.Join("|", Box.Messages))
-            Assert.Equal("7", .lblusercode.Text)
-        End With
+        Operator7()
+        Using Box As New Dialogs()
+            With RENRIVIK.My.MyProject.Forms.frmSKSUNMAIN
+                .Show()
+                .TxtUserName.Text = "RAVI"
+                .TxtPassword.Text = "pw"
+                .CmdLogin.PerformClick()
+                Assert.Equal("7", .lblusercode.Text)
+            End With
+            Assert.Empty(Box.Messages)
+        End Using
         Assert.Equal("Y", Rows("select Lok from Operator where Oper_Code=7").Rows(0)(0))
         Dim Log = Rows("select Remarks,INOUT,Node_ID from OperatorLog where Oper_Code=7")
         Assert.Equal("LOGIN", Log.Rows(0)("Remarks"))
         Assert.Equal("0001", Log.Rows(0)("Node_ID"))
+        Assert.Contains("7", File.ReadAllText(Path.Combine(conset.SKCurDir, "operator.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub LoginRefusesAWrongPasswordAndALockedOperator()
+        Operator7()
+        With RENRIVIK.My.MyProject.Forms.frmSKSUNMAIN
+            .Show()
+            .lblusercode.Text = ""
+            .TxtUserName.Text = "RAVI"
+            Using Box As New Dialogs()
+                .TxtPassword.Text = "wrong"
+                .CmdLogin.PerformClick()
+                Exec("update Operator set Lok='Y'")
+                .TxtPassword.Text = "pw"
+                .CmdLogin.PerformClick()
+                Assert.Equal({"Invalid User Name or Password", "User Already Login"}, Box.Messages)
+            End Using
+            Assert.Equal("", .lblusercode.Text)
+        End With
+        Assert.Equal(0, Rows("select * from OperatorLog where Oper_Code=7").Rows.Count)
+    End Sub
+
+    ''' <summary>Exit ends the program, so it runs in a child test process against this run's server.</summary>
+    <Fact>
+    Public Sub ExitLogsOutUnlocksAndEmptiesOperatorFile()
+        Operator7()
+        Exec("update Operator set Lok='Y'")
+        File.WriteAllText(Path.Combine(conset.SKCurDir, "operator.txt"), "OPERATOR   :7")
+        Dim Runner As String = Environment.GetCommandLineArgs()(0)
+        Dim Child As New ProcessStartInfo("mono", """" & Runner & """ """ & GetType(MainFormTests).Assembly.Location & """ -method RENRIVIK.Tests.MainFormTests.ExitChild -noshadow")
+        Child.UseShellExecute = False
+        Child.EnvironmentVariables("RENRIVIK_CHILD_DIR") = conset.SKCurDir
+        Process.Start(Child).WaitForExit(120000)
+        Assert.Equal("", Rows("select Lok from Operator where Oper_Code=7").Rows(0)(0))
+        Assert.Equal("LOGOUT", Rows("select Remarks from OperatorLog where Oper_Code=7 and INOUT='O'").Rows(0)(0))
+        Assert.Equal("", File.ReadAllText(Path.Combine(conset.SKCurDir, "operator.txt")))
+    End Sub
+
+    ''' <summary>The child side of the exit test: logged in as operator 7, it chooses EXIT.</summary>
+    <Fact>
+    Public Sub ExitChild()
+        Dim Dir As String = Environment.GetEnvironmentVariable("RENRIVIK_CHILD_DIR")
+        If Dir Is Nothing Then Return
+        conset.SKCurDir = Dir
+        conset.consett()
+        Main.lblUserCode.Text = "7"
+        Main.lblUserName.Text = "RAVI"
+        Main.MnuExit.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub YearSelectionSetsTheYearAndWritesYearTxt()
+        With RENRIVIK.My.MyProject.Forms.frmSKSUNMAIN
+            Main.MnuYearSelect.PerformClick()
+            Assert.True(.DtpFrDate.Visible)
+            .DtpFrDate.Value = #4/1/2025#
+            .DtpToDate.Value = #3/31/2026#
+            .CmdYearOk.PerformClick()
+        End With
+        Assert.Equal("01/Apr/2025", conset.FrDate)
+        Assert.Equal("31/Mar/2026", conset.ToDate)
+        Assert.Contains("TO DATE    :31/Mar/2026", File.ReadAllText(Path.Combine(conset.SKCurDir, "YEAR.TXT")))
+    End Sub
+
+    <Fact>
+    Public Sub ClearRebuildsTheConnectionsOnlyWhenConfirmed()
+        Dim Kept As String = conset.MainStr
+        conset.MainStr = ""
+        Using Box As New Dialogs("No")
+            Main.MnuClear.PerformClick()
+            Assert.Equal({"Are Confirm Clear"}, Box.Messages)
+        End Using
+        Assert.Equal("", conset.MainStr)
+        Using Box As New Dialogs("Yes")
+            Main.MnuClear.PerformClick()
+        End Using
+        Assert.Equal(Kept, conset.MainStr)
+    End Sub
+
+    <Fact>
+    Public Sub AMenuLogsItsViewAndOpensItsScreen()
+        conset.VFrmSupplierMaster = False
+        Exec("delete from ViewMaster")
+        Main.MnuSupplierMaster.PerformClick()
+        Assert.True(RENRIVIK.My.MyProject.Forms.FrmSupplierMaster.Visible)
+        Dim View = Rows("select ViewName,ViewName1,Node_Id from ViewMaster")
+        Assert.Equal(1, View.Rows.Count)
+        Assert.Equal("SUPPLIER MASTER", View.Rows(0)("ViewName1"))
+        Assert.Equal("0001", View.Rows(0)("Node_Id"))
+    End Sub
+
+    <Fact>
+    Public Sub TheViewListReopensAScreenOnEnter()
+        Exec("delete from ViewMaster")
+        Main.MnuArea.PerformClick()
+        RENRIVIK.My.MyProject.Forms.frmarea.Close()
+        Main.ViewSet()
+        Assert.Equal("AREA", Main.DataProduct.Rows(0).Cells(0).Value)
+        Main.DataProduct.CurrentCell = Main.DataProduct.Rows(0).Cells(0)
+        Dim OnKey = GetType(MainForm).GetMethod("DataProduct_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        OnKey.Invoke(Main, {Main.DataProduct, New KeyEventArgs(Keys.Enter)})
+        Assert.True(RENRIVIK.My.MyProject.Forms.frmarea.Visible)
+        Assert.Equal("AREA MASTER", RENRIVIK.My.MyProject.Forms.frmarea.Text)
     End Sub
 End Class
