@@ -72,6 +72,10 @@ Public Module conset
         Next
         If ADOMainCon.State <> 0 Then ADOMainCon.Close()
         ADOMainCon.Open(MainStr)
+        ' The session's date is the server's, which the main window's timer checks from the start.
+        Dim Rd As SqlDataReader = SKDATA("select getdate() CurDate from Code with (nolock)", MainCon)
+        If Rd.Read Then ServerDate = Format(Rd("CurDate"), "dd/MMM/yyyy")
+        Rd.Close()
     End Sub
 
     ''' <summary>A connection to another database on the same server.</summary>
