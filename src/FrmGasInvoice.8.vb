@@ -38,7 +38,7 @@ NxtStp:
                             ' A selected note matching an existing grid line on all nine key
                             ' columns cancels the whole batch before any row is added. J in the
                             ' message is the zero-based search row.
-                            If (Trim(.Item(Row, 1)) = Trim(DataSearch.Item("DCNo", J).Value & "") And Trim(.Item(Row, 2)) = Trim(DataSearch.Item("DCDate", J).Value & "") And Trim(.Item(Row, 5)) = Trim(DataSearch.Item("ProCode", J).Value & "") And Trim(.Item(Row, 6)) = Trim(DataSearch.Item("TagType", J).Value & "") And Trim(.Item(Row, 13)) = Trim(DataSearch.Item("RefNo", J).Value & "") And Trim(.Item(Row, 14)) = Trim(DataSearch.Item("Branch", J).Value & "") And Trim(.Item(Row, 15)) = Trim(DataSearch.Item("RecIssNo", J).Value & "") And Trim(.Item(Row, 16)) = Trim(DataSearch.Item("YearControl", J).Value & "") And Trim(.Item(Row, 18)) = Trim(DataSearch.Item("BillNo", J).Value & "")) = True Then MsgBox("This Entry [Line " & J & " at " & Row & "] Already Exist") : Exit Sub
+                            If (Trim(.Item(Row, 1)) = Trim(DataSearch.Item("DCNo", J).Value & "") And Trim(.Item(Row, 2)) = Trim(DataSearch.Item("DcDate", J).Value & "") And Trim(.Item(Row, 5)) = Trim(DataSearch.Item("ProCode", J).Value & "") And Trim(.Item(Row, 6)) = Trim(DataSearch.Item("TagType", J).Value & "") And Trim(.Item(Row, 13)) = Trim(DataSearch.Item("RefNo", J).Value & "") And Trim(.Item(Row, 14)) = Trim(DataSearch.Item("Branch", J).Value & "") And Trim(.Item(Row, 15)) = Trim(DataSearch.Item("RecIssNo", J).Value & "") And Trim(.Item(Row, 16)) = Trim(DataSearch.Item("YearControl", J).Value & "") And Trim(.Item(Row, 18)) = Trim(DataSearch.Item("BillNo", J).Value & "")) = True Then MsgBox("This Entry [Line " & J & " at " & Row & "] Already Exist") : Exit Sub
                         End If
                     Next
                 Next
@@ -51,7 +51,7 @@ NxtStp:
                         ' Column 0 holds the line's own row number.
                         .Item(.Row, 0) = .Row
                         .Item(.Row, 1) = Trim(DataSearch.Item("DCNo", J).Value & "")
-                        .Item(.Row, 2) = Trim(DataSearch.Item("DCDate", J).Value & "")
+                        .Item(.Row, 2) = Trim(DataSearch.Item("DcDate", J).Value & "")
                         .Item(.Row, 3) = Trim(DataSearch.Item("GasName", J).Value & "")
                         .Item(.Row, 4) = Trim(DataSearch.Item("TypeName", J).Value & "")
                         .Item(.Row, 5) = Trim(DataSearch.Item("ProCode", J).Value & "")
