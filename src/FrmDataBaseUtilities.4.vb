@@ -23,6 +23,21 @@ Partial Public Class FrmDataBaseUtilities
         SKCREATE("update Code set AgentCode=isnull(AgentCode,0)+." & Val(DefaultBranch) & " where isnull(AgentCode,0)-FLOOR(isnull(AgentCode,0))=0", MainCon)
         'END....
         TagType()
+        customer()
+        Product()
+        SubProduct()
+        CashCounter()
+        BankMaster()
+        CollectionMaster()
+        SecurityMast()
+        Scheme()
+        SizeMaster()
+        Metal()
+        DepartMent()
+        PDepartMent()
+        PCounter()
+        Division()
+        LinkProduct()
         ' Each step advances SKBar by one whether or not its company check matched. That is 22
         ' ticks before the loop and 13 per pass, 48 in all. The bar's Maximum must leave room for
         ' them, because ProgressBar throws ArgumentOutOfRangeException when Value goes past
@@ -191,25 +206,10 @@ Partial Public Class FrmDataBaseUtilities
             End If
             SKBar.Value = SKBar.Value + 1
             SKBar.Refresh()
-            ' SRR08 is tested on its own branch but gets the same PORDER call as the two lists
-            ' before it.
-            If UCase(Trim(compcode)) = "SRR01" Or UCase(Trim(compcode)) = "CCCCC" Or UCase(Trim(compcode)) = "SKSUN" Or UCase(Trim(compcode)) = "GIRIS" Or UCase(Trim(compcode)) = "YERCD" Or UCase(Trim(compcode)) = "SRR03" Or UCase(Trim(compcode)) = "SRR12" Or UCase(Trim(compcode)) = "SRR04" Or UCase(Trim(compcode)) = "SRR05" Or UCase(Trim(compcode)) = "SRR06" Or UCase(Trim(compcode)) = "HEADS" Or UCase(Trim(compcode)) = "SKRUB" Then
-                PORDER()
-            ElseIf UCase(Trim(compcode)) = "SRR09" Or UCase(Trim(compcode)) = "SRR13" Or UCase(Trim(compcode)) = "SRR14" Or UCase(Trim(compcode)) = "SRR15" Or UCase(Trim(compcode)) = "SRR16" Or UCase(Trim(compcode)) = "SRR17" Or UCase(Trim(compcode)) = "SRR18" Or UCase(Trim(compcode)) = "SRR19" Or UCase(Trim(compcode)) = "SRR20" Or UCase(Trim(compcode)) = "SRR21" Or UCase(Trim(compcode)) = "SRR22" Or UCase(Trim(compcode)) = "SRR23" Then
-                PORDER()
-            ElseIf UCase(Trim(compcode)) = "SRR08" Then
-                PORDER()
-            End If
             SKBar.Value = SKBar.Value + 1
             SKBar.Refresh()
-            If UCase(Trim(compcode)) = "SRR08" Then
-                DYEINGPORDER()
-            End If
             SKBar.Value = SKBar.Value + 1
             SKBar.Refresh()
-            If UCase(Trim(compcode)) = "SRR08" Then
-                DPurProcess()
-            End If
             SKBar.Value = SKBar.Value + 1
             SKBar.Refresh()
             If UCase(Trim(compcode)) = "SKSUN" Or UCase(Trim(compcode)) = "SRIKA" Or UCase(Trim(compcode)) = "SRILJ" Or UCase(Trim(compcode)) = "AAAAA" Or UCase(Trim(compcode)) = "BBBBB" Then
@@ -265,6 +265,13 @@ Partial Public Class FrmDataBaseUtilities
             End If
             SKBar.Value = SKBar.Value + 1
             SKBar.Refresh()
+            BControl()
+            AcHeadMaster()
+            Collection()
+            OutStanding()
+            DPurchase()
+            SavMaster()
+            OpeningBal()
             ' The database name is compcode, then StrData, then the last two characters of each
             ' picker's date formatted as dd/MMM/yy, which are the two-digit years. For SRR01 with
             ' 01/Apr/14 to 31/Mar/15 this gives SRR011415 in pass 1 and SRR01BK1415 in pass 2.

@@ -10,7 +10,6 @@ Imports System.Net.Mail
 Imports C1.Win.C1FlexGrid
 Imports C1.C1Excel
 Imports System.Math
-Imports System.String
 Imports Microsoft.VisualBasic.Compatibility
 
 

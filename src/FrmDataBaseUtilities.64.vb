@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-<Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class FrmDataBaseUtilities
 
     ''' <summary>

@@ -32,4 +32,3 @@ Public Class FrmSparesSales : Inherits Form : End Class
 
 Public Class FrmSales : Inherits Form : End Class
 
-Public Class FrmDataBaseUtilities : Inherits Form : End Class

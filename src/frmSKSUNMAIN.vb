@@ -32,7 +32,8 @@ Public Class frmSKSUNMAIN
         Dim Cmd As New SqlCommand("select Oper_Code,OperName,Lok from Operator where OperName=@Name and Password=@Password and isnull(Active,'')<>'N'", MainCon)
         Cmd.Parameters.AddWithValue("@Name", Trim(TxtUserName.Text))
         Cmd.Parameters.AddWithValue("@Password", TxtPassword.Text)
-        If MainCon.State = ConnectionState.Closed Then MainCon.Open()
+        If MainCon.State <> ConnectionState.Closed Then MainCon.Close()
+        MainCon.Open()
         Dim Rd As SqlDataReader = Cmd.ExecuteReader()
         If Not Rd.Read Then Rd.Close() : MsgBox("Invalid User Name or Password") : Exit Sub
         Dim Code As Double = Rd("Oper_Code"), Name As String = Rd("OperName") & "", Lok As String = Rd("Lok") & ""

@@ -30,6 +30,16 @@ Public Module TestEnv
             Directory.SetCurrentDirectory(Work)
             RENRIVIK.conset.SKCurDir = Work
             RENRIVIK.conset.consett()
+            ' The session first (Start again, now past this block), then the install as a user runs it.
+            Start()
+            Using New Dialogs()
+                RENRIVIK.My.MyProject.Forms.MainForm.MnuDataBaseUtility.PerformClick()
+                With RENRIVIK.My.MyProject.Forms.FrmDataBaseUtilities
+                    .CmdInstall.PerformClick()
+                    Press(.DtpFrDate, Keys.Enter) : Press(.DtpToDate, Keys.Enter)
+                    .Close()
+                End With
+            End Using
         End If
         With RENRIVIK.My.MyProject.Forms.MainForm
             .DtpToDate.Value = Today.AddDays(30)
@@ -41,6 +51,11 @@ Public Module TestEnv
         RENRIVIK.conset.UserCode = 1
         RENRIVIK.conset.UserName = "ADMIN"
         RENRIVIK.My.MyProject.Forms.frmSKSUNMAIN.lblusercode.Text = "1"
+    End Sub
+
+    ''' <summary>Presses KEY on CTL: its KeyDown handlers run as for a key typed there.</summary>
+    Public Sub Press(ByVal Ctl As Control, ByVal Key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl, {New KeyEventArgs(Key)})
     End Sub
 
     ''' <summary>The rows a query gives on the main (or another) database.</summary>

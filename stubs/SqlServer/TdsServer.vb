@@ -53,6 +53,7 @@ Public Class TdsServer
             Dim client As TcpClient
             Try
                 client = _listener.AcceptTcpClient()
+                client.NoDelay = True
             Catch ex As Exception
                 Return
             End Try
