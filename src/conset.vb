@@ -217,4 +217,26 @@ Public Module conset
         End Function
     End Class
 
+    ' FrmDataBaseUtilities
+    ''' <summary>
+    ''' Interaction.Shell where no cmd.exe can start a batch file (.bat): its lines are done here as
+    ''' cmd does them (cd, del; echo, exit and a bare quoted path change nothing). Other programs and
+    ''' other batch lines go to Interaction.Shell.
+    ''' </summary>
+    Public Function Shell(ByVal PathName As String, Optional ByVal Style As AppWinStyle = AppWinStyle.MinimizedFocus) As Integer
+        If Not LCase(Trim(PathName)).EndsWith(".bat") OrElse IO.Path.DirectorySeparatorChar = "\"c Then Return Interaction.Shell(PathName, Style)
+        Dim Folder As String = CurDir()
+        For Each Line As String In IO.File.ReadAllLines(PathName.Replace("\"c, "/"c))
+            Dim Cmd As String = LCase(Trim(Line))
+            If Cmd.StartsWith("cd") Then
+                Folder = IO.Path.Combine(Folder, Mid(Trim(Line), 3).Trim(" "c, """"c).Replace("\"c, "/"c))
+            ElseIf Cmd.StartsWith("del ") Then
+                Dim Target As String = IO.Path.Combine(Folder, Mid(Trim(Line), 5).Trim(" "c, """"c).Replace("\"c, "/"c))
+                If IO.File.Exists(Target) Then IO.File.Delete(Target)
+            ElseIf Not (Cmd.StartsWith("@") OrElse Cmd.StartsWith("echo") OrElse Cmd = "exit" OrElse Cmd.StartsWith("""")) Then
+                Interaction.Shell(Line, Style)
+            End If
+        Next
+    End Function
+
 End Module

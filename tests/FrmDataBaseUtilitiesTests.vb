@@ -34,4 +34,80 @@ Public Class FrmDataBaseUtilitiesTests
         Dim FyStart As Date = New Date(Year(Today.AddMonths(-3)), 4, 1)
         Assert.Equal(1, Rows("select * from BControl", "TEST" & Format(FyStart, "yy") & Format(FyStart.AddYears(1), "yy")).Rows.Count)
     End Sub
+
+    ''' <summary>The names of the listed databases, upper-cased.</summary>
+    Private Function Listed(ByVal F As FrmDataBaseUtilities) As List(Of String)
+        Return F.CboDatabase.Items.Cast(Of ListViewItem).Select(Function(I) UCase(I.Text)).ToList()
+    End Function
+
+    ''' <summary>The size in 8 KB pages of the main database's data file (1) or log file (2).</summary>
+    Private Function Pages(ByVal FileId As Integer) As Integer
+        Return Rows("select size from sysfiles where fileid=" & FileId).Rows(0)(0)
+    End Function
+
+    <Fact>
+    Public Sub ListShowsTheCompanysDatabasesWhenFiltered()
+        Using Box As New Dialogs("Yes")
+            Dim F = Open()
+            Assert.Contains("TESTMAIN", Listed(F))
+            Assert.DoesNotContain("MASTER", Listed(F))
+            Assert.Equal("ATTACHED", F.CboDatabase.Items(0).SubItems(1).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BackupWritesABackupFileOfEachChosenDatabase()
+        Dim Folder = IO.Path.Combine(IO.Path.GetTempPath(), "renrivik-bak-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(Folder)
+        Dim Name As String
+        Using Box As New Dialogs()
+            Dim F = Open()
+            F.TxtFile.Text = Folder
+            With F.CboDatabase.Items(Listed(F).IndexOf("TESTMAIN"))
+                .Checked = True
+                Name = .Text
+            End With
+            F.cmdBackUp.PerformClick()
+            Assert.Equal("Backup Sucessfully", Box.Messages.Last())
+        End Using
+        Assert.True(New IO.FileInfo(IO.Path.Combine(Folder, "Sk" & Format(Today, "ddd") & Name & ".bak")).Length > 0)
+    End Sub
+
+    <Fact>
+    Public Sub LogClearEmptiesTheLogOfEachChosenDatabase()
+        Exec("update Code set ParamCode=ParamCode")
+        Assert.NotEqual(0, Pages(2))
+        Using Box As New Dialogs()
+            Dim F = Open()
+            F.CboDatabase.Items(Listed(F).IndexOf("TESTMAIN")).Checked = True
+            F.cmdLogFileClear.PerformClick()
+        End Using
+        Assert.Equal(0, Pages(2))
+    End Sub
+
+    <Fact>
+    Public Sub DataSynchronizeAlsoShrinksTheDataFile()
+        Exec("create table Junk (A varchar(8000))")
+        Exec("insert into Junk (A) values ('" & New String("x"c, 8000) & "')")
+        For I = 1 To 9 : Exec("insert into Junk select A from Junk") : Next
+        Exec("drop table Junk")
+        Using Box As New Dialogs()
+            Dim F = Open()
+            F.CboDatabase.Items(Listed(F).IndexOf("TESTMAIN")).Checked = True
+            F.ChkDataSyncronize.Checked = True
+            F.cmdLogFileClear.PerformClick()
+        End Using
+        Assert.InRange(Pages(1), 1, 255)
+        Assert.Equal(0, Pages(2))
+    End Sub
+
+    <Fact>
+    Public Sub ExitMinimizesTheScreen()
+        Using Box As New Dialogs()
+            Dim F = Open()
+            F.CmdExit.PerformClick()
+            Assert.Equal(FormWindowState.Minimized, F.WindowState)
+            Assert.True(RENRIVIK.My.MyProject.Forms.MainForm.Picture1.Visible)
+        End Using
+    End Sub
 End Class

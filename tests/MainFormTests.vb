@@ -12,15 +12,16 @@ Public Class MainFormTests
     Public Sub LoginLocksTheOperatorAndLogsIt()
         Exec("delete from Operator")
         Exec("insert into Operator (Oper_Code,OperName,Password,Active,Lok) values (7,'RAVI','pw','Y','')")
-        Dim Box As New Dialogs()
-        With RENRIVIK.My.MyProject.Forms.frmSKSUNMAIN
-            .Show()
-            .TxtUserName.Text = "RAVI"
-            .TxtPassword.Text = "pw"
-            .CmdLogin.PerformClick()
-            Assert.Equal("", String.Join("|", Box.Messages))
-            Assert.Equal("7", .lblusercode.Text)
-        End With
+        Using Box As New Dialogs()
+            With RENRIVIK.My.MyProject.Forms.frmSKSUNMAIN
+                .Show()
+                .TxtUserName.Text = "RAVI"
+                .TxtPassword.Text = "pw"
+                .CmdLogin.PerformClick()
+                Assert.Equal("", String.Join("|", Box.Messages))
+                Assert.Equal("7", .lblusercode.Text)
+            End With
+        End Using
         Assert.Equal("Y", Rows("select Lok from Operator where Oper_Code=7").Rows(0)(0))
         Dim Log = Rows("select Remarks,INOUT,Node_ID from OperatorLog where Oper_Code=7")
         Assert.Equal("LOGIN", Log.Rows(0)("Remarks"))
