@@ -59,7 +59,7 @@ Public Module conset
             If Counter = 5 Then Password = Trim(Line)
         End While
         FileClose(3)
-        Dim Login As String = ";User ID=" & UserId & ";Password=" & Password
+        Dim Login As String = ";User ID=" & UserId & ";Password=" & Password & ";Persist Security Info=True"
         MainStr = "Data Source=" & server & ";Initial Catalog=" & MAINDB & Login
         TranStr = "Data Source=" & server & ";Initial Catalog=" & TRANDB & Login
         MastStr = "Data Source=" & server & ";Initial Catalog=master" & Login
@@ -86,11 +86,21 @@ Public Module conset
         SKConnection.Open()
     End Function
 
-    ''' <summary>Runs a query and returns its open reader; the connection is reopened first, which closes any reader left on it.</summary>
+    Private ReadCons As New Dictionary(Of SqlConnection, SqlConnection)
+
+    ''' <summary>
+    ''' Runs a query and returns its open reader. It reads through a second connection kept beside Con
+    ''' (reopened each call, which closes the reader left on it), so Con stays free for the commands
+    ''' and adapters the screens run while a reader is still open; Con itself is opened if closed.
+    ''' </summary>
     Public Function SKDATA(ByVal Sql As String, ByVal Con As SqlConnection) As SqlDataReader
-        If Con.State <> ConnectionState.Closed Then Con.Close()
-        Con.Open()
-        Return New SqlCommand(Sql, Con).ExecuteReader()
+        If Con.State = ConnectionState.Closed Then Con.Open()
+        Dim ReadCon As SqlConnection = Nothing
+        If Not ReadCons.TryGetValue(Con, ReadCon) Then ReadCon = New SqlConnection : ReadCons(Con) = ReadCon
+        If ReadCon.State <> ConnectionState.Closed Then ReadCon.Close()
+        ReadCon.ConnectionString = Con.ConnectionString
+        ReadCon.Open()
+        Return New SqlCommand(Sql, ReadCon).ExecuteReader()
     End Function
 
     ''' <summary>Runs a statement on its own connection to the same database; False (after telling why) when it fails.</summary>
@@ -220,5 +230,27 @@ Public Module conset
             Return Ones(N)
         End Function
     End Class
+
+    ' FrmDataBaseUtilities
+    ''' <summary>
+    ''' Interaction.Shell where no cmd.exe can start a batch file (.bat): its lines are done here as
+    ''' cmd does them (cd, del; echo, exit and a bare quoted path change nothing). Other programs and
+    ''' other batch lines go to Interaction.Shell.
+    ''' </summary>
+    Public Function Shell(ByVal PathName As String, Optional ByVal Style As AppWinStyle = AppWinStyle.MinimizedFocus) As Integer
+        If Not LCase(Trim(PathName)).EndsWith(".bat") OrElse IO.Path.DirectorySeparatorChar = "\"c Then Return Interaction.Shell(PathName, Style)
+        Dim Folder As String = CurDir()
+        For Each Line As String In IO.File.ReadAllLines(PathName.Replace("\"c, "/"c))
+            Dim Cmd As String = LCase(Trim(Line))
+            If Cmd.StartsWith("cd") Then
+                Folder = IO.Path.Combine(Folder, Mid(Trim(Line), 3).Trim(" "c, """"c).Replace("\"c, "/"c))
+            ElseIf Cmd.StartsWith("del ") Then
+                Dim Target As String = IO.Path.Combine(Folder, Mid(Trim(Line), 5).Trim(" "c, """"c).Replace("\"c, "/"c))
+                If IO.File.Exists(Target) Then IO.File.Delete(Target)
+            ElseIf Not (Cmd.StartsWith("@") OrElse Cmd.StartsWith("echo") OrElse Cmd = "exit" OrElse Cmd.StartsWith("""")) Then
+                Interaction.Shell(Line, Style)
+            End If
+        Next
+    End Function
 
 End Module

@@ -9,7 +9,11 @@ Imports System.IO
 ''' MainForm.Load and consett set it, and message boxes answered.
 ''' </summary>
 Public Module TestEnv
-    Public Const MainDb As String = "TESTMAIN", TranDb As String = "TESTTRAN"
+    ' The licensee's code, as MainForm.Load would have read it; the year database is named as the
+    ' database utilities name it: company code and the two-digit years of the financial year.
+    Public Const CompCode As String = "SRR24", MainDb As String = "SRR24MAIN"
+    Public ReadOnly YearFrom As Integer = Year(Today) - IIf(Month(Today) < 4, 1, 0)
+    Public ReadOnly TranDb As String = CompCode & Format(YearFrom Mod 100, "00") & Format((YearFrom + 1) Mod 100, "00")
     Private Server As SqlServer.TdsServer
 
     ''' <summary>Starts the stand-in once and (re)sets the session as a logged-in operator would have it.</summary>
@@ -26,21 +30,36 @@ Public Module TestEnv
                 TranDb & "=" & Path.Combine(Root, "src", "Schema", "TRANDB.sql"))
             Server.Start()
             File.WriteAllLines(Path.Combine(Work, "SERVER.TXT"), {"SERVER     :127.0.0.1," & Server.Port, "MAINDB     :" & MainDb, "TRANDB     :" & TranDb, "USER       :sa", "PASSWORD   :test"})
-            File.WriteAllLines(Path.Combine(Work, "YEAR.TXT"), {"FROM DATE  :01/Apr/" & Year(Now), "TO DATE    :31/Mar/" & (Year(Now) + 1), "FOLDER     :" & Work})
+            File.WriteAllLines(Path.Combine(Work, "YEAR.TXT"), {"FROM DATE  :01/Apr/" & YearFrom, "TO DATE    :31/Mar/" & (YearFrom + 1), "FOLDER     :" & Work})
             Directory.SetCurrentDirectory(Work)
             RENRIVIK.conset.SKCurDir = Work
             RENRIVIK.conset.consett()
+            ' The session first (Start again, now past this block), then the install as a user runs it.
+            Start()
+            Using New Dialogs()
+                RENRIVIK.My.MyProject.Forms.MainForm.MnuDataBaseUtility.PerformClick()
+                With RENRIVIK.My.MyProject.Forms.FrmDataBaseUtilities
+                    .CmdInstall.PerformClick()
+                    Press(.DtpFrDate, Keys.Enter) : Press(.DtpToDate, Keys.Enter)
+                    .Close()
+                End With
+            End Using
         End If
         With RENRIVIK.My.MyProject.Forms.MainForm
             .DtpToDate.Value = Today.AddDays(30)
             .DtpServerDate.Value = Today
         End With
-        RENRIVIK.conset.compcode = "TEST"
+        RENRIVIK.conset.compcode = CompCode
         RENRIVIK.conset.Node_Id = "0001"
         RENRIVIK.conset.ServerDate = Today
         RENRIVIK.conset.UserCode = 1
         RENRIVIK.conset.UserName = "ADMIN"
         RENRIVIK.My.MyProject.Forms.frmSKSUNMAIN.lblusercode.Text = "1"
+    End Sub
+
+    ''' <summary>Presses KEY on CTL: its KeyDown handlers run as for a key typed there.</summary>
+    Public Sub Press(ByVal Ctl As Control, ByVal Key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl, {New KeyEventArgs(Key)})
     End Sub
 
     ''' <summary>The rows a query gives on the main (or another) database.</summary>
