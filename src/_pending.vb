@@ -14,7 +14,6 @@ Public Class FrmBulk1Invoice : Inherits Form : End Class
 
 Public Class FrmCylinderHistroy : Inherits Form : End Class
 
-Public Class FrmDepositNew : Inherits Form : End Class
 
 Public Class FrmEmptyReceive : Inherits Form : End Class
 
