@@ -89,12 +89,13 @@ Public Module conset
     Private ReadCons As New Dictionary(Of SqlConnection, SqlConnection)
 
     ''' <summary>
-    ''' Runs a query and returns its open reader. It reads through a second connection kept beside Con
-    ''' (reopened each call, which closes the reader left on it), so Con stays free for the commands
-    ''' and adapters the screens run while a reader is still open; Con itself is opened if closed.
+    ''' Runs a query and returns its open reader. Con is reopened first, which closes any reader left
+    ''' on it; the query then reads through a second connection kept beside Con (reopened likewise), so
+    ''' Con stays free for the commands and adapters the screens run while this reader is still open.
     ''' </summary>
     Public Function SKDATA(ByVal Sql As String, ByVal Con As SqlConnection) As SqlDataReader
-        If Con.State = ConnectionState.Closed Then Con.Open()
+        If Con.State <> ConnectionState.Closed Then Con.Close()
+        Con.Open()
         Dim ReadCon As SqlConnection = Nothing
         If Not ReadCons.TryGetValue(Con, ReadCon) Then ReadCon = New SqlConnection : ReadCons(Con) = ReadCon
         If ReadCon.State <> ConnectionState.Closed Then ReadCon.Close()
