@@ -102,6 +102,7 @@ Partial Public Class FrmEmptyReceive
                     .Items.Add(IIf(Trim(MainForm.RSS("CusName") & "") = "", "", Trim(MainForm.RSS("CusName") & "")) & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode")))
                     R = R + 1
                 Loop
+                MainForm.RSS.Close() ' frees TranCon for the save's transaction
                 If R > 0 Then
                     .Text = .Items(0)
                     .Focus()

@@ -74,6 +74,7 @@ Partial Public Class FrmEmptyReceive
                 Cb.Items.Add("" & IIf(Trim("" & MainForm.RSS("CusName") & "") = "", "", Trim("" & MainForm.RSS("CusName") & "")) & "`" & IIf(("" & MainForm.RSS("CusCode") & "") = "", "", MainForm.RSS("CusCode")) & "")
                 R = R + 1
             Loop
+            MainForm.RSS.Close() ' frees TranCon for the save's transaction
 
             ' R counts the items loaded. When no party matched, the first item cannot be
             ' preselected, so a message is shown instead.

@@ -16,7 +16,6 @@ Public Class FrmCylinderHistroy : Inherits Form : End Class
 
 Public Class FrmDepositNew : Inherits Form : End Class
 
-Public Class FrmEmptyReceive : Inherits Form : End Class
 
 Public Class FrmPO : Inherits Form : End Class
 
