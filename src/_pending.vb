@@ -15,7 +15,6 @@ Public Class FrmBulk1Invoice : Inherits Form : End Class
 Public Class FrmCylinderHistroy : Inherits Form : End Class
 
 
-Public Class FrmEmptyReceive : Inherits Form : End Class
 
 Public Class FrmPO : Inherits Form : End Class
 
