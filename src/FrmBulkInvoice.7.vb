@@ -41,7 +41,7 @@ RecordSelected:
                             ' A marked search row that matches any grid row on all nine key
                             ' columns stops the whole add, so no rows at all are added. J is the
                             ' zero-based search row and K is the grid row.
-                            If Trim(.Item(K, 1)) = Trim(DataSearch.Item("DCNo", J).Value & "") And Trim(.Item(K, 2)) = Trim(DataSearch.Item("DCDate", J).Value & "") And Trim(.Item(K, 5)) = Trim(DataSearch.Item("ProCode", J).Value & "") And Trim(.Item(K, 6)) = Trim(DataSearch.Item("TagType", J).Value & "") And Trim(.Item(K, 13)) = Trim(DataSearch.Item("RefNo", J).Value & "") And Trim(.Item(K, 14)) = Trim(DataSearch.Item("Branch", J).Value & "") And Trim(.Item(K, 15)) = Trim(DataSearch.Item("RecIssNo", J).Value & "") And Trim(.Item(K, 16)) = Trim(DataSearch.Item("YearControl", J).Value & "") And Trim(.Item(K, 18)) = Trim(DataSearch.Item("BillNo", J).Value & "") Then
+                            If Trim(.Item(K, 1)) = Trim(DataSearch.Item("DCNo", J).Value & "") And Trim(.Item(K, 2)) = Trim(DataSearch.Item("DcDate", J).Value & "") And Trim(.Item(K, 5)) = Trim(DataSearch.Item("ProCode", J).Value & "") And Trim(.Item(K, 6)) = Trim(DataSearch.Item("TagType", J).Value & "") And Trim(.Item(K, 13)) = Trim(DataSearch.Item("RefNo", J).Value & "") And Trim(.Item(K, 14)) = Trim(DataSearch.Item("Branch", J).Value & "") And Trim(.Item(K, 15)) = Trim(DataSearch.Item("RecIssNo", J).Value & "") And Trim(.Item(K, 16)) = Trim(DataSearch.Item("YearControl", J).Value & "") And Trim(.Item(K, 18)) = Trim(DataSearch.Item("BillNo", J).Value & "") Then
                                 MsgBox("This Entry [Line " & J & " at " & K & "] Already Exist")
                                 Exit Sub
                             End If
@@ -59,7 +59,7 @@ RecordSelected:
                         ' Column 0 holds the grid row number.
                         .Item(.Row, 0) = .Row
                         .Item(.Row, 1) = Trim(DataSearch.Item("DCNo", J).Value & "")
-                        .Item(.Row, 2) = Trim(DataSearch.Item("DCDate", J).Value & "")
+                        .Item(.Row, 2) = Trim(DataSearch.Item("DcDate", J).Value & "")
                         .Item(.Row, 3) = Trim(DataSearch.Item("GasName", J).Value & "")
                         .Item(.Row, 4) = Trim(DataSearch.Item("TypeName", J).Value & "")
                         .Item(.Row, 5) = Trim(DataSearch.Item("ProCode", J).Value & "")

@@ -8,7 +8,6 @@ Public Class FrmGas1Invoice : Inherits Form : End Class
 
 Public Class FrmBulkDC : Inherits Form : End Class
 
-Public Class FrmBulkInvoice : Inherits Form : End Class
 
 Public Class FrmBulk1Invoice : Inherits Form : End Class
 

@@ -16,6 +16,7 @@ Partial Friend Class TdsSession
     Private _loginDb As String = "master"
     Private _packetSize As Integer = 4096
     Private _tran As Long, _tranCount As Long
+    Private _wrote As Boolean ' the open transaction has changed rows
     Private _rpc As Boolean
     Friend ReadOnly Spid As Integer
     Friend Db As String = "master", Host As String = "", App As String = ""
@@ -203,6 +204,7 @@ Partial Friend Class TdsSession
                         If _attached.Count < 9 Then Attach(name)
                     Next
                     TdsServer.Exec(_con, "BEGIN")
+                    _wrote = False
                     _tranCount += 1
                     _tran = (CLng(Spid) << 32) Or _tranCount
                     Env(8, BitConverter.GetBytes(_tran), 8, New Byte() {}, 0)
@@ -244,7 +246,15 @@ Partial Friend Class TdsSession
                 For Each m As Match In Regex.Matches(bare, "(?:\[([^\]]+)\]|\b([A-Za-z_][\w$#@]*))\s*\.\s*(?:\[?dbo\]?\s*)?\.\s*[\[\w]", RegexOptions.IgnoreCase)
                     Attach(DbName(m))
                 Next
-                count = Run(TSqlDialect.Rewrite(tsql, Db), values)
+                ' with (nolock) reads rows not yet committed: on the connection of a transaction that changed rows.
+                Dim owner As TdsSession = Nothing
+                If Regex.IsMatch(tsql, "with\s*\(\s*nolock\s*\)", RegexOptions.IgnoreCase) Then
+                    SyncLock _srv.Sessions
+                        owner = _srv.Sessions.FirstOrDefault(Function(s) s IsNot Me AndAlso s._tran <> 0 AndAlso s._wrote)
+                    End SyncLock
+                End If
+                count = If(owner Is Nothing, Run(TSqlDialect.Rewrite(tsql, Db), values), Run(TSqlDialect.Rewrite(tsql, owner.Db), values, owner._con))
+                If count > 0 AndAlso _tran <> 0 Then _wrote = True
             End If
         Catch ex As Exception
             WriteError(ex)
@@ -272,9 +282,9 @@ Partial Friend Class TdsSession
 
     ' Runs SQLite SQL, sending its result sets; gives the rows changed when it inserts, updates or
     ' deletes, else -1.
-    Private Function Run(sql As String, values As List(Of KeyValuePair(Of String, Object))) As Long
+    Private Function Run(sql As String, values As List(Of KeyValuePair(Of String, Object)), Optional con As SqliteConnection = Nothing) As Long
         Dim before = TotalChanges()
-        Using cmd = _con.CreateCommand()
+        Using cmd = If(con, _con).CreateCommand()
             cmd.CommandText = sql
             If values IsNot Nothing Then
                 For Each v In values
