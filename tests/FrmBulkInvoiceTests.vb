@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports RENRIVIK
 
 ''' <summary>The BULK INVOICE screen's jobs: a new invoice from the party's delivery notes, saving it with
@@ -40,11 +39,6 @@ Public Class FrmBulkInvoiceTests
         Screen.CmdAdd.PerformClick()
     End Function
 
-    ''' <summary>A key pressed on a control: its KeyDown event, as the keyboard raises it.</summary>
-    Private Shared Sub Key(ByVal C As Control, ByVal K As Keys)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, {New KeyEventArgs(K)})
-    End Sub
-
     ''' <summary>Invoice 1 of party 17 as a save leaves it: one line of DC D1 (3 x 100, tax 18%).</summary>
     Private Shared Sub SavedInvoice()
         Exec("insert into GasSales (CusCode,RDate,DCNo,DcDate,GasName,TypeName,ProCode,TagType,Pieces,Rate,Amount,TaxPer,Tax,Total,Discount,RoundOff,BillNo,RefNo,RecIssNo,YearControl,Branch,EntryPoint,De) values (17,'" & Today.ToString("dd/MMM/yyyy") & "','D1','" & Today.ToString("dd/MMM/yyyy") & "','OXYGEN','D TYPE',2,1,3,100,300,18,54,354,4.4,0.4,'SA11-251',1,1,'25',1,'BULK INVOICE ENTRY','N')", TestEnv.TranDb)
@@ -56,17 +50,17 @@ Public Class FrmBulkInvoiceTests
     Public Sub SavesANewInvoiceWithItsTaxesAndTotals()
         Dim F = Screen()
         F.CmbParty.Text = "RAVI GASES`17"
-        Key(F.TxtDcNo, Keys.Enter)
-        Key(F.DataSearch, Keys.Space)
-        Key(F.DataSearch, Keys.Enter)
+        Press(F.TxtDcNo, Keys.Enter)
+        Press(F.DataSearch, Keys.Space)
+        Press(F.DataSearch, Keys.Enter)
         Assert.Equal({"D1", "3", "100", "300.00", "18.00", "54.0", "354.00"}, {1, 7, 8, 9, 10, 11, 12}.Select(Function(C) F.Msf(1, C) & "").ToArray())
         F.TxtDiscount.Text = "4.4"
-        Key(F.TxtDiscount, Keys.Enter)
+        Press(F.TxtDiscount, Keys.Enter)
         Assert.Equal("0.40", F.TxtRndOff.Text)
-        Key(F.TxtRndOff, Keys.Enter)
+        Press(F.TxtRndOff, Keys.Enter)
         Assert.Equal("350.00", F.TxtTotal.Text)
         Using Box As New Dialogs("Yes", "OK", "No")
-            Key(F.TxtDespatchDate, Keys.Enter)
+            Press(F.TxtDespatchDate, Keys.Enter)
             Assert.Equal({"Do You Want Save", "Sales No : 1", "Do You Want Print"}, Box.Messages)
         End Using
         Dim Sale = Rows("select Pieces,Rate,Amount,TaxPer,Tax,Total,Discount,RoundOff,RefNo,BillNo from GasSales where RecIssNo=1 and EntryPoint='BULK INVOICE ENTRY'", TestEnv.TranDb)
@@ -102,7 +96,7 @@ Public Class FrmBulkInvoiceTests
         F.CmdView.PerformClick()
         File.Delete(Path.Combine(conset.SKCurDir, "SupSales.txt"))
         Using Box As New Dialogs("No", "No", "No")
-            Key(F.DataProduct, Keys.D)
+            Press(F.DataProduct, Keys.D)
             Assert.Equal({"Do You Want Print in Cupe Meter", "Lazer", "Do You Want Print"}, Box.Messages)
         End Using
         Dim Bill = File.ReadAllText(Path.Combine(conset.SKCurDir, "SupSales.txt"))
@@ -116,9 +110,10 @@ Public Class FrmBulkInvoiceTests
     ''' <summary>Exit minimises the screen (no window manager here shows that) and shows MainForm's picture again.</summary>
     <Fact>
     Public Sub ExitLeavesTheScreenOpenAndShowsTheMainPicture()
-        Dim F = Screen(), Shown As Boolean
-        AddHandler Main.Picture1.VisibleChanged, Sub() Shown = True
+        Dim F = Screen(), Shown As Boolean, Mark As EventHandler = Sub() Shown = True
+        AddHandler Main.Picture1.VisibleChanged, Mark
         F.CmdExit.PerformClick()
+        RemoveHandler Main.Picture1.VisibleChanged, Mark
         Assert.True(Shown)
         Assert.False(F.IsDisposed)
         Assert.True(conset.VFrmBulkInvoice)
@@ -129,9 +124,9 @@ Public Class FrmBulkInvoiceTests
         Dim F = Screen()
         Using Box As New Dialogs()
             F.CmbParty.Text = ""
-            Key(F.TxtRefNo, Keys.Enter)
+            Press(F.TxtRefNo, Keys.Enter)
             F.CmbParty.Text = "RAVI GASES`17"
-            Key(F.TxtRefNo, Keys.Enter)
+            Press(F.TxtRefNo, Keys.Enter)
             Assert.Equal({"Invalid Party Name", "Invalid Items"}, Box.Messages)
         End Using
         Assert.Equal(0, Rows("select * from GasSales", TestEnv.TranDb).Rows.Count)
