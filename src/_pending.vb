@@ -6,7 +6,6 @@ Public Class FrmGasInvoice : Inherits Form : End Class
 
 Public Class FrmGas1Invoice : Inherits Form : End Class
 
-Public Class FrmBulkDC : Inherits Form : End Class
 
 Public Class FrmBulkInvoice : Inherits Form : End Class
 

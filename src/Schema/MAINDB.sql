@@ -31,6 +31,10 @@ create table Flag (Flag varchar(5), FlagDetail varchar(50))
 GO
 create table Project (ProjectCode int, ProjectName varchar(50), Active varchar(1))
 GO
+-- Columns the screens read and FrmDataBaseUtilities's install does not add to its own tables; the
+-- install adds the rest of their columns.
+create table SubProduct (Rno int identity(1,1), Taged varchar(1))
+GO
 -- Only emptied and refilled from the paired server by the invoices' CmdImport (FetchCol lists the columns).
 create table AppnRemarks (Rno int)
 GO
