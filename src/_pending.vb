@@ -11,7 +11,6 @@ Public Class FrmBulkInvoice : Inherits Form : End Class
 
 Public Class FrmBulk1Invoice : Inherits Form : End Class
 
-Public Class FrmCylinderHistroy : Inherits Form : End Class
 
 Public Class FrmDepositNew : Inherits Form : End Class
 
