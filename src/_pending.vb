@@ -12,7 +12,6 @@ Public Class FrmBulkInvoice : Inherits Form : End Class
 Public Class FrmBulk1Invoice : Inherits Form : End Class
 
 
-Public Class FrmDepositNew : Inherits Form : End Class
 
 Public Class FrmEmptyReceive : Inherits Form : End Class
 
