@@ -6,12 +6,10 @@ Public Class FrmGasInvoice : Inherits Form : End Class
 
 Public Class FrmGas1Invoice : Inherits Form : End Class
 
-Public Class FrmBulkDC : Inherits Form : End Class
 
 
 Public Class FrmBulk1Invoice : Inherits Form : End Class
 
-Public Class FrmCylinderHistroy : Inherits Form : End Class
 
 
 
