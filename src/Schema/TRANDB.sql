@@ -4,7 +4,7 @@ create table BControl (RefNo numeric(18,2), YearControl varchar(10), Lok varchar
   RentReceiptNo int, RepairNo int, OtherIssueNo int)
 GO
 insert into BControl (RefNo, YearControl, Lok, DCNo, DCEmptyNo, SalesNo, PurOrderNo, POEnqNo, OutStandDepIssueNo,
-  OutStandDepReceiptNo, RentPaymentNo, RentReceiptNo, RepairNo, OtherIssueNo) values (0, '', '', 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)
+  OutStandDepReceiptNo, RentPaymentNo, RentReceiptNo, RepairNo, OtherIssueNo) values (0, '0', '', 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)
 GO
 create table BranchBControl (BranchCodes int, Lok varchar(1), SalesNo int, SalesNos int, PurOrderNo int)
 GO
