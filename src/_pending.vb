@@ -5,17 +5,12 @@ Public Class FrmGasDC : Inherits Form : End Class
 
 Public Class FrmGas1Invoice : Inherits Form : End Class
 
-Public Class FrmBulkDC : Inherits Form : End Class
 
-Public Class FrmBulkInvoice : Inherits Form : End Class
 
 Public Class FrmBulk1Invoice : Inherits Form : End Class
 
-Public Class FrmCylinderHistroy : Inherits Form : End Class
 
-Public Class FrmDepositNew : Inherits Form : End Class
 
-Public Class FrmEmptyReceive : Inherits Form : End Class
 
 Public Class FrmPO : Inherits Form : End Class
 
@@ -31,4 +26,3 @@ Public Class FrmSparesSales : Inherits Form : End Class
 
 Public Class FrmSales : Inherits Form : End Class
 
-Public Class FrmDataBaseUtilities : Inherits Form : End Class

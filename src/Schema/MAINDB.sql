@@ -1,6 +1,11 @@
 -- Tables of the main database (reached through MainCon, MainStr, HeadMainCon and MAINDB.dbo.X)
 -- that no code in src/ creates. Customer, Product, SubProduct, TagType, CashCounter,
 -- SecurityMast and the other masters stay with FrmDataBaseUtilities.
+-- Customer's columns that the screens read and FrmDataBaseUtilities does not add; its install then
+-- finds the table (its create of Customer fails quietly) and adds the other columns.
+create table Customer (Rno int identity(1,1), GstNos varchar(20), NameT varchar(100), BankName varchar(50),
+  BankAcNo varchar(30), IFSCCode varchar(20), ContactPerson varchar(50), ContactPersonCell varchar(20))
+GO
 create table Code (CusCode numeric(18,2), Operator numeric(18,2), AgentCode numeric(18,2), ParamCode int)
 GO
 insert into Code (CusCode, Operator, AgentCode, ParamCode) values (0, 0, 0, 0)
@@ -30,6 +35,14 @@ GO
 create table Flag (Flag varchar(5), FlagDetail varchar(50))
 GO
 create table Project (ProjectCode int, ProjectName varchar(50), Active varchar(1))
+GO
+-- Columns the screens read and FrmDataBaseUtilities's install does not add to its own tables; the
+-- install adds the rest of their columns.
+create table TagType (Rno int identity(1,1), HSNCodeG varchar(20), CategoryG varchar(10))
+GO
+create table SubProduct (Rno int identity(1,1), Taged varchar(1), LBillDate datetime, Transfered varchar(1))
+GO
+create table CylinderRateMaster (Rno int identity(1,1), FrDate datetime)
 GO
 -- Only emptied and refilled from the paired server by the invoices' CmdImport (FetchCol lists the columns).
 create table AppnRemarks (Rno int)
