@@ -80,7 +80,7 @@ create table POInvoice (CusCode numeric(18,2), RDate datetime, BillDate datetime
   Node_Id varchar(20), CashCounterCode varchar(10), Branch int, UpDated datetime, UpStaff numeric(18,2),
   UpTime datetime, Edi varchar(1), De varchar(1), TaxType varchar(20), EntryPoint varchar(50), ProjectCode int,
   RecIss varchar(1), Transfered varchar(1), DelReason varchar(100), DeStaff numeric(18,2), DeDated datetime,
-  DeTime datetime)
+  DeTime datetime, Remarks varchar(100))
 GO
 create table ProformaInvoice (CusCode numeric(18,2), RDate datetime, BillDate datetime, BillNo varchar(30),
   IntLineSet int, Particulars varchar(200), Pieces numeric(18,3), Unit varchar(20), Rate numeric(18,2),
