@@ -39,7 +39,7 @@ Partial Public Class FrmProformaInvoice
         Dim DtRDate As Date
         Dim StrIRecIss As [String]
         Dim StrRecISS As [String]
-        Dim IntStartPoint As [Integer]
+        Dim IntStartPoint As Integer
         Dim CustDet As [String]
 
 

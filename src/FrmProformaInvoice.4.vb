@@ -31,7 +31,7 @@ Partial Public Class FrmProformaInvoice
         TxtTotal.Text = Format(Val(TxtTotal.Text), "0.00")
     End Sub
     Private Sub TxtTotQty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTotQty.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtTotQty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtTotQty.KeyDown
         e.Handled = True
@@ -47,7 +47,7 @@ Partial Public Class FrmProformaInvoice
 
     End Sub
     Private Sub TxtDiscPer_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtDiscPer.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtDiscPer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtDiscPer.KeyDown
         If e.KeyCode = Keys.Enter Then
@@ -76,7 +76,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtDiscount_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtDiscount.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtDiscount_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtDiscount.KeyDown
         If e.KeyCode = Keys.Enter Then
@@ -91,7 +91,7 @@ Partial Public Class FrmProformaInvoice
         End If
     End Sub
     Private Sub TxtRoundOff_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtRoundOff.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtRoundOff_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRoundOff.KeyDown
         If e.KeyCode = Keys.Enter Then
@@ -105,7 +105,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtBalance_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtBalance.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtBalance_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtBalance.KeyDown
         If e.KeyCode = Keys.Enter Then
@@ -377,7 +377,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtTotal_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTotal.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
 
     Private Sub TxtTotal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtTotal.KeyDown
@@ -392,7 +392,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtTotTax_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTotTax.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtTotTax_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtTotTax.KeyDown
         e.Handled = True

@@ -86,7 +86,6 @@ Partial Public Class FrmProformaInvoice
     ''' The same Double range applies here as to the other code fields.
     ''' </summary>
     Dim StrAgainstCode As Double
-    Dim CusCode As Double
     Dim StrProjectCode As Integer
 
 End Class

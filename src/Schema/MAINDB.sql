@@ -4,7 +4,8 @@
 -- Customer's columns that the screens read and FrmDataBaseUtilities does not add; its install then
 -- finds the table (its create of Customer fails quietly) and adds the other columns.
 create table Customer (Rno int identity(1,1), GstNos varchar(20), NameT varchar(100), BankName varchar(50),
-  BankAcNo varchar(30), IFSCCode varchar(20), ContactPerson varchar(50), ContactPersonCell varchar(20))
+  BankAcNo varchar(30), IFSCCode varchar(20), ContactPerson varchar(50), ContactPersonCell varchar(20),
+  Branch int, Transfered varchar(1))
 GO
 create table Code (CusCode numeric(18,2), Operator numeric(18,2), AgentCode numeric(18,2), ParamCode int)
 GO

@@ -96,7 +96,7 @@ create table ProformaInvoice (CusCode numeric(18,2), RDate datetime, BillDate da
   OtherAmtReason varchar(100), Node_Id varchar(20), CashCounterCode varchar(10), Branch int, UpDated datetime,
   UpStaff numeric(18,2), UpTime datetime, Edi varchar(1), De varchar(1), TaxType varchar(20), EntryPoint varchar(50),
   ProjectCode int, RecIss varchar(1), Transfered varchar(1), DelReason varchar(100), DeStaff numeric(18,2),
-  DeDated datetime, DeTime datetime)
+  DeDated datetime, DeTime datetime, Remarks varchar(200))
 GO
 create table PurchaseOrder (CusCode numeric(18,2), RDate datetime, PONo varchar(30), SupplierRefNo varchar(50),
   IntLineSet int, SubCode int, ProCode int, Pieces numeric(18,3), Unit varchar(20), Rate numeric(18,2),
