@@ -6,7 +6,7 @@ Public Class MainFormTests
     Private ReadOnly Main As MainForm = RENRIVIK.My.MyProject.Forms.MainForm
 
     Public Sub New()
-        TestEnv.Start()
+        If Environment.GetEnvironmentVariable("RENRIVIK_CHILD") Is Nothing Then TestEnv.Start()
     End Sub
 
     Private Sub Operator7()
@@ -55,32 +55,77 @@ Public Class MainFormTests
         Assert.Equal(0, Rows("select * from OperatorLog where Oper_Code=7").Rows.Count)
     End Sub
 
-    ''' <summary>Exit ends the program, so it runs in a child test process against this run's server.</summary>
+    ''' <summary>
+    ''' Runs Child in a test process of its own (what it does ends the program) against this run's
+    ''' server and working folder, and gives back what it printed.
+    ''' </summary>
+    Private Function RunChild(ByVal Action As String) As String
+        Dim Runner As String = Environment.GetCommandLineArgs()(0)
+        Dim Child As New ProcessStartInfo("mono", """" & Runner & """ """ & GetType(MainFormTests).Assembly.Location & """ -method RENRIVIK.Tests.MainFormTests.Child -noshadow")
+        Child.UseShellExecute = False
+        Child.RedirectStandardOutput = True
+        Child.EnvironmentVariables("RENRIVIK_CHILD") = Action
+        Child.EnvironmentVariables("RENRIVIK_CHILD_DIR") = conset.SKCurDir
+        Dim Run As Process = Process.Start(Child)
+        RunChild = Run.StandardOutput.ReadToEnd()
+        Run.WaitForExit(120000)
+    End Function
+
+    ''' <summary>The child side of RunChild: operator 7 logged in, it does the action named.</summary>
+    <Fact>
+    Public Sub Child()
+        Dim Action As String = Environment.GetEnvironmentVariable("RENRIVIK_CHILD")
+        If Action Is Nothing Then Return
+        conset.SKCurDir = Environment.GetEnvironmentVariable("RENRIVIK_CHILD_DIR")
+        conset.consett()
+        Main.lblUserCode.Text = "7"
+        Main.lblUserName.Text = "RAVI"
+        Using New Dialogs()
+            Select Case Action
+                Case "Licence"
+                    Dim Own As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+                    Directory.CreateDirectory(Own)
+                    File.WriteAllText(Path.Combine(Own, "jewellers.txt"), "COMPANY    :" & vbCrLf)
+                    Directory.SetCurrentDirectory(Own)
+                    Main.Show()
+                Case "Expiry"
+                    Main.DtpToDate.Value = Today.AddDays(-1)
+                    Main.VISIBLES()
+                Case Else
+                    CType(GetType(MainForm).GetProperty(Action, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public).GetValue(Main), MenuItem).PerformClick()
+            End Select
+        End Using
+        Console.WriteLine("NOT ENDED")
+    End Sub
+
     <Fact>
     Public Sub ExitLogsOutUnlocksAndEmptiesOperatorFile()
         Operator7()
         Exec("update Operator set Lok='Y'")
         File.WriteAllText(Path.Combine(conset.SKCurDir, "operator.txt"), "OPERATOR   :7")
-        Dim Runner As String = Environment.GetCommandLineArgs()(0)
-        Dim Child As New ProcessStartInfo("mono", """" & Runner & """ """ & GetType(MainFormTests).Assembly.Location & """ -method RENRIVIK.Tests.MainFormTests.ExitChild -noshadow")
-        Child.UseShellExecute = False
-        Child.EnvironmentVariables("RENRIVIK_CHILD_DIR") = conset.SKCurDir
-        Process.Start(Child).WaitForExit(120000)
+        Assert.DoesNotContain("NOT ENDED", RunChild("MnuExit"))
         Assert.Equal("", Rows("select Lok from Operator where Oper_Code=7").Rows(0)(0))
         Assert.Equal("LOGOUT", Rows("select Remarks from OperatorLog where Oper_Code=7 and INOUT='O'").Rows(0)(0))
         Assert.Equal("", File.ReadAllText(Path.Combine(conset.SKCurDir, "operator.txt")))
     End Sub
 
-    ''' <summary>The child side of the exit test: logged in as operator 7, it chooses EXIT.</summary>
     <Fact>
-    Public Sub ExitChild()
-        Dim Dir As String = Environment.GetEnvironmentVariable("RENRIVIK_CHILD_DIR")
-        If Dir Is Nothing Then Return
-        conset.SKCurDir = Dir
-        conset.consett()
-        Main.lblUserCode.Text = "7"
-        Main.lblUserName.Text = "RAVI"
-        Main.MnuExit.PerformClick()
+    Public Sub LogoutLogsItAndUnlocksTheOperator()
+        Operator7()
+        Exec("update Operator set Lok='Y'")
+        RunChild("MnuLogin")
+        Assert.Equal("", Rows("select Lok from Operator where Oper_Code=7").Rows(0)(0))
+        Assert.Equal("O", Rows("select INOUT from OperatorLog where Oper_Code=7 and Remarks='LOGOUT'").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub TheProgramEndsWithoutItsLicenceAndOnceItExpires()
+        Dim Licence As String = RunChild("Licence")
+        Assert.Contains("MESSAGE: License Agreement Not Set", Licence)
+        Assert.DoesNotContain("NOT ENDED", Licence)
+        Dim Expiry As String = RunChild("Expiry")
+        Assert.Contains("MESSAGE: License Expired", Expiry)
+        Assert.DoesNotContain("NOT ENDED", Expiry)
     End Sub
 
     <Fact>

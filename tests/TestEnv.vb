@@ -101,10 +101,12 @@ Public Class Dialogs
                 Dim Box As RENRIVIK.FrmMsgBox = Open
                 If Not Box.Visible Then Continue For
                 Messages.Add(Box.LblMessage.Text)
+                Child(Box.LblMessage.Text)
                 If Answers.Count > 0 Then Answers.Dequeue()
                 If Box.TxtInput.Visible Then Box.TxtInput.Text = Answer : Box.CmdYes.PerformClick() Else If Answer = "No" Then Box.CmdNo.PerformClick() Else Box.CmdYes.PerformClick()
             ElseIf Open.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(Open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Open) & "")
+                Child(Messages.Last())
                 If Answers.Count > 0 Then Answers.Dequeue()
                 Dim Buttons = Open.Controls.OfType(Of Button)().ToList()
                 Dim Press = Buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answer)
@@ -112,6 +114,11 @@ Public Class Dialogs
                 Press.PerformClick()
             End If
         Next
+    End Sub
+
+    ''' <summary>In a child test process (MainFormTests.RunChild), each message is printed as it is answered.</summary>
+    Private Sub Child(ByVal Message As String)
+        If Environment.GetEnvironmentVariable("RENRIVIK_CHILD") IsNot Nothing Then Console.WriteLine("MESSAGE: " & Message)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
