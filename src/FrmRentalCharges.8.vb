@@ -160,18 +160,18 @@ Partial Public Class FrmRentalCharges
             .AlternatingRowsDefaultCellStyle.BackColor = Color.Beige
             .DataSource = DsFindCusView.Tables("SKSuperOutView" & Node_Id)
             .Refresh()
-            .Columns.Item(0).Width = 0
-            .Columns.Item(1).Width = 0
+            .Columns.Item(0).Visible = False
+            .Columns.Item(1).Visible = False
             .Columns.Item(2).Width = 100
             .Columns.Item(3).Width = 100
             .Columns.Item(4).Width = 100
-            .Columns.Item(5).Width = 0
+            .Columns.Item(5).Visible = False
             .Columns.Item(6).Width = 250
             .Columns.Item(7).Width = 75
             .Columns.Item(8).Width = 100
             .Columns.Item(9).Width = 100
-            .Columns.Item(10).Width = 0
-            .Columns.Item(11).Width = 0
+            .Columns.Item(10).Visible = False
+            .Columns.Item(11).Visible = False
             ' Rows are sorted by date and bill, so this scrolls to the latest receipt.
             .FirstDisplayedScrollingRowIndex = .RowCount - 1
             .Refresh()

@@ -19,7 +19,6 @@ Public Class FrmProformaInvoice : Inherits Form : End Class
 
 Public Class FrmPurchaseOrder : Inherits Form : End Class
 
-Public Class FrmRentalCharges : Inherits Form : End Class
 
 Public Class FrmRepairCharges : Inherits Form : End Class
 
