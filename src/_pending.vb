@@ -17,7 +17,6 @@ Public Class FrmBulk1Invoice : Inherits Form : End Class
 
 Public Class FrmPurchaseOrder : Inherits Form : End Class
 
-Public Class FrmRentalCharges : Inherits Form : End Class
 
 Public Class FrmRepairCharges : Inherits Form : End Class
 
