@@ -21,7 +21,7 @@ Public Class FrmPurchaseOrder : Inherits Form : End Class
 
 Public Class FrmRentalCharges : Inherits Form : End Class
 
-Public Class FrmRepairCharges : Inherits Form : End Class
+
 
 Public Class FrmSparesSales : Inherits Form : End Class
 
