@@ -18,7 +18,7 @@ Public Class FrmBulk1Invoice : Inherits Form : End Class
 Public Class FrmPurchaseOrder : Inherits Form : End Class
 
 
-Public Class FrmRepairCharges : Inherits Form : End Class
+
 
 Public Class FrmSparesSales : Inherits Form : End Class
 
