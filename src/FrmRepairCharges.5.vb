@@ -3,7 +3,7 @@ Partial Public Class FrmRepairCharges
     Inherits System.Windows.Forms.Form
 
     Private Sub CmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSave.Click
-
+        Call SAVE()
     End Sub
 
     Private Sub OutPrint()
