@@ -3,6 +3,10 @@ Imports System.Data.SqlClient
 Partial Public Class FrmSparesSales
     Inherits System.Windows.Forms.Form
 
+    Private Sub CmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSave.Click
+        Call SAVE()
+    End Sub
+
     Private Sub SAVE()
         Dim CUSTCODE As Double, RS As ADODB.Recordset, I As Integer, J As Integer, KK As Long, RefNo As Double, YearNo As String
         Dim SDR As SqlDataReader, STR As String, STRSQL As SqlCommand, TryCount As Integer

@@ -152,19 +152,20 @@ Partial Public Class FrmSparesSales
             .DataSource = Ds.Tables("SKSuperSparesView" & Node_Id)
             .Refresh()
             ' Column indexes follow the select list order, so moving a select column shifts these
-            ' widths. A width of 0 hides Cuscode, RDate, RecIss, YearControl and RefNo.
-            .Columns(0).Width = 0
-            .Columns(1).Width = 0
+            ' widths. Cuscode, RDate, RecIss, YearControl and RefNo are hidden (a width below
+            ' MinimumWidth is refused).
+            .Columns(0).Visible = False
+            .Columns(1).Visible = False
             .Columns(2).Width = 100
             .Columns(3).Width = 100
             .Columns(4).Width = 100
-            .Columns(5).Width = 0
+            .Columns(5).Visible = False
             .Columns(6).Width = 250
             .Columns(7).Width = 75
             .Columns(8).Width = 100
             .Columns(9).Width = 100
-            .Columns(10).Width = 0
-            .Columns(11).Width = 0
+            .Columns(10).Visible = False
+            .Columns(11).Visible = False
             ' Rows are sorted by date and bill number, so this scrolls to the newest receipt.
             .FirstDisplayedScrollingRowIndex = .RowCount - 1
             .Refresh()

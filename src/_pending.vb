@@ -22,7 +22,6 @@ Public Class FrmRentalCharges : Inherits Form : End Class
 
 Public Class FrmRepairCharges : Inherits Form : End Class
 
-Public Class FrmSparesSales : Inherits Form : End Class
 
 Public Class FrmSales : Inherits Form : End Class
 
