@@ -20,7 +20,6 @@ Public Class FrmPurchaseOrder : Inherits Form : End Class
 
 
 
-Public Class FrmSparesSales : Inherits Form : End Class
 
 Public Class FrmSales : Inherits Form : End Class
 
