@@ -50,7 +50,7 @@ Partial Public Class FrmGas1Invoice
                 For I = 1 To Msf1.Rows.Count - 1
                     If Trim(DataSearch.Item("Sele", T).Value & "") = "Y" Then
                         If Trim(Msf1(I, 1)) = Trim(DataSearch.Item("DCNo", T).Value & "") And
-                        Trim(Msf1(I, 2)) = Trim(DataSearch.Item("DCDate", T).Value & "") And
+                        Trim(Msf1(I, 2)) = Trim(DataSearch.Item("DcDate", T).Value & "") And
                         Trim(Msf1(I, 5)) = Trim(DataSearch.Item("ProCode", T).Value & "") And
                         Trim(Msf1(I, 6)) = Trim(DataSearch.Item("TagType", T).Value & "") And
                         Trim(Msf1(I, 13)) = Trim(DataSearch.Item("RefNo", T).Value & "") And
@@ -74,7 +74,7 @@ Partial Public Class FrmGas1Invoice
                     ' Column 0 holds the row's own grid index.
                     Msf1(Msf1.Row, 0) = Msf1.Row
                     Msf1(Msf1.Row, 1) = Trim(DataSearch.Item("DCNo", T).Value & "")
-                    Msf1(Msf1.Row, 2) = Trim(DataSearch.Item("DCDate", T).Value & "")
+                    Msf1(Msf1.Row, 2) = Trim(DataSearch.Item("DcDate", T).Value & "")
                     Msf1(Msf1.Row, 3) = Trim(DataSearch.Item("GasName", T).Value & "")
                     Msf1(Msf1.Row, 4) = Trim(DataSearch.Item("TypeName", T).Value & "")
                     Msf1(Msf1.Row, 5) = Trim(DataSearch.Item("ProCode", T).Value & "")

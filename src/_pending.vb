@@ -4,7 +4,6 @@ Public Class FrmGasDC : Inherits Form : End Class
 
 Public Class FrmGasInvoice : Inherits Form : End Class
 
-Public Class FrmGas1Invoice : Inherits Form : End Class
 
 
 

@@ -7,26 +7,26 @@ create table Customer (Rno int identity(1,1), GstNos varchar(20), NameT varchar(
   BankAcNo varchar(30), IFSCCode varchar(20), ContactPerson varchar(50), ContactPersonCell varchar(20), Branch int,
   Transfered varchar(1))
 GO
-create table Code (CusCode numeric(18,2), Operator numeric(18,2), AgentCode numeric(18,2), ParamCode int)
+create table Code (Rno int identity(1,1), CusCode numeric(18,2), Operator numeric(18,2), AgentCode numeric(18,2), ParamCode int)
 GO
 insert into Code (CusCode, Operator, AgentCode, ParamCode) values (0, 0, 0, 0)
 GO
 create table Branch (BranchCode int, Branch varchar(50), CompCode varchar(10), Active varchar(1))
 GO
-create table Operator (Oper_Code numeric(18,2), OperName varchar(50), Password varchar(50), Active varchar(1), Lok varchar(1))
+create table Operator (Rno int identity(1,1), Oper_Code numeric(18,2), OperName varchar(50), Password varchar(50), Active varchar(1), Lok varchar(1))
 GO
 create table OperatorLog (OperName varchar(50), Oper_Code numeric(18,2), ServerDate datetime, UpDated datetime,
   UpTime datetime, Node_ID varchar(20), INOUT varchar(1), Remarks varchar(100))
 GO
 create table ViewMaster (ViewName varchar(50), ViewCode int, Node_Id varchar(20), ViewName1 varchar(50))
 GO
-create table Params (Code int, Category varchar(50), Area varchar(50), City varchar(50), State varchar(50),
+create table Params (Rno int identity(1,1), Code int, Category varchar(50), Area varchar(50), City varchar(50), State varchar(50),
   TinCode varchar(20), BloodGroup varchar(20), Religion varchar(50), Member varchar(50), Occupation varchar(50),
   IssBranch varchar(50), Active varchar(1))
 GO
 create table ParamControl (ParamCode varchar(50), ParamLong numeric(18,2), ParamText varchar(200))
 GO
-create table Category (CategoryCode varchar(10), CategoryName varchar(50), Active varchar(1), Tax numeric(18,2),
+create table Category (Rno int identity(1,1), CategoryCode varchar(10), CategoryName varchar(50), Active varchar(1), Tax numeric(18,2),
   PTax numeric(18,2), Purity numeric(18,2), SaleBillNo int, SaleReturnBillNo int, PurchaseBillNo int,
   PurchaseReturnBillNo int, ReceiptBillNo int, IssueBillNo int, SalesCode numeric(18,2), SalReturnCode numeric(18,2),
   SalTaxCode numeric(18,2), SalTaxCGSTCode numeric(18,2), SalTaxSGSTCode numeric(18,2), SalTaxIGSTCode numeric(18,2),

@@ -1,14 +1,14 @@
 -- Tables of the year database (reached through TranCon, TranStr, BackCon and TRANDB.dbo.X).
-create table BControl (RefNo numeric(18,2), YearControl varchar(10), Lok varchar(1), DCNo int, DCEmptyNo int,
+create table BControl (Rno int identity(1,1), RefNo numeric(18,2), YearControl varchar(10), Lok varchar(1), DCNo int, DCEmptyNo int,
   SalesNo int, PurOrderNo int, POEnqNo int, OutStandDepIssueNo int, OutStandDepReceiptNo int, RentPaymentNo int,
   RentReceiptNo int, RepairNo int, OtherIssueNo int)
 GO
 insert into BControl (RefNo, YearControl, Lok, DCNo, DCEmptyNo, SalesNo, PurOrderNo, POEnqNo, OutStandDepIssueNo,
   OutStandDepReceiptNo, RentPaymentNo, RentReceiptNo, RepairNo, OtherIssueNo) values (0, '0', '', 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)
 GO
-create table BranchBControl (BranchCodes int, Lok varchar(1), SalesNo int, SalesNos int, PurOrderNo int)
+create table BranchBControl (Rno int identity(1,1), BranchCodes int, Lok varchar(1), SalesNo int, SalesNos int, PurOrderNo int)
 GO
-create table GasDC (CusCode numeric(18,2), RDate datetime, DCNo varchar(20), BillNo varchar(30), DCType varchar(30),
+create table GasDC (Rno int identity(1,1), CusCode numeric(18,2), RDate datetime, DCNo varchar(20), BillNo varchar(30), DCType varchar(30),
   BType varchar(5), Flag varchar(5), RefNo numeric(18,2), RecIssNo int, YearControl varchar(10), Vehicle varchar(50),
   DCQty numeric(18,3), EmptyQty numeric(18,3), Weight numeric(18,3), ReferNo varchar(30), SerialNo varchar(50),
   TypeName varchar(50), GasName varchar(50), SubCode int, ProCode int, TagType int, IntLineSet int, Node_Id varchar(20),
@@ -32,7 +32,7 @@ create table GasEmptyDC (CusCode numeric(18,2), RDate datetime, DCNo varchar(20)
   RecdUpTime datetime, RecdRecIssNo int, RecdYearControl varchar(10), Transfered varchar(1), DelReason varchar(100),
   DeStaff numeric(18,2), DeDated datetime, DeTime datetime)
 GO
-create table GasSales (CusCode numeric(18,2), RDate datetime, DCNo varchar(20), DcDate datetime, GasName varchar(50),
+create table GasSales (Rno int identity(1,1), CusCode numeric(18,2), RDate datetime, DCNo varchar(20), DcDate datetime, GasName varchar(50),
   HSNCode varchar(20), CategoryCode varchar(10), TypeName varchar(50), SubCode int, ProCode int, TagType int,
   Pieces numeric(18,3), Weight numeric(18,3), Rate numeric(18,2), Amount numeric(18,2), TaxPer numeric(18,2),
   Tax numeric(18,2), Total numeric(18,2), DCRefNo numeric(18,2), DCBranch int, DCRecIssNo int,
@@ -44,7 +44,7 @@ create table GasSales (CusCode numeric(18,2), RDate datetime, DCNo varchar(20), 
   EntryPoint varchar(50), RecIss varchar(1), Transfered varchar(1), DelReason varchar(100), DeStaff numeric(18,2),
   DeDated datetime, DeTime datetime)
 GO
-create table Collection (CusCode numeric(18,2), TCusCode numeric(18,2), RDate datetime, BillDate datetime,
+create table Collection (Rno int identity(1,1), CusCode numeric(18,2), TCusCode numeric(18,2), RDate datetime, BillDate datetime,
   BillNo varchar(30), BType varchar(5), BillType varchar(5), Flag varchar(5), Pieces numeric(18,3), Weight numeric(18,3),
   LessWeight numeric(18,3), NetWeight numeric(18,3), PureWeight numeric(18,3), Amount numeric(18,2), TaxID varchar(10),
   CategoryCode varchar(10), SubCode int, CollMasterCode int, SavNo varchar(20), RefNo numeric(18,2), RecIssNo int,
@@ -54,14 +54,14 @@ create table Collection (CusCode numeric(18,2), TCusCode numeric(18,2), RDate da
   EntryPoint varchar(50), RecIss varchar(1), Bckup varchar(1), Transfered varchar(1), DelReason varchar(100),
   DeStaff numeric(18,2), DeDated datetime, DeTime datetime)
 GO
-create table OutStanding (CusCode numeric(18,2), AgainstCusCode numeric(18,2), RDate datetime, BillDate datetime,
+create table OutStanding (Rno int identity(1,1), CusCode numeric(18,2), AgainstCusCode numeric(18,2), RDate datetime, BillDate datetime,
   DueDate datetime, BillNo varchar(30), BType varchar(5), Flag varchar(5), Amount numeric(18,2), RefNo numeric(18,2),
   RecIssNo int, YearControl varchar(10), Remarks varchar(100), ChqNo varchar(20), ChqDate datetime, Node_Id varchar(20),
   CashCounterCode varchar(10), Branch int, ProjectCode int, UpDated datetime, UpStaff numeric(18,2), UpTime datetime,
   Edi varchar(1), De varchar(1), RecPay varchar(5), EntryPoint varchar(50), RecIss varchar(1), Transfered varchar(1),
   DelReason varchar(100), DeStaff numeric(18,2), DeDated datetime, DeTime datetime)
 GO
-create table DepositOutstandings (CusCode numeric(18,2), RDate datetime, BillNo varchar(30), DepositNo varchar(20),
+create table DepositOutstandings (Rno int identity(1,1), CusCode numeric(18,2), RDate datetime, BillNo varchar(30), DepositNo varchar(20),
   BType varchar(5), Flag varchar(5), Amount numeric(18,2), RefNo numeric(18,2), RecIssNo int, YearControl varchar(10),
   ChqNo varchar(20), ChqDate datetime, Node_Id varchar(20), CashCounterCode varchar(10), Branch int, UpDated datetime,
   UpStaff numeric(18,2), UpTime datetime, Edi varchar(1), De varchar(1), ProjectCode int, Remarks varchar(100),
@@ -109,9 +109,9 @@ create table PurchaseOrder (CusCode numeric(18,2), RDate datetime, PONo varchar(
   De varchar(1), ProjectCode int, EntryPoint varchar(50), RecIss varchar(1), Transfered varchar(1),
   DelReason varchar(100), DeStaff numeric(18,2), DeDated datetime, DeTime datetime)
 GO
-create table AcHeadMaster (CusCode numeric(18,2), AcSubGroup varchar(50), DealerSeal varchar(10), De varchar(1))
+create table AcHeadMaster (Rno int identity(1,1), CusCode numeric(18,2), AcSubGroup varchar(50), DealerSeal varchar(10), De varchar(1))
 GO
-create table DPurchase (RDate datetime, RefNo numeric(18,2), RecIssNo int, YearControl varchar(10), De varchar(1),
+create table DPurchase (Rno int identity(1,1), RDate datetime, RefNo numeric(18,2), RecIssNo int, YearControl varchar(10), De varchar(1),
   Transfered varchar(1), DeStaff numeric(18,2), DeDated datetime, DeTime datetime)
 GO
 create table SavMaster (SavNo varchar(20), CusCode numeric(18,2), SchemeCode int, CBranch int, CRecIssNo int,

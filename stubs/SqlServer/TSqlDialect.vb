@@ -194,7 +194,8 @@ Public Module TSqlDialect
     End Function
 
     ' ---------------------------------------------------------------- names and hints
-    ' X.dbo.T and X..T -> X.T (T alone when X is the current database), dbo.T -> T,
+    ' X.dbo.T and X..T -> X.T (T alone when X is the current database), dbo.T -> T, a linked
+    ' server's S.X.dbo.T -> "S.X".T (its database X kept here as the database named S.X),
     ' with (nolock) dropped, collate <server collation> -> collate nocase.
     Private Sub Names(ts As List(Of Tok), db As String)
         Dim ci = StringComparison.OrdinalIgnoreCase
@@ -218,6 +219,7 @@ Public Module TSqlDialect
                 Dim n = parts.Count, keep As List(Of Tok) = Nothing
                 If n >= 3 AndAlso (parts(n - 2) Is Nothing OrElse parts(n - 2).Text.Equals("dbo", ci)) Then
                     keep = parts.Take(n - 2).Where(Function(t) t IsNot Nothing).Concat({parts(n - 1)}).ToList()
+                    If keep.Count = 3 Then keep = New List(Of Tok) From {New Tok("q"c, keep(0).Text & "." & keep(1).Text), keep(2)}
                     If n = 3 AndAlso parts(0).Text.Equals(db, ci) Then keep.RemoveAt(0)
                 ElseIf n = 2 AndAlso parts(0).Text.Equals("dbo", ci) Then
                     keep = New List(Of Tok) From {parts(1)}

@@ -243,8 +243,8 @@ Partial Friend Class TdsSession
             If tsql.Trim() <> "" AndAlso Not Admin(tsql) Then
                 tsql = PrepareCatalog(tsql)
                 Dim bare = Regex.Replace(tsql, "'(?:[^']|'')*'", "''")
-                For Each m As Match In Regex.Matches(bare, "(?:\[([^\]]+)\]|\b([A-Za-z_][\w$#@]*))\s*\.\s*(?:\[?dbo\]?\s*)?\.\s*[\[\w]", RegexOptions.IgnoreCase)
-                    Attach(DbName(m))
+                For Each m As Match In Regex.Matches(bare, "(?:(?:\[([^\]]+)\]|\b([A-Za-z_][\w$#@]*))\s*\.\s*(?=[\[\w][^.]*\.\s*\[?dbo\]?\s*\.))?(?:\[([^\]]+)\]|\b([A-Za-z_][\w$#@]*))\s*\.\s*(?:\[?dbo\]?\s*)?\.\s*[\[\w]", RegexOptions.IgnoreCase)
+                    Attach(If(m.Groups(1).Success OrElse m.Groups(2).Success, DbName(m) & ".", "") & m.Groups(3).Value & m.Groups(4).Value)
                 Next
                 ' with (nolock) reads rows not yet committed: on the connection of a transaction that changed rows.
                 Dim owner As TdsSession = Nothing
