@@ -16,11 +16,9 @@ Public Class FrmBulk1Invoice : Inherits Form : End Class
 
 Public Class FrmPurchaseOrder : Inherits Form : End Class
 
-Public Class FrmRentalCharges : Inherits Form : End Class
 
-Public Class FrmRepairCharges : Inherits Form : End Class
 
-Public Class FrmSparesSales : Inherits Form : End Class
+
 
 Public Class FrmSales : Inherits Form : End Class
 
