@@ -13,9 +13,9 @@ Partial Public Class FrmPurchaseOrder
     End Sub
 
     Private Sub FrmPurchaseOrder_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        ' VFrmPurchaseOrder is reset only here, when the form really closes.
+        ' MnuPurchase's flag for this screen is reset only here, when the form really closes.
         MainForm.Picture1.Visible = True
-        VFrmPurchaseOrder = False
+        VFrmSuperMarketPurchase = False
         MainForm.ViewSet()
     End Sub
 
@@ -100,7 +100,7 @@ Partial Public Class FrmPurchaseOrder
             .Clear()
             ' The grid has a fixed 100 rows, with row 0 as the header. Columns 11 to 13 are hidden
             ' and hold the product code, sub code and tax.
-            .Rows.Count = 100 : .Row = 0 : .Cols.Count = 14
+            .Rows.Count = 100 : .Cols.Count = 14 : .Row = 0
             .Item(0, 0) = "S.No" : .Cols(0).Width = 45
             ' Description and Remarks cells are edited through the CboSubProduct and
             ' CboGoodsNarration combo boxes.

@@ -15,7 +15,6 @@ Public Class FrmBulk1Invoice : Inherits Form : End Class
 
 
 
-Public Class FrmPurchaseOrder : Inherits Form : End Class
 
 Public Class FrmRentalCharges : Inherits Form : End Class
 
