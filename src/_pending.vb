@@ -22,5 +22,4 @@ Public Class FrmRepairCharges : Inherits Form : End Class
 
 Public Class FrmSparesSales : Inherits Form : End Class
 
-Public Class FrmSales : Inherits Form : End Class
 
