@@ -14,11 +14,9 @@ Public Class FrmBulk1Invoice : Inherits Form : End Class
 
 
 
-Public Class FrmPurchaseOrder : Inherits Form : End Class
 
 
 
 
 
-Public Class FrmSales : Inherits Form : End Class
 
