@@ -99,7 +99,7 @@ Partial Public Class FrmBulk1Invoice
                     ' or code becomes an empty string.
                     .Items.Add(IIf(Trim(MainForm.RSS.Item("CusName") & "") = "", "", Trim(MainForm.RSS.Item("CusName") & "")) & "`" & IIf(MainForm.RSS.Item("CusCode") & "" = "", "", MainForm.RSS.Item("CusCode")))
                     R += 1
-                End While
+                End While : MainForm.RSS.Close()
                 If R > 0 Then .Text = .Items.Item(0) : .Focus() Else MsgBox("Party Name Empty")
             End With
         End If

@@ -40,7 +40,7 @@ Partial Public Class FrmBulk1Invoice
                     ' Enter and in DataLoad. A missing name still gives "`Code".
                     .Items.Add(IIf(Trim(MainForm.RSS![CusName] & "") = "", "", Trim(MainForm.RSS![CusName] & "")) & "`" & IIf(MainForm.RSS![CusCode] & "" = "", "", MainForm.RSS![CusCode]))
                     R = R + 1
-                End While
+                End While : MainForm.RSS.Close()
                 ' With no rows the list stays empty and focus does not move.
                 If R > 0 Then .Text = .Items(0) : .Focus() Else MsgBox("Party Name Empty")
             End With

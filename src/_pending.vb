@@ -10,7 +10,6 @@ Public Class FrmBulkDC : Inherits Form : End Class
 
 Public Class FrmBulkInvoice : Inherits Form : End Class
 
-Public Class FrmBulk1Invoice : Inherits Form : End Class
 
 Public Class FrmCylinderHistroy : Inherits Form : End Class
 

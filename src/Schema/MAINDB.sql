@@ -31,6 +31,17 @@ create table Flag (Flag varchar(5), FlagDetail varchar(50))
 GO
 create table Project (ProjectCode int, ProjectName varchar(50), Active varchar(1))
 GO
+-- Masters that FrmDataBaseUtilities creates, made here with the columns the screens read and its
+-- install does not add; its create then finds the table and its alters add the other columns.
+create table Customer (Rno int identity(1,1), NameT varchar(100), GstNos varchar(20))
+GO
+create table SubProduct (Rno int identity(1,1), LBillDate datetime, Transfered varchar(1))
+GO
+create table TagType (Rno int identity(1,1), Type varchar(30), Active varchar(1), TagTypeCode int,
+  HSNCodeG varchar(20), CategoryG varchar(10))
+GO
+create table CylinderRateMaster (Rno int identity(1,1), FrDate datetime)
+GO
 -- Only emptied and refilled from the paired server by the invoices' CmdImport (FetchCol lists the columns).
 create table AppnRemarks (Rno int)
 GO
