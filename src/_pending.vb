@@ -7,7 +7,6 @@ Public Class FrmGasInvoice : Inherits Form : End Class
 
 
 
-Public Class FrmBulk1Invoice : Inherits Form : End Class
 
 
 

@@ -1,6 +1,7 @@
 -- Tables of the main database (reached through MainCon, MainStr, HeadMainCon and MAINDB.dbo.X)
--- that no code in src/ creates. Customer, Product, SubProduct, TagType, CashCounter,
--- SecurityMast and the other masters stay with FrmDataBaseUtilities.
+-- that no code in src/ creates. The masters (Customer, Product, SubProduct, TagType, CashCounter,
+-- SecurityMast, ...) stay with FrmDataBaseUtilities; four of them appear here only with the columns
+-- the screens read and its install does not add.
 -- Customer's columns that the screens read and FrmDataBaseUtilities does not add; its install then
 -- finds the table (its create of Customer fails quietly) and adds the other columns.
 create table Customer (Rno int identity(1,1), GstNos varchar(20), NameT varchar(100), BankName varchar(50),
@@ -39,7 +40,8 @@ create table Project (ProjectCode int, ProjectName varchar(50), Active varchar(1
 GO
 -- Columns the screens read and FrmDataBaseUtilities's install does not add to its own tables; the
 -- install adds the rest of their columns.
-create table TagType (Rno int identity(1,1), HSNCodeG varchar(20), CategoryG varchar(10))
+create table TagType (Rno int identity(1,1), Type varchar(30), Active varchar(1), TagTypeCode int,
+  HSNCodeG varchar(20), CategoryG varchar(10))
 GO
 create table SubProduct (Rno int identity(1,1), Taged varchar(1), LBillDate datetime, Transfered varchar(1))
 GO
