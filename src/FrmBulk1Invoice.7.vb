@@ -42,7 +42,7 @@ Line1:
                         If Trim(DataSearch.Item("Sele", I).Value & "") = "Y" Then
                             ' A line counts as the same entry only when all nine key columns
                             ' match: 1, 2, 5, 6, 13, 14, 15, 16 and 18.
-                            If Trim(.Item(K, 1)) = Trim(DataSearch.Item("DcNo", I).Value & "") And Trim(.Item(K, 2)) = Trim(DataSearch.Item("DcDate", I).Value & "") And Trim(.Item(K, 5)) = Trim(DataSearch.Item("ProCode", I).Value & "") And Trim(.Item(K, 6)) = Trim(DataSearch.Item("TagType", I).Value & "") And Trim(.Item(K, 13)) = Trim(DataSearch.Item("RefNo", I).Value & "") And Trim(.Item(K, 14)) = Trim(DataSearch.Item("Branch", I).Value & "") And Trim(.Item(K, 15)) = Trim(DataSearch.Item("RecIssNo", I).Value & "") And Trim(.Item(K, 16)) = Trim(DataSearch.Item("YearControl", I).Value & "") And Trim(.Item(K, 18)) = Trim(DataSearch.Item("BillNo", I).Value & "") Then
+                            If Trim(.Item(K, 1)) = Trim(DataSearch.Item("DCNo", I).Value & "") And Trim(.Item(K, 2)) = Trim(DataSearch.Item("DcDate", I).Value & "") And Trim(.Item(K, 5)) = Trim(DataSearch.Item("ProCode", I).Value & "") And Trim(.Item(K, 6)) = Trim(DataSearch.Item("TagType", I).Value & "") And Trim(.Item(K, 13)) = Trim(DataSearch.Item("RefNo", I).Value & "") And Trim(.Item(K, 14)) = Trim(DataSearch.Item("Branch", I).Value & "") And Trim(.Item(K, 15)) = Trim(DataSearch.Item("RecIssNo", I).Value & "") And Trim(.Item(K, 16)) = Trim(DataSearch.Item("YearControl", I).Value & "") And Trim(.Item(K, 18)) = Trim(DataSearch.Item("BillNo", I).Value & "") Then
                                 MsgBox("This Entry [Line " & I & " at " & K & "] Already Exist")
                                 Exit Sub
                             End If
@@ -56,7 +56,7 @@ Line1:
                         .Row = .Rows.Count - 1
 
                         .Item(.Row, 0) = .Row
-                        .Item(.Row, 1) = Trim(DataSearch.Item("DcNo", I).Value & "")
+                        .Item(.Row, 1) = Trim(DataSearch.Item("DCNo", I).Value & "")
                         .Item(.Row, 2) = Trim(DataSearch.Item("DcDate", I).Value & "")
                         .Item(.Row, 3) = Trim(DataSearch.Item("GasName", I).Value & "")
                         .Item(.Row, 4) = Trim(DataSearch.Item("TypeName", I).Value & "")

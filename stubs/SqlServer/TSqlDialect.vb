@@ -59,35 +59,9 @@ Public Module TSqlDialect
                 ts.InsertRange(v + 2, {New Tok("w"c, "NULL", ""), New Tok("p"c, ",", "")})
             End If
         End If
-        Typed(ts)
         Exprs(ts)
         Return {Emit(ts)}
     End Function
-
-    ' A bare column in a select list (C or T.C) is named as written there, as the server names it;
-    ' SQLite would give the case it was declared with.
-    Private Sub Typed(ts As List(Of Tok))
-        Dim s = 0
-        While s < ts.Count
-            If W(ts, s) = "select" Then
-                Dim a = s + 1, b As Integer, d = 0
-                If W(ts, a) = "distinct" Then a += 1
-                If W(ts, a) = "top" AndAlso a + 1 < ts.Count AndAlso ts(a + 1).Kind = "n"c Then a += 2
-                For b = a To ts.Count - 1
-                    If P(ts, b, "(") Then d += 1
-                    If P(ts, b, ")") Then d -= 1
-                    If d < 0 OrElse (d = 0 AndAlso {"from", "into", "union", "where", "group", "order"}.Contains(W(ts, b))) Then Exit For
-                Next
-                For Each item In SplitTop(ts, a, b - 1)
-                    Dim c = item.LastOrDefault()
-                    If Not ((item.Count = 1 OrElse (item.Count = 3 AndAlso P(item, 1, "."))) AndAlso (c.Kind = "w"c OrElse c.Kind = "q"c) AndAlso
-                            Not c.Text.StartsWith("@") AndAlso W(item, 0) <> "null") Then Continue For
-                    ts.Insert(ts.IndexOf(c) + 1, New Tok("r"c, "AS """ & c.Text.Replace("""", """""") & """"))
-                Next
-            End If
-            s += 1
-        End While
-    End Sub
 
     ' ---------------------------------------------------------------- tokens
     Private Function Lex(sql As String) As List(Of Tok)

@@ -97,17 +97,11 @@ Public Class TdsServer
         End SyncLock
     End Function
 
-    Private Declare Function sqlite3_enable_shared_cache Lib "sqlite3" (enable As Integer) As Integer
-
-    ' WAL and a busy timeout let several connections of the program share one database. The
-    ' sessions share one cache and read what another has not committed yet, as the program's
-    ' with (nolock) reads do on the server.
+    ' WAL and a busy timeout let several connections of the program share one database.
     Friend Shared Function Connect(file As String) As SqliteConnection
-        sqlite3_enable_shared_cache(1)
         Dim con As New SqliteConnection("Data Source=" & file & ";Default Timeout=5;Journal Mode=WAL")
         con.Open()
         Exec(con, "PRAGMA busy_timeout=5000")
-        Exec(con, "PRAGMA read_uncommitted=1")
         TSqlDialect.Register(con)
         Return con
     End Function
