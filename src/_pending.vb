@@ -3,26 +3,18 @@
 Public Class FrmGasDC : Inherits Form : End Class
 
 
-Public Class FrmGas1Invoice : Inherits Form : End Class
-
-
-
-Public Class FrmBulk1Invoice : Inherits Form : End Class
 
 
 
 
-Public Class FrmPO : Inherits Form : End Class
 
-Public Class FrmProformaInvoice : Inherits Form : End Class
 
-Public Class FrmPurchaseOrder : Inherits Form : End Class
 
-Public Class FrmRentalCharges : Inherits Form : End Class
 
-Public Class FrmRepairCharges : Inherits Form : End Class
 
-Public Class FrmSparesSales : Inherits Form : End Class
 
-Public Class FrmSales : Inherits Form : End Class
+
+
+
+
 
