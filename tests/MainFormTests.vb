@@ -88,6 +88,9 @@ Public Class MainFormTests
                     File.WriteAllText(Path.Combine(Own, "jewellers.txt"), "COMPANY    :" & vbCrLf)
                     Directory.SetCurrentDirectory(Own)
                     Main.Show()
+                Case "Update"
+                    File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SKUPDATE.Exe"), Path.Combine(conset.SKCurDir, "SKUPDATE.Exe"), True)
+                    GetType(MainForm).GetMethod("LinkLabel2_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, {Main.LinkLabel2, Nothing})
                 Case "Expiry"
                     Main.DtpToDate.Value = Today.AddDays(-1)
                     Main.VISIBLES()
@@ -116,6 +119,11 @@ Public Class MainFormTests
         RunChild("MnuLogin")
         Assert.Equal("", Rows("select Lok from Operator where Oper_Code=7").Rows(0)(0))
         Assert.Equal("O", Rows("select INOUT from OperatorLog where Oper_Code=7 and Remarks='LOGOUT'").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub TheUpdateLinkRunsTheUpdater()
+        Assert.Contains("No update service exists here", RunChild("Update"))
     End Sub
 
     <Fact>
