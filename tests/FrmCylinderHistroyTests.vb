@@ -28,18 +28,6 @@ Public Class FrmCylinderHistroyTests
         F.Close()
     End Sub
 
-    ' Answers the save-file dialog that opens next with this file name.
-    Private SaveAs As String
-    Private WithEvents FileAnswer As New Timer With {.Interval = 150}
-    Private Sub FileAnswer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles FileAnswer.Tick
-        Dim Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        For Each Open As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.GetType().Name = "DialogForm" And o.Visible).ToList()
-            Dim Dialog As FileDialog = Open.GetType().GetField("owner", Flags).GetValue(Open)
-            CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(Dialog), ComboBox).Text = SaveAs
-            CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(Dialog), Button).PerformClick()
-        Next
-    End Sub
-
     ' The grid's rows as "Sno SerialNo GasName DcNo CusName BillNo RecdDate", the header row left out.
     Private Function Grid() As String
         Dim L As New List(Of String)
@@ -68,10 +56,10 @@ Public Class FrmCylinderHistroyTests
     Public Sub F4ExportsTheGridAndOpensItInExcel()
         F.TxtSLNo.Text = "CY2"
         F.CmdView.PerformClick()
-        SaveAs = Path.Combine(conset.SKCurDir, "hist.xls")
-        FileAnswer.Start()
-        Press(F.Msf, Keys.F4)
-        FileAnswer.Stop()
+        Dim SaveAs As String = Path.Combine(conset.SKCurDir, "hist.xls")
+        Using New FileAnswer(SaveAs)
+            Press(F.Msf, Keys.F4)
+        End Using
         Assert.Equal(3, File.ReadAllLines(SaveAs).Length)
         Assert.Contains(vbTab & "CY2" & vbTab & "OXYGEN" & vbTab, File.ReadAllLines(SaveAs)(2))
         Dim Sheet = Application.OpenForms.Cast(Of Form).Single(Function(o) o.Text = "hist.xls")

@@ -95,7 +95,7 @@ Public Class FrmEmptyReceiveTests
             Assert.Equal("Total|3|2|1", .Item(4, "TypeName") & "|" & Val(.Item(4, "DCQty")) & "|" & Val(.Item(4, "EmptyQty")) & "|" & Val(.Item(4, "BalQty")))
         End With
         Dim Xls As String = Path.Combine(SKCurDir, "empty.xls")
-        Using New SaveAs(Xls)
+        Using New FileAnswer(Xls)
             Press(F.MsfView, Keys.F4)
         End Using
         Assert.Equal(5, File.ReadAllLines(Xls).Length)
@@ -136,29 +136,4 @@ Public Class FrmEmptyReceiveTests
         Assert.Equal(0D, CDec(Rows("select DCEmptyNo from BControl", TranDb).Rows(0)(0)))
     End Sub
 
-    ' Answers the save dialog the screen opens: the file name typed, Save pressed.
-    Private Class SaveAs
-        Implements IDisposable
-        Private ReadOnly Name As String
-        Private WithEvents Ticker As New Timer With {.Interval = 150}
-
-        Public Sub New(ByVal Name As String)
-            Me.Name = Name
-            Ticker.Start()
-        End Sub
-
-        Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
-            Const Hidden = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            For Each Open As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If Open.GetType().Name <> "DialogForm" Then Continue For
-                Dim Dlg = Open.GetType().GetField("owner", Hidden).GetValue(Open)
-                CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(Dlg), ComboBox).Text = Name
-                CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(Dlg), Button).PerformClick()
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Ticker.Stop()
-        End Sub
-    End Class
 End Class

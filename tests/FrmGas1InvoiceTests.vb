@@ -138,11 +138,9 @@ Public Class FrmGas1InvoiceTests
         Invoice(101, 1, 0, 590)
         F.CmdView.PerformClick()
         Dim Sheet As String = Path.Combine(conset.SKCurDir, "view.xls")
-        Dim Answer As New Timer With {.Interval = 150}
-        AddHandler Answer.Tick, Sub() SaveAs(Sheet)
-        Answer.Start()
-        Press(F.MsfView, Keys.F4)
-        Answer.Stop()
+        Using New FileAnswer(Sheet)
+            Press(F.MsfView, Keys.F4)
+        End Using
         Dim Lines As String() = File.ReadAllLines(Sheet)
         Assert.Equal(3, Lines.Length)
         Assert.StartsWith("CusName" & vbTab & "RecDate", Lines(0))
@@ -150,14 +148,6 @@ Public Class FrmGas1InvoiceTests
         Assert.StartsWith("TOTAL" & vbTab, Lines(2))
         Dim Excel As Form = Application.OpenForms.Cast(Of Form).Single(Function(W) W.Text = "view.xls")
         Excel.Close()
-    End Sub
-
-    ' Answers the open Save As dialog with a file name.
-    Private Shared Sub SaveAs(ByVal Name As String)
-        For Each W As Form In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Text = "Save As").ToList()
-            W.Controls.OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = Name
-            W.Controls.OfType(Of Button).First(Function(B) B.Text = "Save").PerformClick()
-        Next
     End Sub
 
     <Fact>

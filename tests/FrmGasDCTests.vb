@@ -34,31 +34,6 @@ Public Class FrmGasDCTests
         Return String.Join("|", Row.ItemArray.Select(Function(v) If(TypeOf v Is Decimal, CDec(v).ToString("0.##"), v & "")))
     End Function
 
-    ''' <summary>Answers the next file dialog (open or save) with a file name.</summary>
-    Private Class FileAnswer
-        Implements IDisposable
-        Private ReadOnly Name As String
-        Private WithEvents Ticker As New Timer With {.Interval = 150}
-
-        Public Sub New(ByVal Name As String)
-            Me.Name = Name : Ticker.Start()
-        End Sub
-
-        Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
-            Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            For Each Open As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If Open.GetType().Name <> "DialogForm" OrElse Not Open.Visible Then Continue For
-                Dim Dlg = Open.GetType().GetField("owner", Flags).GetValue(Open)
-                CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(Dlg), ComboBox).Text = Name
-                CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(Dlg), Button).PerformClick()
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Ticker.Stop()
-        End Sub
-    End Class
-
     ''' <summary>An issued cylinder (GasDC row) of a DC dated Days ago.</summary>
     Private Shared Sub Issue(ByVal CusCode As Integer, ByVal Days As Integer, ByVal DcNo As String, ByVal Serial As String, ByVal RecIssNo As Integer, ByVal DcQty As Integer, ByVal EmptyQty As Integer, Optional ByVal Vehicle As String = "TN01", Optional ByVal ReferNo As String = "R1")
         Exec("insert into GasDC (CusCode,RDate,DCNo,BillNo,RefNo,RecIssNo,YearControl,Branch,SerialNo,TypeName,GasName,SubCode,Vehicle,ReferNo,DCQty,EmptyQty,Flag,BType,De) values (" &

@@ -43,18 +43,6 @@ Public Class FrmPurchaseOrderTests
              Today.ToString("dd/MMM/yyyy") & "','PO3" & RecIssNo & "-A2'," & Line & "," & IIf(Name = "VALVE", 11, 12) & ",1,'" & Name & " BRASS',2,'NOS'," & Total / 2 & "," & Total & ",0,0," & Total & ",0,1250," & (RecIssNo + 50) & "," & RecIssNo & ",'A',2,'" & De & "','" & EntryPoint & "')", TranDb)
     End Sub
 
-    ' Answers the save-file dialog that opens next with this file name.
-    Private SaveAs As String
-    Private WithEvents FileAnswer As New Timer With {.Interval = 150}
-    Private Sub FileAnswer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles FileAnswer.Tick
-        Dim Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        For Each Open As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.GetType().Name = "DialogForm" And o.Visible).ToList()
-            Dim Dialog As FileDialog = Open.GetType().GetField("owner", Flags).GetValue(Open)
-            CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(Dialog), ComboBox).Text = SaveAs
-            CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(Dialog), Button).PerformClick()
-        Next
-    End Sub
-
     ' The view's rows as "CusName PONo Total".
     Private Function Listed() As String
         Return String.Join(",", Enumerable.Range(1, Frm.MsfView.Rows.Count - 1).Select(Function(R) Frm.MsfView(R, "CusName") & " " & Frm.MsfView(R, "PONo") & " " & CInt(Frm.MsfView(R, "Total"))))
@@ -120,10 +108,10 @@ Public Class FrmPurchaseOrderTests
     Public Sub F4ExportsTheViewAndOpensItInExcel()
         Line(7, 1, "VALVE", 500)
         Frm.CmdView.PerformClick()
-        SaveAs = Path.Combine(SKCurDir, "po.xls")
-        FileAnswer.Start()
-        Press(Frm.MsfView, Keys.F4)
-        FileAnswer.Stop()
+        Dim SaveAs As String = Path.Combine(SKCurDir, "po.xls")
+        Using New FileAnswer(SaveAs)
+            Press(Frm.MsfView, Keys.F4)
+        End Using
         Assert.Equal(3, File.ReadAllLines(SaveAs).Length)
         Assert.StartsWith("RAVI GASES" & vbTab, File.ReadAllLines(SaveAs)(1))
         Application.OpenForms.Cast(Of Form).Single(Function(o) o.Text = "po.xls").Close()

@@ -125,3 +125,28 @@ Public Class Dialogs
         Ticker.Stop()
     End Sub
 End Class
+
+''' <summary>Answers the next file dialog (open or save) with a file name.</summary>
+Public Class FileAnswer
+    Implements IDisposable
+    Private ReadOnly Name As String
+    Private WithEvents Ticker As New Timer With {.Interval = 150}
+
+    Public Sub New(ByVal Name As String)
+        Me.Name = Name : Ticker.Start()
+    End Sub
+
+    Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        For Each Open As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Open.GetType().Name <> "DialogForm" OrElse Not Open.Visible Then Continue For
+            Dim Dlg = Open.GetType().GetField("owner", Flags).GetValue(Open)
+            CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(Dlg), ComboBox).Text = Name
+            CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(Dlg), Button).PerformClick()
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ticker.Stop()
+    End Sub
+End Class
