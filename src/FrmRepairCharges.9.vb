@@ -87,20 +87,20 @@ Partial Public Class FrmRepairCharges
             .DataSource = DS.Tables("SKSuperOutView" & Node_Id)
             .Refresh()
 
-            ' Cuscode, RDate, RecIss, YearControl and RefNo are narrowed to the least width (a width
-            ' of 0 is refused by Mono); they stay in the grid and can still be read by name.
-            .Columns(0).Width = .Columns(0).MinimumWidth
-            .Columns(1).Width = .Columns(1).MinimumWidth
+            ' Cuscode, RDate, RecIss, YearControl and RefNo are hidden. They stay in the grid
+            ' and can still be read by name.
+            .Columns(0).Visible = False
+            .Columns(1).Visible = False
             .Columns(2).Width = 100
             .Columns(3).Width = 100
             .Columns(4).Width = 100
-            .Columns(5).Width = .Columns(5).MinimumWidth
+            .Columns(5).Visible = False
             .Columns(6).Width = 250
             .Columns(7).Width = 75
             .Columns(8).Width = 100
             .Columns(9).Width = 100
-            .Columns(10).Width = .Columns(10).MinimumWidth
-            .Columns(11).Width = .Columns(11).MinimumWidth
+            .Columns(10).Visible = False
+            .Columns(11).Visible = False
 
             ' Rows are ordered by date, so this scrolls to the latest receipt.
             If .RowCount > 0 Then .FirstDisplayedScrollingRowIndex = .RowCount - 1
