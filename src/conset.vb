@@ -232,7 +232,6 @@ Public Module conset
         End Function
     End Class
 
-    ' FrmDataBaseUtilities
     ''' <summary>
     ''' Interaction.Shell where no cmd.exe can start a batch file (.bat): its lines are done here as
     ''' cmd does them (cd, del; echo, exit and a bare quoted path change nothing). Other programs and
@@ -254,7 +253,6 @@ Public Module conset
         Next
     End Function
 
-    ' FrmGasDC
     ''' <summary>
     ''' Box.Load(FileName) for the code's backslash paths: where the image loader cannot open the file
     ''' (Mono's gets the path unmapped), the box keeps FileName as its ImageLocation, which Load sets
