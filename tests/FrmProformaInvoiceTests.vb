@@ -126,11 +126,8 @@ Public Class FrmProformaInvoiceTests
     ''' <summary>Exit minimises the screen and shows MainForm's picture again; the screen stays open.</summary>
     <Fact>
     Public Sub ExitLeavesTheScreenOpenAndShowsTheMainPicture()
-        Dim F = Screen(), Shown As Boolean, Mark As EventHandler = Sub() Shown = True
-        AddHandler Main.Picture1.VisibleChanged, Mark
-        F.CmdExit.PerformClick()
-        RemoveHandler Main.Picture1.VisibleChanged, Mark
-        Assert.True(Shown)
+        Dim F = Screen()
+        Assert.True(ShowsMainPicture(Sub() F.CmdExit.PerformClick()))
         Assert.False(F.IsDisposed)
         Assert.True(conset.VFrmProformaInvoice)
     End Sub

@@ -150,11 +150,8 @@ Public Class FrmRentalChargesTests
     ''' <summary>Exit minimises the screen (no window manager here shows that) and shows MainForm's picture; closing it lets the menu open it again.</summary>
     <Fact>
     Public Sub ExitLeavesTheScreenOpenAndShowsTheMainPicture()
-        Dim F = Screen(), Main = RENRIVIK.My.MyProject.Forms.MainForm, Shown As Boolean, Mark As EventHandler = Sub() Shown = True
-        AddHandler Main.Picture1.VisibleChanged, Mark
-        F.CmdExit.PerformClick()
-        RemoveHandler Main.Picture1.VisibleChanged, Mark
-        Assert.True(Shown And VFrmRentalCharges And Not F.IsDisposed)
+        Dim F = Screen()
+        Assert.True(ShowsMainPicture(Sub() F.CmdExit.PerformClick()) And VFrmRentalCharges And Not F.IsDisposed)
         F.Close()
         Assert.False(VFrmRentalCharges)
     End Sub

@@ -150,11 +150,8 @@ Public Class FrmRepairChargesTests
     ''' <summary>Exit minimises the screen and shows MainForm's picture again.</summary>
     <Fact>
     Public Sub ExitLeavesTheScreenOpenAndShowsTheMainPicture()
-        Dim F = Screen(), Shown As Boolean, Mark As EventHandler = Sub() Shown = True
-        AddHandler Main.Picture1.VisibleChanged, Mark
-        F.CmdExit.PerformClick()
-        RemoveHandler Main.Picture1.VisibleChanged, Mark
-        Assert.True(Shown)
+        Dim F = Screen()
+        Assert.True(ShowsMainPicture(Sub() F.CmdExit.PerformClick()))
         Assert.False(F.IsDisposed)
         Assert.True(conset.VFrmRepairCharges)
     End Sub

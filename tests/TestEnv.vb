@@ -62,6 +62,15 @@ Public Module TestEnv
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl, {New KeyEventArgs(Key)})
     End Sub
 
+    ''' <summary>True when MainForm's picture is shown again (its visibility changes) while Act runs.</summary>
+    Public Function ShowsMainPicture(ByVal Act As Action) As Boolean
+        Dim Shown As Boolean, Mark As EventHandler = Sub() Shown = True
+        AddHandler RENRIVIK.My.MyProject.Forms.MainForm.Picture1.VisibleChanged, Mark
+        Act()
+        RemoveHandler RENRIVIK.My.MyProject.Forms.MainForm.Picture1.VisibleChanged, Mark
+        Return Shown
+    End Function
+
     ''' <summary>The rows a query gives on the main (or another) database.</summary>
     Public Function Rows(ByVal Sql As String, Optional ByVal Db As String = MainDb) As DataTable
         Rows = New DataTable
