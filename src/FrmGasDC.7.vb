@@ -121,8 +121,8 @@ Partial Public Class FrmGasDC
 
     ''' <summary>
     ''' Loads the default image first, so it stays on screen when there is no matching row, PictPath
-    ''' is empty, or the file is missing. The picture path is TxtPictPath\DC\&lt;PictPath&gt;.Jpg,
-    ''' so a folder of D:\Pics and a PictPath of A12 give D:\Pics\DC\A12.Jpg.
+    ''' is empty, or the file is missing. The picture path is TxtPictPath\DC\&lt;PictPath&gt;.jpg,
+    ''' so a folder of D:\Pics and a PictPath of A12 give D:\Pics\DC\A12.jpg.
     ''' </summary>
     Private Sub FillPicture()
         If ViewShowTF = False Then Exit Sub
@@ -137,7 +137,7 @@ Partial Public Class FrmGasDC
             drGasDCF = SKDATA("Select * from GASDC where refno=" & Val(.Item(.Row, "RefNo") & "") & " and RecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and Branch=" & Val(.Item(.Row, "Branch") & "") & " and YearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and RDate='" & Microsoft.VisualBasic.Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(.Item(.Row, "BillNo") & ""), "'", "''") & "' and CusCode=" & Val(Trim(.Item(.Row, "CusCode") & "")) & " and isnull(de,'')<>'Y' and isnull(PictPath,'')<>'' ", TranCon)
             If drGasDCF.Read = True Then
                 If Trim(drGasDCF("PictPath") & "") <> "" Then
-                    filepath = Trim(drGasDCF("PictPath") & "") & ".Jpg"
+                    filepath = Trim(drGasDCF("PictPath") & "") & ".jpg"
                     If Dir(Trim(TxtPictPath.Text) & "\" & "DC" & "\" & filepath) <> "" Then
                         LoadPicture(PhotoPictureV, Trim(TxtPictPath.Text) & "\" & "DC" & "\" & filepath)
                     Else

@@ -171,7 +171,7 @@ Public Class FrmGasDCTests
     End Sub
 
     <Fact>
-    Public Sub CameraSnapshotIsSavedAsTheDCPhoto()
+    Public Sub CameraSnapshotIsSavedAsTheDCPhotoAndShownByS()
         PhotoFrame()
         Frm.cmdCamara.PerformClick()
         Assert.True(Frm.PhotoPicture1.Visible)
@@ -185,6 +185,9 @@ Public Class FrmGasDCTests
         Dim Name = Rows("select PictPath from GasDC", TranDb).Rows(0)(0)
         Assert.Equal(Frm.MsfView(1, "RefNo") & "DC330-A2", Name)
         Assert.True(File.Exists(Path.Combine(SKCurDir, "pics", "DC", Name & ".jpg")))
+        ' S on the DC's row shows the photo saved for it.
+        Press(Frm.MsfView, Keys.S)
+        Assert.EndsWith(Name & ".jpg", Frm.PhotoPictureV.ImageLocation)
     End Sub
 
     <Fact>
