@@ -6,7 +6,8 @@ Imports System.Data.SqlClient
 ''' </summary>
 Public Module conset
 
-    ' Server and databases, read by consett from SERVER.TXT in the working folder.
+    ' Server and databases: consett reads the server and MAINDB from SERVER.TXT in the working folder
+    ' and names TRANDB after the year in force.
     Public server As String, MAINDB As String, TRANDB As String
     Public MainStr As String, TranStr As String, MastStr As String, HeadMainStr As String
     Public MainCon As New SqlConnection, TranCon As New SqlConnection
@@ -23,7 +24,8 @@ Public Module conset
     Public FormCode As Integer, ViewCode As Integer, StrMenuName As String
     Public SeleProjectCode As Double, BranchIssueFilter As String, PICTPATH As String
 
-    ' Company address lines printed on bills, and the file lines the screens read and print.
+    ' The dealer's name and address printed on bills (COMPANY.TXT, read by consett), and the file lines
+    ' the screens read and print.
     Public COM As String, add1 As String, add2 As String, area As String, city As String, phone As String
     Public ap As String, SeaLine As String
 
@@ -45,7 +47,10 @@ Public Module conset
     Public VFrmEmptyReceive, VFrmSparesSales, VFrmPurchaseOrder, VFrmProformaInvoice, VFrmSalesReportsT, VFrmSuperMarketPurchase As Boolean
     Public VFrmGSTR1, VFrmGSTR2, VFrmGSTR3, VFrmDebitNote, VFrmCreditNote, VFrmCamphorSales As Boolean
 
-    ''' <summary>Reads SERVER.TXT (each value from column 13, as YEAR.TXT) and (re)opens the connections.</summary>
+    ''' <summary>
+    ''' Reads SERVER.TXT and COMPANY.TXT (each value from column 13, as YEAR.TXT) and (re)opens the
+    ''' connections, TRANDB's on the database of the year in force (FrDate to ToDate).
+    ''' </summary>
     Public Sub consett()
         Dim Line As String, Counter As Integer, UserId As String = "", Password As String = ""
         FileOpen(3, SKCurDir & "\" & "SERVER.TXT", OpenMode.Input)
@@ -54,11 +59,25 @@ Public Module conset
             Line = Mid(Trim(LineInput(3)), 13)
             If Counter = 1 Then server = Trim(Line)
             If Counter = 2 Then MAINDB = Trim(Line)
-            If Counter = 3 Then TRANDB = Trim(Line)
-            If Counter = 4 Then UserId = Trim(Line)
-            If Counter = 5 Then Password = Trim(Line)
+            If Counter = 3 Then UserId = Trim(Line)
+            If Counter = 4 Then Password = Trim(Line)
         End While
         FileClose(3)
+        Counter = 0
+        FileOpen(3, SKCurDir & "\" & "COMPANY.TXT", OpenMode.Input)
+        While Not EOF(3)
+            Counter = Counter + 1
+            Line = Trim(Mid(Trim(LineInput(3)), 13))
+            If Counter = 1 Then COM = Line
+            If Counter = 2 Then add1 = Line
+            If Counter = 3 Then add2 = Line
+            If Counter = 4 Then area = Line
+            If Counter = 5 Then city = Line
+            If Counter = 6 Then phone = Line
+        End While
+        FileClose(3)
+        ' Named as the database utilities name a year's database: the company code and the two-digit years.
+        TRANDB = compcode & Format(CDate(FrDate), "yy") & Format(CDate(ToDate), "yy")
         Dim Login As String = ";User ID=" & UserId & ";Password=" & Password & ";Persist Security Info=True"
         MainStr = "Data Source=" & server & ";Initial Catalog=" & MAINDB & Login
         TranStr = "Data Source=" & server & ";Initial Catalog=" & TRANDB & Login

@@ -68,7 +68,7 @@ Public Class frmSKSUNMAIN
         MainForm.ViewSet()
     End Sub
 
-    ''' <summary>Shows the financial year, from and to, for a change; Ok sets it and writes YEAR.TXT.</summary>
+    ''' <summary>Shows the financial year, from and to, for a change; Ok sets it, writes YEAR.TXT and reopens the connections on its database.</summary>
     Public Sub cmdyear(Optional ByVal Show As Boolean = True)
         If IsDate(FrDate) Then DtpFrDate.Value = CDate(FrDate)
         If IsDate(ToDate) Then DtpToDate.Value = CDate(ToDate)
@@ -84,6 +84,7 @@ Public Class frmSKSUNMAIN
         PrintLine(1, "TO DATE    :" & ToDate)
         PrintLine(1, "FOLDER     :" & dirr)
         FileClose(1)
+        consett()
         cmdyear(False)
         If Val(UserCode) <> 0 Then Hide()
     End Sub

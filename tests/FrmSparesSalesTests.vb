@@ -87,6 +87,49 @@ Public Class FrmSparesSalesTests
         Assert.Equal(0, Frm.LstAdd.Items.Count)
     End Sub
 
+    ''' <summary>MainForm's YEAR SELECTION with the year starting in April of FromYear, then Ok.</summary>
+    Private Shared Sub SelectYear(ByVal FromYear As Integer)
+        RENRIVIK.My.MyProject.Forms.MainForm.MnuYearSelect.PerformClick()
+        With RENRIVIK.My.MyProject.Forms.frmSKSUNMAIN
+            .DtpFrDate.Value = New Date(FromYear, 4, 1) : .DtpToDate.Value = New Date(FromYear + 1, 3, 31)
+            .CmdYearOk.PerformClick()
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub BillsAreSavedToAndViewedFromTheSelectedYearsDatabase()
+        Exec("delete from Collection; update BControl set RefNo=0,YearControl='24',Lok='N',OtherIssueNo=3", LastYearDb)
+        Dim Listed = Function() String.Join(",", CType(Frm.DataView.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(R) R("RecIssno") & " " & CDec(R("Amount"))))
+        Entry("1000", "Yes", "OK", "No", "No")
+        Try
+            SelectYear(YearFrom - 1)
+            Assert.Contains("FROM DATE  :01/Apr/" & (YearFrom - 1), File.ReadAllText(Path.Combine(SKCurDir, "YEAR.TXT")))
+            Using New Dialogs("Yes")
+                RENRIVIK.My.MyProject.Forms.MainForm.MnuClear.PerformClick()
+            End Using
+            Assert.Equal("ReceiptNo : 4", Entry("200", "Yes", "OK", "No", "No").Split("|"c)(1))
+            Frm.CmdView.PerformClick()
+            Assert.Equal("4 236.00", Listed())
+        Finally
+            SelectYear(YearFrom)
+        End Try
+        Frm.CmdView.PerformClick()
+        Assert.Equal("8 1180.00", Listed())
+        Assert.Equal("SP34-242", Rows("select distinct BillNo from Collection", LastYearDb).Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub TheOutstandingPrintListsThePartysBillsUnderTheDealersNameAndAddress()
+        Exec("insert into OutStanding (CusCode,Amount,RecIss,BillNo,RDate,RecIssNo,De) values (5,500,'R','SA12-252','" & Today.ToString("dd/MMM/yyyy") & "',12,'N')", TranDb)
+        Frm.CmdAdd.PerformClick()
+        Frm.CmbParty.Text = Frm.CmbParty.Items(Frm.CmbParty.FindString("RAVI"))
+        Press(Frm.Msf, Keys.P)
+        Dim Printed = File.ReadAllText(Path.Combine(SKCurDir, "OutStandPrint.txt"))
+        For Each Part In {Dealer(0), Dealer(1) & ", " & Dealer(2) & ",", Dealer(3) & ", " & Dealer(4), "PHONE: " & Dealer(5), "RAVI GASES", "Total Receipts", "500.00"}
+            Assert.Contains(Part, Printed)
+        Next
+    End Sub
+
     <Fact>
     Public Sub AnItemLineIsAddedEditedAndDeletedBeforeSaving()
         Assert.Equal("Do You Want Save|No Record Save", Entry("500", "No"))
@@ -122,7 +165,7 @@ Public Class FrmSparesSalesTests
             Assert.Equal("Lazer|Do You Want Print", String.Join("|", Box.Messages))
         End Using
         Dim Bill = File.ReadAllText(Path.Combine(SKCurDir, "SupSales.txt"))
-        For Each Part In {"RAVI GASES", "Inv.No: 8", "VALVE", "TOTAL : Rs.     1180.00"}
+        For Each Part In {Dealer(0), Dealer(1) & ", " & Dealer(2) & ",", "RAVI GASES", "Inv.No: 8", "VALVE", "TOTAL : Rs.     1180.00"}
             Assert.Contains(Part, Bill)
         Next
     End Sub

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports RENRIVIK
 
-''' <summary>MainForm's jobs: login, exit, year selection, clear, the view list and the menus.</summary>
+''' <summary>MainForm's jobs: login, exit, clear, the view list and the menus.</summary>
 Public Class MainFormTests
     Private ReadOnly Main As MainForm = RENRIVIK.My.MyProject.Forms.MainForm
 
@@ -77,6 +77,7 @@ Public Class MainFormTests
         Dim Action As String = Environment.GetEnvironmentVariable("RENRIVIK_CHILD")
         If Action Is Nothing Then Return
         conset.SKCurDir = Environment.GetEnvironmentVariable("RENRIVIK_CHILD_DIR")
+        conset.compcode = CompCode : conset.FrDate = "01/Apr/" & YearFrom : conset.ToDate = "31/Mar/" & (YearFrom + 1)
         conset.consett()
         Main.lblUserCode.Text = "7"
         Main.lblUserName.Text = "RAVI"
@@ -134,20 +135,6 @@ Public Class MainFormTests
         Dim Expiry As String = RunChild("Expiry")
         Assert.Contains("MESSAGE: License Expired", Expiry)
         Assert.DoesNotContain("NOT ENDED", Expiry)
-    End Sub
-
-    <Fact>
-    Public Sub YearSelectionSetsTheYearAndWritesYearTxt()
-        With RENRIVIK.My.MyProject.Forms.frmSKSUNMAIN
-            Main.MnuYearSelect.PerformClick()
-            Assert.True(.DtpFrDate.Visible)
-            .DtpFrDate.Value = #4/1/2025#
-            .DtpToDate.Value = #3/31/2026#
-            .CmdYearOk.PerformClick()
-        End With
-        Assert.Equal("01/Apr/2025", conset.FrDate)
-        Assert.Equal("31/Mar/2026", conset.ToDate)
-        Assert.Contains("TO DATE    :31/Mar/2026", File.ReadAllText(Path.Combine(conset.SKCurDir, "YEAR.TXT")))
     End Sub
 
     <Fact>

@@ -14,6 +14,9 @@ Public Module TestEnv
     Public Const CompCode As String = "SRR24", MainDb As String = "SRR24MAIN"
     Public ReadOnly YearFrom As Integer = Year(Today) - IIf(Month(Today) < 4, 1, 0)
     Public ReadOnly TranDb As String = CompCode & Format(YearFrom Mod 100, "00") & Format((YearFrom + 1) Mod 100, "00")
+    Public ReadOnly LastYearDb As String = CompCode & Format((YearFrom - 1) Mod 100, "00") & Format(YearFrom Mod 100, "00")
+    ' The dealer of COMPANY.TXT: name, address lines 1 and 2, area, city and phone.
+    Public ReadOnly Dealer As String() = {"SRI RAM GAS AGENCIES", "14 MILL STREET", "NEAR BUS STAND", "GANDHI NAGAR", "ERODE", "0424 2255660"}
     Private Server As SqlServer.TdsServer
 
     ''' <summary>Starts the stand-in once and (re)sets the session as a logged-in operator would have it.</summary>
@@ -27,12 +30,16 @@ Public Module TestEnv
             Directory.CreateDirectory(Work)
             Server = New SqlServer.TdsServer(0, Path.Combine(Work, "data"),
                 MainDb & "=" & Path.Combine(Root, "src", "Schema", "MAINDB.sql"),
-                TranDb & "=" & Path.Combine(Root, "src", "Schema", "TRANDB.sql"))
+                TranDb & "=" & Path.Combine(Root, "src", "Schema", "TRANDB.sql"), LastYearDb & "=" & Path.Combine(Root, "src", "Schema", "TRANDB.sql"))
             Server.Start()
-            File.WriteAllLines(Path.Combine(Work, "SERVER.TXT"), {"SERVER     :127.0.0.1," & Server.Port, "MAINDB     :" & MainDb, "TRANDB     :" & TranDb, "USER       :sa", "PASSWORD   :test"})
+            File.WriteAllLines(Path.Combine(Work, "SERVER.TXT"), {"SERVER     :127.0.0.1," & Server.Port, "MAINDB     :" & MainDb, "USER       :sa", "PASSWORD   :test"})
+            File.WriteAllLines(Path.Combine(Work, "COMPANY.TXT"), {"NAME       :" & Dealer(0), "ADDRESS 1  :" & Dealer(1), "ADDRESS 2  :" & Dealer(2), "AREA       :" & Dealer(3), "CITY       :" & Dealer(4), "PHONE      :" & Dealer(5)})
             File.WriteAllLines(Path.Combine(Work, "YEAR.TXT"), {"FROM DATE  :01/Apr/" & YearFrom, "TO DATE    :31/Mar/" & (YearFrom + 1), "FOLDER     :" & Work})
             Directory.SetCurrentDirectory(Work)
             RENRIVIK.conset.SKCurDir = Work
+            RENRIVIK.conset.compcode = CompCode
+            RENRIVIK.conset.FrDate = "01/Apr/" & YearFrom
+            RENRIVIK.conset.ToDate = "31/Mar/" & (YearFrom + 1)
             RENRIVIK.conset.consett()
             ' The session first (Start again, now past this block), then the install as a user runs it.
             Start()
