@@ -38,7 +38,7 @@ Partial Public Class MainForm
         End If
         ' A fresh instance is started minimised from the application folder, then End stops this
         ' process at once, so the new instance takes over.
-        Shell(SKCurDir & "\RENRIVIK.EXE", AppWinStyle.MinimizedFocus)
+        Shell(SKCurDir & "/RENRIVIK.EXE", AppWinStyle.MinimizedFocus)
         End
         lblUserCode.Text = 0
         lblUserName.Text = ""

@@ -206,7 +206,7 @@ Partial Public Class MainForm
         Process.Start(SKCurDir + "/SKUPDATE.Exe", "ONLINE").WaitForExit()
         ' Starts a new minimized instance before the End that follows, so both processes briefly
         ' exist together. End stops this one at once, and its forms' closing events do not run.
-        Shell(SKCurDir + "\RENRIVIK.EXE", AppWinStyle.MinimizedFocus)
+        Shell(SKCurDir + "/RENRIVIK.EXE", AppWinStyle.MinimizedFocus)
         End
     End Sub
 
@@ -214,7 +214,7 @@ Partial Public Class MainForm
         ' Same as the online update link, but the updater gets an empty argument. It is still
         ' awaited, then a new instance starts and this one ends.
         Process.Start(SKCurDir + "/SKUPDATE.Exe", "").WaitForExit()
-        Shell(SKCurDir + "\RENRIVIK.EXE", AppWinStyle.MinimizedFocus)
+        Shell(SKCurDir + "/RENRIVIK.EXE", AppWinStyle.MinimizedFocus)
         End
     End Sub
 #End Region

@@ -379,6 +379,7 @@ Partial Class MainForm
         'MnuPurchaseOrder
         '
         Me.MnuPurchaseOrder.Index = 30
+        Me.MnuPurchaseOrder.Tag = "MnuPurchaseOrder"
         Me.MnuPurchaseOrder.Text = "PURCHASE ORDER"
         '
         'MenuItem29

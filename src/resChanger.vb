@@ -29,7 +29,7 @@ Public Module resChanger
     End Sub
 
     Private Sub SetVisible(ByVal Item As MenuItem, ByVal Hidden As List(Of String))
-        Item.Visible = Not Hidden.Contains(UCase(Trim(Item.Tag & "")))
+        If Hidden.Contains(UCase(Trim(Item.Tag & ""))) Then Item.Visible = False
         For Each SubItem As MenuItem In Item.MenuItems
             SetVisible(SubItem, Hidden)
         Next

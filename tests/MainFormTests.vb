@@ -77,9 +77,16 @@ Public Class MainFormTests
         Dim Action As String = Environment.GetEnvironmentVariable("RENRIVIK_CHILD")
         If Action Is Nothing Then Return
         conset.SKCurDir = Environment.GetEnvironmentVariable("RENRIVIK_CHILD_DIR")
+        Directory.SetCurrentDirectory(conset.SKCurDir)
         conset.consett()
         Main.lblUserCode.Text = "7"
         Main.lblUserName.Text = "RAVI"
+        ' The program in its working folder with the files it loads, as ./start puts it there.
+        For Each Dll As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.dll")
+            File.Copy(Dll, Path.Combine(conset.SKCurDir, Path.GetFileName(Dll)), True)
+        Next
+        File.Copy(GetType(MainForm).Assembly.Location, Path.Combine(conset.SKCurDir, "RENRIVIK.EXE"), True)
+        File.Copy(GetType(MainForm).Assembly.Location & ".config", Path.Combine(conset.SKCurDir, "RENRIVIK.EXE.config"), True)
         Using New Dialogs()
             Select Case Action
                 Case "Licence"
@@ -116,14 +123,18 @@ Public Class MainFormTests
     Public Sub LogoutLogsItAndUnlocksTheOperator()
         Operator7()
         Exec("update Operator set Lok='Y'")
-        RunChild("MnuLogin")
+        ' The new instance, started from the working folder, fails in its Load there (no jewellers.txt)
+        ' and ends at its timer's first tick (no server date).
+        Assert.Contains(Path.Combine(conset.SKCurDir, "jewellers.txt"), RunChild("MnuLogin"))
         Assert.Equal("", Rows("select Lok from Operator where Oper_Code=7").Rows(0)(0))
         Assert.Equal("O", Rows("select INOUT from OperatorLog where Oper_Code=7 and Remarks='LOGOUT'").Rows(0)(0))
     End Sub
 
     <Fact>
     Public Sub TheUpdateLinkRunsTheUpdater()
-        Assert.Contains("No update service exists here", RunChild("Update"))
+        Dim Output As String = RunChild("Update")
+        Assert.Contains("No update service exists here", Output)
+        Assert.Contains(Path.Combine(conset.SKCurDir, "jewellers.txt"), Output)
     End Sub
 
     <Fact>
@@ -189,5 +200,48 @@ Public Class MainFormTests
         OnKey.Invoke(Main, {Main.DataProduct, New KeyEventArgs(Keys.Enter)})
         Assert.True(RENRIVIK.My.MyProject.Forms.frmarea.Visible)
         Assert.Equal("AREA MASTER", RENRIVIK.My.MyProject.Forms.frmarea.Text)
+    End Sub
+
+    <Fact>
+    Public Sub MenuRightsAreReadOnAMainDatabaseTheInstallHasNotRunOn()
+        Dim Fresh As New SqlServer.TdsServer(0, Path.Combine(conset.SKCurDir, "fresh"), MainDb & "=" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../src/Schema/MAINDB.sql"))
+        Dim Kept As String = conset.MainStr
+        Fresh.Start()
+        conset.MainStr = Text.RegularExpressions.Regex.Replace(Kept, ",\d+;", "," & Fresh.Port & ";")
+        Try
+            resChanger.MenuVisible(7)
+            Assert.False(conset.SKAccess("SK20", 7))
+        Finally
+            conset.MainStr = Kept
+            Fresh.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MenuRightsHideOnlyWhatTheOperatorsRowsHide()
+        Exec("delete from SecurityMast")
+        Exec("insert into SecurityMast (Oper_Code,ControlCode,Visible,Active) values (7,'MnuDayBook','N','Y')")
+        Try
+            resChanger.MenuVisible(7)
+            Assert.False(Main.MnuDayBook.Visible)
+            Assert.False(Main.MnuCylinderRemarks.Visible)
+        Finally
+            Exec("delete from SecurityMast")
+            Main.MnuDayBook.Visible = True
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ThePurchaseOrderRowReopensFrmPOOnDoubleClick()
+        conset.VFrmPurchaseOrder = False
+        Exec("delete from ViewMaster")
+        Using New Dialogs()
+            Main.MnuPurchaseOrder.PerformClick()
+            RENRIVIK.My.MyProject.Forms.FrmPO.Close()
+            Main.DataProduct.CurrentCell = Main.DataProduct.Rows(0).Cells(0)
+            GetType(MainForm).GetMethod("DataProduct_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, {Main.DataProduct, EventArgs.Empty})
+        End Using
+        Assert.True(RENRIVIK.My.MyProject.Forms.FrmPO.Visible)
+        RENRIVIK.My.MyProject.Forms.FrmPO.Close()
     End Sub
 End Class

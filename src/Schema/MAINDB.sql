@@ -43,6 +43,11 @@ GO
 create table TagType (Rno int identity(1,1), Type varchar(30), Active varchar(1), TagTypeCode int,
   HSNCodeG varchar(20), CategoryG varchar(10))
 GO
+-- SecurityMast's columns that MainForm.Load and the login read (resChanger.MenuVisible, conset.SKAccess)
+-- before the install can be reached; the install adds the rest.
+create table SecurityMast (Rno int identity(1,1), Oper_Code decimal(20,5), ControlCode varchar(100), Visible varchar(1),
+  Access varchar(1), Active varchar(1))
+GO
 create table SubProduct (Rno int identity(1,1), Taged varchar(1), LBillDate datetime, Transfered varchar(1))
 GO
 create table CylinderRateMaster (Rno int identity(1,1), FrDate datetime)
