@@ -253,11 +253,13 @@ Public Module conset
 
     ''' <summary>
     ''' Interaction.Shell where no cmd.exe can start a batch file (.bat): its lines are done here as
-    ''' cmd does them (cd, del; echo, exit and a bare quoted path change nothing). Other programs and
-    ''' other batch lines go to Interaction.Shell.
+    ''' cmd does them (cd, del; echo, exit and a bare quoted path change nothing). Other programs (their
+    ''' backslashes made /, as Mono starts them from the folder of the path it is given) and other batch
+    ''' lines go to Interaction.Shell.
     ''' </summary>
     Public Function Shell(ByVal PathName As String, Optional ByVal Style As AppWinStyle = AppWinStyle.MinimizedFocus) As Integer
-        If Not LCase(Trim(PathName)).EndsWith(".bat") OrElse IO.Path.DirectorySeparatorChar = "\"c Then Return Interaction.Shell(PathName, Style)
+        If IO.Path.DirectorySeparatorChar = "\"c Then Return Interaction.Shell(PathName, Style)
+        If Not LCase(Trim(PathName)).EndsWith(".bat") Then Return Interaction.Shell(PathName.Replace("\"c, "/"c), Style)
         Dim Folder As String = CurDir()
         For Each Line As String In IO.File.ReadAllLines(PathName.Replace("\"c, "/"c))
             Dim Cmd As String = LCase(Trim(Line))
