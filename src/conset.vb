@@ -234,8 +234,8 @@ Public Module conset
 
     ''' <summary>
     ''' Interaction.Shell where no cmd.exe can start a batch file (.bat): its lines are done here as
-    ''' cmd does them (cd, del; echo, exit and a bare quoted path change nothing). Other programs and
-    ''' other batch lines go to Interaction.Shell.
+    ''' cmd does them (cd, del, type A>B; echo, exit and a bare quoted path change nothing), where B =
+    ''' Prn, the printer, gets A through lp. Other programs and other batch lines go to Interaction.Shell.
     ''' </summary>
     Public Function Shell(ByVal PathName As String, Optional ByVal Style As AppWinStyle = AppWinStyle.MinimizedFocus) As Integer
         If Not LCase(Trim(PathName)).EndsWith(".bat") OrElse IO.Path.DirectorySeparatorChar = "\"c Then Return Interaction.Shell(PathName, Style)
@@ -247,6 +247,15 @@ Public Module conset
             ElseIf Cmd.StartsWith("del ") Then
                 Dim Target As String = IO.Path.Combine(Folder, Mid(Trim(Line), 5).Trim(" "c, """"c).Replace("\"c, "/"c))
                 If IO.File.Exists(Target) Then IO.File.Delete(Target)
+            ElseIf Cmd.StartsWith("type ") AndAlso Cmd.Contains(">") Then
+                Dim Part() As String = Mid(Trim(Line), 6).Split(">"c)
+                Dim Source As String = IO.Path.Combine(Folder, Part(0).Trim(" "c, """"c).Replace("\"c, "/"c))
+                Dim Target As String = Part(1).Trim(" "c, """"c)
+                If LCase(Target) = "prn" Then
+                    Process.Start(New ProcessStartInfo("lp", "-s """ & Source & """") With {.UseShellExecute = False})
+                Else
+                    IO.File.Copy(Source, IO.Path.Combine(Folder, Target.Replace("\"c, "/"c)), True)
+                End If
             ElseIf Not (Cmd.StartsWith("@") OrElse Cmd.StartsWith("echo") OrElse Cmd = "exit" OrElse Cmd.StartsWith("""")) Then
                 Interaction.Shell(Line, Style)
             End If

@@ -69,9 +69,9 @@ Public Class FrmCylinderHistroyTests
     <Fact>
     Public Sub PSendsTheGridToThePrinter()
         F.CmdView.PerformClick()
-        Using Box As New Dialogs()
+        Using Box As New Dialogs(), Print As New CommonBox("")
             Press(F.Msf, Keys.P)
-            Assert.Equal("No printers are installed.", String.Join("|", Box.Messages))
+            Assert.Empty(Box.Messages)
         End Using
         Assert.Equal("CYLINDERHISTORY", F.Msf.PrintParameters.PrintDocument.DocumentName)
     End Sub

@@ -130,6 +130,33 @@ Public Class FrmGasInvoiceTests
         Assert.Equal("CR", Rows("select BillType from GasSales", TranDb).Rows(0)(0))
     End Sub
 
+    ' Yes to "Do You Want Print" after the save, then the text bill: its batch file's "type ...>Prn"
+    ' sends SupSales.txt to the printer (CUPS' PDF printer, a PDF in ~/PDF a moment later) and the
+    ' screen is cleared for the next invoice.
+    <Fact>
+    Public Sub PrintsTheTextBillAfterSaving()
+        Data()
+        Dim F = Open()
+        Dim Since As Date = Now
+        Using Box As New Dialogs("Yes", "OK", "Yes", "No", "No", "Yes", "No")
+            ImportDc(F)
+            Press(F.TxtTotal, Keys.Enter)
+            Assert.Equal({"Do You Want Save", "Sales No : 1", "Do You Want Print", "Do You Want Print in Cupe Meter", "Lazer", "Do You Want Print", "Do You Want Print"}, Box.Messages)
+        End Using
+        Assert.Equal({1, 1}, {F.Msf.Rows.Count, Rows("select distinct RecIssNo from GasSales", TranDb).Rows.Count})
+        Dim Bill As String = ""
+        Dim Until As Date = Now.AddSeconds(60)
+        Do Until Bill.Contains("TOTAL : Rs.") OrElse Now > Until
+            Threading.Thread.Sleep(500)
+            For Each Pdf In New DirectoryInfo(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")).GetFiles("SupSales*.pdf").Where(Function(i) i.LastWriteTime >= Since)
+                Bill = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & Pdf.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+            Next
+        Loop
+        For Each Part In {"ABC WELDING", "D TYPE-OXYGEN", "TOTAL : Rs.", "590.00"}
+            Assert.Contains(Part, Bill)
+        Next
+    End Sub
+
     <Fact>
     Public Sub RefusesAnInvoiceWithoutAPartyOrWithoutItems()
         Data()
@@ -184,7 +211,7 @@ Public Class FrmGasInvoiceTests
     End Sub
 
     ' The copies are declined: SKPrint's page (with the amount in words) cannot be drawn here, as
-    ' Mono's page settings want an installed printer.
+    ' Mono's PictureBox.Load does not map the logo's backslash path.
     <Fact>
     Public Sub PrintsTheLaserBillsLinesAndSerials()
         Data()
@@ -245,7 +272,8 @@ Public Class FrmGasInvoiceTests
     End Sub
 End Class
 
-' Answers the common dialogs a job opens: Save As gets the file name given and Save, Print gets OK.
+' Answers the common dialogs a job opens: Save As gets the file name given and Save, Print and Page
+' Setup get OK, a print preview is closed.
 Friend Class CommonBox
     Implements IDisposable
     Private ReadOnly FileName As String
@@ -265,6 +293,9 @@ Friend Class CommonBox
             Else
                 Buttons.First(Function(b) b.Text = "OK").PerformClick()
             End If
+        Next
+        For Each Preview In Application.OpenForms.OfType(Of PrintPreviewDialog)().Where(Function(w) w.Visible).ToList()
+            Preview.Close()
         Next
     End Sub
 

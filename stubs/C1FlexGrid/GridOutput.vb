@@ -42,8 +42,18 @@ Partial Public Class C1FlexGrid
             End Using
         End If
         If (flags And PrintGridFlags.ShowPreviewDialog) <> 0 Then
+            Dim controller As PrintController = pd.PrintController
             Using d As New PrintPreviewDialog()
                 d.Document = pd
+                ' Mono's preview leaves its Print button undone (Windows' prints) and its own
+                ' PrintController on the document: here the button prints with the document's own.
+                For Each bar As ToolBar In d.Controls.OfType(Of ToolBar)()
+                    AddHandler bar.ButtonClick, Sub(s, e)
+                                                    If e.Button.ToolTipText <> "Print" Then Return
+                                                    pd.PrintController = controller
+                                                    pd.Print()
+                                                End Sub
+                Next
                 d.ShowDialog()
             End Using
             Return
@@ -74,7 +84,10 @@ Public Class GridPrinter
     End Sub
 
     Private Sub PrintPage(sender As Object, e As PrintPageEventArgs)
-        Dim g As Graphics = e.Graphics, m As Rectangle = e.MarginBounds
+        ' Drawn in points: Mono's printer Graphics places text in points whatever the page unit.
+        Dim g As Graphics = e.Graphics, p As Rectangle = e.MarginBounds
+        g.PageUnit = GraphicsUnit.Point
+        Dim m As New RectangleF(p.X * 0.72F, p.Y * 0.72F, p.Width * 0.72F, p.Height * 0.72F)
         Dim font As Font = Grid.Font
         Dim band As Single = font.GetHeight(g) * 1.5F
         Dim cols As New List(Of Integer)
