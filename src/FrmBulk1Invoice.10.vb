@@ -9,6 +9,7 @@ Partial Public Class FrmBulk1Invoice
     ''' are redrawn on every page.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintUnits(e.Graphics)
         Dim sf As New StringFormat()
         sf.Alignment = StringAlignment.Near
         Dim sfRight As New StringFormat()
@@ -129,7 +130,7 @@ Partial Public Class FrmBulk1Invoice
 
         ' PictureBox.Load reads the file again on every page, and a missing Logo.jpg throws and
         ' stops printing.
-        PhotoLogo.Load(SKCurDir & "\Logo.jpg")
+        LoadPicture(PhotoLogo, SKCurDir & "\Logo.jpg")
 
         e.Graphics.DrawImage(PhotoLogo.Image, ColJump + 50, y * 20 + Colgap + 20, 120, 70)
 
@@ -986,7 +987,7 @@ Partial Public Class FrmBulk1Invoice
         e.Graphics.DrawString(LPrint, pfmiddle, Brushes.Black, m_rectPrintingArea, sf)
         ' Sign.jpg is loaded only on the page that holds the bank block, and a missing file throws
         ' there.
-        PhotoSign.Load(SKCurDir & "\Sign.jpg")
+        LoadPicture(PhotoSign, SKCurDir & "\Sign.jpg")
         e.Graphics.DrawImage(PhotoSign.Image, ColJump + 610, y * 20 + Colgap - 10, 100, 100)
         y = y + 1
         LPrint = "BANK NAME"

@@ -15,6 +15,7 @@ Partial Public Class FrmBulkInvoice
     ''' first page.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintUnits(e.Graphics)
         Dim Amt As Double, Amta As Double, NameT As String, Year As String, Tran_Date As Date
         ' FP aligns left for labels, FP1 aligns right for amounts so their decimals line up, and
         ' fc centres headings.
@@ -138,7 +139,7 @@ Partial Public Class FrmBulkInvoice
         po = New Pen(Color.Black, 2)
         Dim ImageSize1 As New Rectangle(30, 38, 120, 70)
         ' Logo.jpg is loaded from SKCurDir on every page, and Load throws if the file is missing.
-        PhotoLogo.Load(SKCurDir & "\Logo.jpg")
+        LoadPicture(PhotoLogo, SKCurDir & "\Logo.jpg")
         e.Graphics.DrawImage(PhotoLogo.Image, X + 50, RowNo * 20 + Y + 20, 120, 70)
 
         Strs = "EXAMPLE GAS AGENCY"
@@ -886,7 +887,7 @@ Partial Public Class FrmBulkInvoice
                 e.Graphics.DrawString(Strs, F10, Brushes.Black, rec, FP)
                 ' Sign.jpg must exist in SKCurDir, and it is drawn 100 by 100 to the right of the
                 ' bank lines.
-                PhotoSign.Load(SKCurDir & "\Sign.jpg")
+                LoadPicture(PhotoSign, SKCurDir & "\Sign.jpg")
                 e.Graphics.DrawImage(PhotoSign.Image, X + 610, (RowNo) * 20 + Y - 10, 100, 100)
                 RowNo = RowNo + 1
                 Strs = "BANK NAME"

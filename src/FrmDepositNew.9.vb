@@ -14,6 +14,7 @@ Partial Public Class FrmDepositNew
     ''' amounts and footer by row index.
     ''' </summary>
     Private Sub SKPrint_PrintPage(sender As Object, e As PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintUnits(e.Graphics)
 
         Dim count As Integer
         Dim myPen As Pen
@@ -154,7 +155,7 @@ Partial Public Class FrmDepositNew
         Dim rec As New Rectangle(30, 38, 120, 70)
         ' The logo is reloaded from Logo.jpg on every page, and a missing file throws. It is drawn
         ' 120 by 70 at x = 45, y = 30.
-        PhotoLogo.Load(SKCurDir & "\Logo.jpg")
+        LoadPicture(PhotoLogo, SKCurDir & "\Logo.jpg")
         e.Graphics.DrawImage(PhotoLogo.Image, BodLeft + 50, count * 20 + BodRight + 20, 120, 70)
         TmpStr = ("SAMPLE GAS AGENCY")
         NewRect = New RectangleF(BodLeft + 10, (count * 20) + BodTop + 0, 789, 30)
@@ -571,7 +572,7 @@ Partial Public Class FrmDepositNew
         count = count + 1
         TmpStr = ("the cylinders in good condition.")
         e.Graphics.DrawString(TmpStr, P1Font, Brushes.Black, BodLeft + 15, (count * 20 + BodRight), StringFormat.GenericTypographic)
-        PhotoSign.Load(SKCurDir & "\Sign.jpg")
+        LoadPicture(PhotoSign, SKCurDir & "\Sign.jpg")
         ' The signature is drawn 100 by 100 at y = 50 * 20 + 10 - 10 = 1000. It ends at 1100,
         ' inside the frame bottom at 1120.
         e.Graphics.DrawImage(PhotoSign.Image, BodLeft + 610, (count * 20 + BodRight) - 10, 100, 100)

@@ -11,6 +11,7 @@ Partial Public Class FrmGas1Invoice
     ''' pages and must be cleared before an invoice's first page.
     ''' </summary>
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintUnits(e.Graphics)
         Dim IssueDate As DateTime
         Dim RecIssNo1, RefNo1 As Double
         Dim LinesPerPage As Integer
@@ -115,7 +116,7 @@ Partial Public Class FrmGas1Invoice
         Y = 0
         C1Pen = New Pen(Color.Black, 2)
         SelRect = New Rectangle(30, 38, 120, 70)
-        PhotoLogo.Load(SKCurDir & "\Logo.jpg")
+        LoadPicture(PhotoLogo, SKCurDir & "\Logo.jpg")
         ' Logo.jpg and Sign.jpg are loaded from SKCurDir on every page. The logo sits at x 45, y
         ' 30, 120 by 70, at the left of the centred caption row.
         e.Graphics.DrawImage(PhotoLogo.Image, DiscLine + 50, Y * 20 + ToPrn + 20, 120, 70)
@@ -914,7 +915,7 @@ Partial Public Class FrmGas1Invoice
         RectF = New RectangleF(DiscLine + 10 + 5 + 135, Fontsize + 0 + (Y * 20), 250, 15)
         e.Graphics.DrawString(ReportCaption, PrintFont3, Brushes.Black, RectF, Format2)
 
-        PhotoSign.Load(SKCurDir & "\Sign.jpg")
+        LoadPicture(PhotoSign, SKCurDir & "\Sign.jpg")
         ' Signature image, 100 square, placed from 50*20+10-10 = 1000 down to 1100, beside rows 50
         ' to 54.
         e.Graphics.DrawImage(PhotoSign.Image, DiscLine + 610, Y * 20 + ToPrn - 10, 100, 100)

@@ -10,6 +10,7 @@ Partial Public Class FrmGasInvoice
     ''' must start from zero for each new print job.
     ''' </summary>
     Private Sub SKPrint_PrintPage(sender As Object, e As PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintUnits(e.Graphics)
 
         Dim portrait As Boolean
         Dim ary As String() = New String(5) {}
@@ -126,7 +127,7 @@ Partial Public Class FrmGasInvoice
 
         ' PictureBox.Load throws when the file is missing, and the logo is read again on every
         ' page.
-        PhotoLogo.Load(conset.SKCurDir & "\Logo.jpg")
+        LoadPicture(PhotoLogo, conset.SKCurDir & "\Logo.jpg")
         e.Graphics.DrawImage(PhotoLogo.Image, voyy + 50, J * extra + voy + 20, 120, 70)
 
         ShowProduct = "NORTHSTAR FUELS"
@@ -943,7 +944,7 @@ Partial Public Class FrmGasInvoice
         e.Graphics.DrawString(ShowProduct, font10, Brushes.Black, recDes, fnword)
 
         ' As with the logo, Sign.jpg must exist and is read again on every page.
-        PhotoSign.Load(conset.SKCurDir & "\Sign.jpg")
+        LoadPicture(PhotoSign, conset.SKCurDir & "\Sign.jpg")
         e.Graphics.DrawImage(PhotoSign.Image, voyy + 610, J * extra + voy - 10, 100, 100)
 
         J = J + 1

@@ -9,6 +9,7 @@ Partial Public Class FrmRentalCharges
     ''' is left False.
     ''' </summary>
     Private Sub SKPrint_PrintPage(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintUnits(e.Graphics)
         Dim Str As New StringFormat()
         Str.Alignment = StringAlignment.Near
 
@@ -172,7 +173,7 @@ Partial Public Class FrmRentalCharges
 
         Dim rect1 As Rectangle
         rect1 = New Rectangle(30, 38, 120, 70)
-        PhotoLogo.Load(SKCurDir & "\Logo.jpg")
+        LoadPicture(PhotoLogo, SKCurDir & "\Logo.jpg")
 
         ' The logo is drawn at x 45, y 30, size 120 by 70. Load raises an error if Logo.jpg is
         ' missing.
@@ -875,7 +876,7 @@ Partial Public Class FrmRentalCharges
         e.Graphics.DrawString(TitName, SmFont, Brushes.Black, X, Str)
 
 
-        PhotoSign.Load(SKCurDir & "\Sign.jpg")
+        LoadPicture(PhotoSign, SKCurDir & "\Sign.jpg")
 
         ' The signature image spans y 1000 to 1100, inside the bottom border at 1120. Load raises
         ' an error if Sign.jpg is missing.

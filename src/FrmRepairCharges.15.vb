@@ -12,6 +12,7 @@ Partial Public Class FrmRepairCharges
     ''' </summary> 
  
     Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        PrintUnits(e.Graphics)
         Dim ADate As Date
         Dim refno As Double, RecIssNo As Double
         Dim PF As New System.Drawing.StringFormat
@@ -118,7 +119,7 @@ Partial Public Class FrmRepairCharges
         Dim Rect1 As New Rectangle(30, 38, 120, 70)
         ' The image is loaded from disk on every page, so a missing Logo.jpg in SKCurDir stops the
         ' print with an exception.
-        PhotoLogo.Load(SKCurDir & "\Logo.jpg")
+        LoadPicture(PhotoLogo, SKCurDir & "\Logo.jpg")
         e.Graphics.DrawImage(PhotoLogo.Image, LeftMargin + 50, i * 20 + yPos + 20, 120, 70)
         PrnHead = "SAMPLE GASES"
         PrintLine = New RectangleF(LeftMargin + 10, i * 20 + TopMargin + 0, 789, 30)
@@ -762,7 +763,7 @@ Partial Public Class FrmRepairCharges
         e.Graphics.DrawString(PrnHead, Entry4, Brushes.Black, PrintLine, PF)
         ' The signature starts 10 units above this row and is 100 units high, so it covers the
         ' rows below it. A missing Sign.jpg stops the print like the logo does.
-        PhotoSign.Load(SKCurDir & "\Sign.jpg")
+        LoadPicture(PhotoSign, SKCurDir & "\Sign.jpg")
         e.Graphics.DrawImage(PhotoSign.Image, LeftMargin + 610, i * 20 + yPos - 10, 100, 100)
 
 

@@ -9,6 +9,7 @@ Partial Public Class FrmSparesSales
     Private Sub SKPrint_PrintPage(ByVal sender As Object,
                                   ByVal e As System.Drawing.Printing.PrintPageEventArgs) _
         Handles SKPrint.PrintPage
+        PrintUnits(e.Graphics)
         Dim newFont, smallFont, tinyFont As System.Drawing.Font
         Dim Linmar As Date
         Dim ToFDate, FrmFDate As Double
@@ -113,7 +114,7 @@ Partial Public Class FrmSparesSales
         PgCnt = 0
         ' The logo is reloaded from SKCurDir on every page. A missing Logo.jpg throws and stops
         ' the page.
-        PhotoLogo.Load(SKCurDir & "\Logo.jpg")
+        LoadPicture(PhotoLogo, SKCurDir & "\Logo.jpg")
         ' At row 0 the logo sits at (45, 30), size 120 by 70, to the left of the centred company
         ' name.
         e.Graphics.DrawImage(PhotoLogo.Image, curX + 50, PgCnt * LineHgt + curY + 20, 120, 70)
@@ -701,7 +702,7 @@ Partial Public Class FrmSparesSales
 
         ' The signature image is reloaded each page and drawn at x = 605, y = 50 * 20 + 10 - 10 =
         ' 1000, size 100 by 100. A missing Sign.jpg throws here.
-        PhotoSign.Load(SKCurDir & "\Sign.jpg")
+        LoadPicture(PhotoSign, SKCurDir & "\Sign.jpg")
         e.Graphics.DrawImage(PhotoSign.Image, curX + 610, PgCnt * LineHgt + curY - 10, 100, 100) 'X,Y,Width,Height
 
 

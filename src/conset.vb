@@ -295,4 +295,15 @@ Public Module conset
             Box.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(FileName)))
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Sets a printed page's Graphics up so that the bills, drawn in the page unit Display (1/100
+    ''' inch), land as on Windows: Mono's printer Graphics places text in points whatever the page
+    ''' unit, so the page is drawn in points scaled by 72/100, text and lines alike.
+    ''' </summary>
+    Public Sub PrintUnits(ByVal G As Graphics)
+        If IO.Path.DirectorySeparatorChar = "\"c Then Exit Sub
+        G.PageUnit = GraphicsUnit.Point
+        G.Transform = New Drawing2D.Matrix(0.72, 0, 0, 0.72, 0, 0)
+    End Sub
 End Module

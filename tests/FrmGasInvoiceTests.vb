@@ -144,18 +144,44 @@ Public Class FrmGasInvoiceTests
             Assert.Equal({"Do You Want Save", "Sales No : 1", "Do You Want Print", "Do You Want Print in Cupe Meter", "Lazer", "Do You Want Print", "Do You Want Print"}, Box.Messages)
         End Using
         Assert.Equal({1, 1}, {F.Msf.Rows.Count, Rows("select distinct RecIssNo from GasSales", TranDb).Rows.Count})
-        Dim Bill As String = ""
-        Dim Until As Date = Now.AddSeconds(60)
-        Do Until Bill.Contains("TOTAL : Rs.") OrElse Now > Until
-            Threading.Thread.Sleep(500)
-            For Each Pdf In New DirectoryInfo(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")).GetFiles("SupSales*.pdf").Where(Function(i) i.LastWriteTime >= Since)
-                Bill = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & Pdf.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
-            Next
-        Loop
+        Dim Bill As String = Printed(Since, "TOTAL : Rs.")
         For Each Part In {"ABC WELDING", "D TYPE-OXYGEN", "TOTAL : Rs.", "590.00"}
             Assert.Contains(Part, Bill)
         Next
     End Sub
+
+    ' The same with Yes to "Lazer": SKPrint's page (PrintDocument) goes to the printer, drawn where
+    ' it is on Windows (the frame, the party, the lines and the total all on the page).
+    <Fact>
+    Public Sub PrintsTheLaserBillAfterSaving()
+        Data()
+        Dim F = Open()
+        Dim Since As Date = Now
+        Using Box As New Dialogs("Yes", "OK", "Yes", "No", "Yes", "Yes", "No", "No", "No"), Print As New CommonBox("")
+            ImportDc(F)
+            Press(F.TxtTotal, Keys.Enter)
+            Assert.Equal({"Do You Want Save", "Sales No : 1", "Do You Want Print", "Do You Want Print in Cupe Meter", "Lazer", "Do You Want ORIGINAL Print", "Do You Want DUPLICATE Print", "Do You Want TRIPLICATE Print", "Do You Want EXTRA COPY Print"}, Box.Messages)
+        End Using
+        Assert.Equal(1, F.Msf.Rows.Count)
+        Dim Bill As String = Printed(Since, "ORIGINAL")
+        For Each Part In {"ABC WELDING", "D TYPE-OXYGEN", "CYL-A,CYL-B", "TOTAL AMOUNT", "590.00"}
+            Assert.Contains(Part, Bill)
+        Next
+    End Sub
+
+    ' The text (pdftotext -layout) of the PDF that CUPS' PDF printer writes from Since on holding
+    ' Part; its jobs are asynchronous, so it is waited for, up to a minute.
+    Private Shared Function Printed(ByVal Since As Date, ByVal Part As String) As String
+        Dim Until As Date = Now.AddSeconds(60)
+        Do Until Now > Until
+            Threading.Thread.Sleep(500)
+            For Each Pdf In New DirectoryInfo(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")).GetFiles("*.pdf").Where(Function(i) i.LastWriteTime >= Since)
+                Printed = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", "-layout """ & Pdf.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+                If Printed.Contains(Part) Then Return Printed
+            Next
+        Loop
+        Return ""
+    End Function
 
     <Fact>
     Public Sub RefusesAnInvoiceWithoutAPartyOrWithoutItems()
@@ -210,8 +236,7 @@ Public Class FrmGasInvoiceTests
         Next
     End Sub
 
-    ' The copies are declined: SKPrint's page (with the amount in words) cannot be drawn here, as
-    ' Mono's PictureBox.Load does not map the logo's backslash path.
+    ' The copies are declined: the printed page is PrintsTheLaserBillAfterSaving's.
     <Fact>
     Public Sub PrintsTheLaserBillsLinesAndSerials()
         Data()

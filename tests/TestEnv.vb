@@ -34,6 +34,9 @@ Public Module TestEnv
             Server.Start()
             File.WriteAllLines(Path.Combine(Work, "SERVER.TXT"), {"SERVER     :127.0.0.1," & Server.Port, "MAINDB     :" & MainDb, "USER       :sa", "PASSWORD   :test"})
             File.WriteAllLines(Path.Combine(Work, "COMPANY.TXT"), {"NAME       :" & Dealer(0), "ADDRESS 1  :" & Dealer(1), "ADDRESS 2  :" & Dealer(2), "AREA       :" & Dealer(3), "CITY       :" & Dealer(4), "PHONE      :" & Dealer(5)})
+            For Each Art In {"Logo.jpg", "Sign.jpg"}
+                File.Copy(Path.Combine(Root, "work", Art), Path.Combine(Work, Art))
+            Next
             File.WriteAllLines(Path.Combine(Work, "YEAR.TXT"), {"FROM DATE  :01/Apr/" & YearFrom, "TO DATE    :31/Mar/" & (YearFrom + 1), "FOLDER     :" & Work})
             Directory.SetCurrentDirectory(Work)
             RENRIVIK.conset.SKCurDir = Work
