@@ -322,7 +322,7 @@ Partial Public Class FrmRepairCharges
             PrnHead = ":"
             PrintLine = New RectangleF(LeftMargin + 10 + 5 + 75, TopMargin + 0 + (i * 20), 10, 15)
             e.Graphics.DrawString(PrnHead, Entry10, Brushes.Black, PrintLine, PF)
-            PrnHead = Trim(Trim(Rs.Item("City") & "") & IIf(Trim(Rs.Item("PinCode") & "") = "", "", "-" & Trim(Rs.Item("PinCode") & "")) & " Phone : " & Rs.Item("phone") & IIf(Trim(Rs.Item("Cell")) = "", "", ", " & Rs.Item("cell") & ""))
+            PrnHead = Trim(Trim(Rs.Item("City") & "") & IIf(Trim(Rs.Item("PinCode") & "") = "", "", "-" & Trim(Rs.Item("PinCode") & "")) & " Phone : " & Rs.Item("phone") & IIf(Trim(Rs.Item("Cell") & "") = "", "", ", " & Rs.Item("cell") & ""))
             PrintLine = New RectangleF(LeftMargin + 10 + 5 + 85, TopMargin + 0 + (i * 20), 704, 15)
             e.Graphics.DrawString(PrnHead, Entry10, Brushes.Black, PrintLine, PF)
 
