@@ -50,6 +50,9 @@ Line1:
                     Next
                 Next
                 DataSearch.Visible = False
+                ' Mono moves the cell down after this handler, from the last line into a row it adds
+                ' to the list that the next search loses. With no current cell it stays.
+                DataSearch.CurrentCell = Nothing
                 For I = 0 To DataSearch.Rows.Count - 2
                     If Trim(DataSearch.Item("Sele", I).Value & "") = "Y" Then
                         .Rows.Count = .Rows.Count + 1

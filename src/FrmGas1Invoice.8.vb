@@ -66,6 +66,9 @@ Partial Public Class FrmGas1Invoice
             Next T
 
             DataSearch.Visible = False
+            ' Mono moves the cell down after this handler, from the last line into a row it adds
+            ' to the list that the next search loses. With no current cell it stays.
+            DataSearch.CurrentCell = Nothing
             For T = 0 To DataSearch.Rows.Count - 2
                 If Trim(DataSearch.Item("Sele", T).Value & "") = "Y" Then
 

@@ -44,6 +44,9 @@ NxtStp:
                 Next
                 ' The list is hidden only after the duplicate check passes.
                 DataSearch.Visible = False
+                ' Mono moves the cell down after this handler, from the last line into a row it adds
+                ' to the list that the next search loses. With no current cell it stays.
+                DataSearch.CurrentCell = Nothing
                 For J = 0 To DataSearch.Rows.Count - 2
                     If Trim(DataSearch.Item("Sele", J).Value & "") = "Y" Then
                         .Rows.Count = .Rows.Count + 1

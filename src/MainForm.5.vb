@@ -174,6 +174,9 @@ ERR_HAND:
                 If Not Trim(StrMenuName) = "" Then
                     MenuVisibleShow(lblUserCode.Text)
                 End If
+                ' As in the invoices' DC lists: Mono's move down after this handler would add a
+                ' row that the next ViewSet loses. A screen opened, so ViewSet binds it again.
+                If MenuShow Then .CurrentCell = Nothing
             End With
         End If
     End Sub

@@ -130,6 +130,22 @@ Public Class FrmGasInvoiceTests
         Assert.Equal("CR", Rows("select BillType from GasSales", TranDb).Rows(0)(0))
     End Sub
 
+    ' Mono's DataGridView, on Enter on the DC list's last line, added a row to the list, and the
+    ' next search of the session lost its last DC: a single one gave "No Record Found".
+    <Fact>
+    Public Sub TheNextDcSearchListsEveryDcAfterEnterOnTheListsLastLine()
+        Data()
+        Exec("insert into GasDC (CusCode,RDate,DCNo,BillNo,RefNo,RecIssNo,YearControl,GasName,TypeName,SubCode,ProCode,TagType,Branch,De) values (101,'" & Format(Today, "dd/MMM/yyyy") & "','12','DC2',2,2,'25','OXYGEN','D TYPE',1,5,1,1,'')", TranDb)
+        Dim F = Saved()
+        Using Box As New Dialogs()
+            F.CmbParty.Text = "ABC WELDING`101"
+            F.TxtDcNo.Text = "12"
+            Press(F.TxtDcNo, Keys.Enter)
+            Assert.Empty(Box.Messages)
+        End Using
+        Assert.Equal({"2", "12"}, {F.DataSearch.Rows.Count & "", F.DataSearch(0, 0).Value & ""})
+    End Sub
+
     <Fact>
     Public Sub RefusesAnInvoiceWithoutAPartyOrWithoutItems()
         Data()
