@@ -190,8 +190,8 @@ TrnTag:
                 ' Lok='Y' is what makes other sessions' wait loop keep spinning. The same
                 ' transaction clears it again before commit, and a rollback undoes both the flag
                 ' and the counter update.
-                MainForm.StrSqlT.CommandText = "Update Bcontrol set Lok='Y',PurOrderNo=" & PurOseNo & ",RefNo=" & StrRecNo
-                MainForm.StrSqlT.ExecuteNonQuery()
+                MainForm.StrSqlT.CommandText = "Update Bcontrol set Lok='Y',PurOrderNo=" & PurOseNo & ",RefNo=" & StrRecNo & " where isnull(PurOrderNo,0)=" & (PurOseNo - 1) & " and isnull(RefNo,-1)=" & (StrRecNo - 1)
+                If MainForm.StrSqlT.ExecuteNonQuery() = 0 Then Throw New InvalidOperationException("Another Processing Going ")
             End If
 
             ' A blank name saves the order lines with customer code 0 and writes no customer row.
@@ -515,15 +515,16 @@ TrnAccept:
                     ' retry then jumps back to TrnTag.
                     If Cnt1 = 1 Then TRANS.Rollback()
                     Err.Description = ""
-                    GoTo TrnTag
+                    Resume TrnTag
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If Cnt1 = 1 Then TRANS.Rollback()
                     Exit Sub
                 End If
             End If
             ' Commit is reached only when no error description is pending.
             TRANS.Commit()
+            On Error GoTo PrintFail
             MsgBox("PO No : " & (PurOseNo), MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
             'File Printing 
             FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
@@ -534,6 +535,12 @@ TrnAccept:
             PrintLine(1, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
             FileClose(1)
             If MsgBox("Do You Want Print", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then RecPrint()
+' Both the normal path and a print error reach this label. The order is already committed.
+PrintFail:
+            If Trim(Err.Description) <> "" Then
+                MsgBox(Err.Description)
+                FileClose(1)
+            End If
 
             ' Clicking Add clears the form for the next order after the save and optional print.
             CmdAdd_Click(CmdAdd, SKClick)
