@@ -84,6 +84,7 @@ Partial Public Class FrmBulk1Invoice
         Dim pfCom As New Font("Arial", 14, FontStyle.Bold)
         Dim pfAdd As New Font("Arial", 10, FontStyle.Regular)
         Dim pfComN As New Font("Times New Roman", 22, FontStyle.Bold)
+        p.Dispose()
         p = New Font("Arial", 10, FontStyle.Regular)
         Dim Colgap As Integer = -100
         Dim ColJump As Integer = 75
@@ -127,6 +128,7 @@ Partial Public Class FrmBulk1Invoice
         y = 0
         Dim OvalPen As Pen = New Pen(Color.Black, 2)
         Dim myRectangle As Rectangle = New Rectangle(30, 38, 120, 70)
+        Try
 
         ' PictureBox.Load reads the file again on every page, and a missing Logo.jpg throws and
         ' stops printing.
@@ -479,6 +481,7 @@ Partial Public Class FrmBulk1Invoice
 
         Dim K As Integer
         K = 0
+        p.Dispose()
         p = New Font("Lucida Console", 9, FontStyle.Regular)
 
         'Print The Collection Down
@@ -948,7 +951,7 @@ Partial Public Class FrmBulk1Invoice
         If y > 47 Then
             PresentLine = 0
             e.HasMorePages = True
-            SKPrint.DefaultPageSettings.Landscape = True
+            SKPrint.DefaultPageSettings.Landscape = False
             Exit Sub
         End If
 
@@ -1038,6 +1041,20 @@ Partial Public Class FrmBulk1Invoice
 
         ' Last page, so no further PrintPage call follows.
         e.HasMorePages = False
+        Finally
+            p.Dispose()
+            pf.Dispose()
+            pfBold.Dispose()
+            pfmiddle.Dispose()
+            pfBIG.Dispose()
+            pfHead.Dispose()
+            pfTN.Dispose()
+            pfCom.Dispose()
+            pfAdd.Dispose()
+            pfComN.Dispose()
+            pen.Dispose()
+            OvalPen.Dispose()
+        End Try
 
     End Sub
 
