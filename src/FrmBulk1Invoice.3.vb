@@ -22,7 +22,7 @@ Partial Public Class FrmBulk1Invoice
                     For R As Integer = 1 To .Rows.Count - 1
                         ' Duplicates are matched on SubCode in column 4, not on the serial text.
                         If Val(Trim(.Item(R, 4))) = Val(Trim(RsTemp!SubCode & "")) Then
-                            MsgBox("This Serial_No Already Exist at Line " & R) : TxtSLNo.SelectionStart = 0 : TxtSLNo.SelectionLength = Len(TxtSLNo.Text) : Exit Sub
+                            MsgBox("This Serial_No Already Exist at Line " & R) : RsTemp.Close() : TxtSLNo.SelectionStart = 0 : TxtSLNo.SelectionLength = Len(TxtSLNo.Text) : Exit Sub
                         End If
                     Next
                     ' Columns 0 to 6 hold the line number, serial, type name, gas name, SubCode,
@@ -32,7 +32,7 @@ Partial Public Class FrmBulk1Invoice
                     .Item(.Row, 2) = Trim(RsTemp!TypeName & "") : .Cols(2).TextAlign = TextAlignEnum.LeftCenter
                     .Item(.Row, 3) = Trim(RsTemp!GasName & "") : .Cols(3).TextAlign = TextAlignEnum.LeftCenter
                     .Item(.Row, 4) = Val(Trim(RsTemp!SubCode & "")) : .Item(.Row, 5) = Val(Trim(RsTemp!ProCode & "")) : .Item(.Row, 6) = Val(Trim(RsTemp!TagType & ""))
-                    .TopRow = .Row
+                    RsTemp.Close() : .TopRow = .Row
                     TxtSLNo.Text = "" : TxtSLNo.Focus()
                 End With
             Else
