@@ -51,7 +51,7 @@ Partial Public Class FrmBulk1Invoice
             Exit Sub
         End If
         'Party
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
         'BILL DATE
         If DtpDcDate.Value > MainForm.DtpServerDate.Value Then MsgBox("Not Accept Future Date ") : Exit Sub
         'LINE POPULATE
@@ -152,7 +152,7 @@ Again:
             'AddLines
             With Msf
                 For I = 1 To .Rows.Count - 1
-                    StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                    StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                     StrColumn = StrColumn & "RDate," : StrInsert = StrInsert & ",'" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "',"
                     StrColumn = StrColumn & "DCNo," : StrInsert = StrInsert & "'" & Replace(Trim(.Item(I, 1) & ""), "'", "''") & "',"
                     StrColumn = StrColumn & "DcDate," : StrInsert = StrInsert & "'" & Replace(Format(.Item(I, 17), "dd/MMM/yyyy"), "'", "''") & "',"
@@ -225,30 +225,30 @@ Again:
             Str2 = Str2 & "(Select top 1 SalesCODE from " & conset.MAINDB & ".Dbo.Category with (nolock) where categorycode=D.CategoryCode) Code,"
             Str2 = Str2 & "isnull(sum(isnull(amount,0)),0) Amount,"
             Str2 = Str2 & "ISNULL(sum(ISNULL(weight,0)),0) Wt,0 LessWt,0 NetWt,0 PureWt "
-            Str2 = Str2 & "from " & conset.TRANDB & ".Dbo.Gassales D with (nolock) where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "' and refno=" & RefNo & " and recissno=" & BNO & "  and RecIss='I' and yearcontrol=" & Str & " and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "' group by CusCode,BillType,RecIssNo,Branch,RecIssno,BillNo,CategoryCode"
+            Str2 = Str2 & "from " & conset.TRANDB & ".Dbo.Gassales D with (nolock) where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "' and refno=" & RefNo & " and recissno=" & BNO & "  and RecIss='I' and yearcontrol='" & Str & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "' group by CusCode,BillType,RecIssNo,Branch,RecIssno,BillNo,CategoryCode"
             Str2 = Str2 & " union all "
             Str2 = Str2 & "select (Select top 1 SalTaxCGSTCODE from " & conset.MAINDB & ".Dbo.Category  with (nolock) where categorycode=D.CategoryCode) CGSTCODE,"
             Str2 = Str2 & "(Select top 1 SalTaxSGSTCODE from " & conset.MAINDB & ".Dbo.Category with (nolock)  where categorycode=D.CategoryCode) SGSTCODE,"
             Str2 = Str2 & "(Select top 1 SalTaxIGSTCODE from " & conset.MAINDB & ".Dbo.Category  with (nolock) where categorycode=D.CategoryCode) IGSTCODE,"
             Str2 = Str2 & "Categorycode,'' companyid,BillNo,0 cashcode,'' ServerName,RecIssno,Branch,'R' RecIss,'T' flag,BillType,0 Pcs,ISNULL(CusCode,0) TCusCode,"
             Str2 = Str2 & "(Select top 1 SalTaxCODE from " & conset.MAINDB & ".Dbo.Category with (nolock) where categorycode=D.CategoryCode) Code,isnull(sum(isnull(Tax,0)),0) Amount,0 Wt,0 LessWt,0 NetWt,0 PureWt from " & conset.TRANDB & ".Dbo.Gassales D with (nolock)  where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "'"
-            Str2 = Str2 & " and refno=" & RefNo & "  and recissno=" & BNO & " and RecIss='I' and yearcontrol=" & Str & " and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "' group by CusCode,BillType,RecIssno,Branch,BillNo,CategoryCode"
+            Str2 = Str2 & " and refno=" & RefNo & "  and recissno=" & BNO & " and RecIss='I' and yearcontrol='" & Str & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "' group by CusCode,BillType,RecIssno,Branch,BillNo,CategoryCode"
             Str2 = Str2 & " union all "
             'salesreturn
             Str2 = Str2 & " select (Select top 1 SalRetTaxCGSTCODE from " & conset.MAINDB & ".Dbo.Category with (nolock)  where categorycode=D.CategoryCode) CGSTCODE,"
             Str2 = Str2 & "(Select top 1 SalRetTaxSGSTCODE from " & conset.MAINDB & ".Dbo.Category with (nolock)  where categorycode=D.CategoryCode) SGSTCODE,"
             Str2 = Str2 & "(Select top 1 SalRetTaxIGSTCODE from " & conset.MAINDB & ".Dbo.Category  with (nolock) where categorycode=D.CategoryCode) IGSTCODE,"
-            Str2 = Str2 & "Categorycode,'' companyid,BillNo,0 cashcode,'' ServerName,RecIssno,Branch,'I' RecIss,'" & Trim(Scate1) & "' flag,BillType,isnull(sum(isnull(pieces,0)),0) Pcs,ISNULL(CusCode,0) TCusCode,(Select top 1 SalReturnCODE from " & conset.MAINDB & ".Dbo.Category with (nolock) where categorycode=D.CategoryCode) Code,isnull(sum(isnull(amount,0)),0) Amount,ISNULL(sum(ISNULL(weight,0)),0) Wt,0 LessWt,0 NetWt,0 PureWt from " & conset.TRANDB & ".Dbo.Gassales D with (nolock) where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "' and refno=" & RefNo & "  and recissno=" & BNO & " and RecIss='R' and yearcontrol=" & Str & " and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "' group by CusCode,BillType,RecIssno,Branch,BillNo,CategoryCode"
+            Str2 = Str2 & "Categorycode,'' companyid,BillNo,0 cashcode,'' ServerName,RecIssno,Branch,'I' RecIss,'" & Trim(Scate1) & "' flag,BillType,isnull(sum(isnull(pieces,0)),0) Pcs,ISNULL(CusCode,0) TCusCode,(Select top 1 SalReturnCODE from " & conset.MAINDB & ".Dbo.Category with (nolock) where categorycode=D.CategoryCode) Code,isnull(sum(isnull(amount,0)),0) Amount,ISNULL(sum(ISNULL(weight,0)),0) Wt,0 LessWt,0 NetWt,0 PureWt from " & conset.TRANDB & ".Dbo.Gassales D with (nolock) where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "' and refno=" & RefNo & "  and recissno=" & BNO & " and RecIss='R' and yearcontrol='" & Str & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "' group by CusCode,BillType,RecIssno,Branch,BillNo,CategoryCode"
             Str2 = Str2 & " union all "
             Str2 = Str2 & "select (Select top 1 SalRetTaxCGSTCODE from " & conset.MAINDB & ".Dbo.Category  with (nolock) where categorycode=D.CategoryCode) CGSTCODE,"
             Str2 = Str2 & "(Select top 1 SalRetTaxSGSTCODE from " & conset.MAINDB & ".Dbo.Category with (nolock)  where categorycode=D.CategoryCode) SGSTCODE,"
             Str2 = Str2 & "(Select top 1 SalRetTaxIGSTCODE from " & conset.MAINDB & ".Dbo.Category  with (nolock) where categorycode=D.CategoryCode) IGSTCODE,"
-            Str2 = Str2 & "Categorycode,'' companyid,BillNo,0 cashcode,'' ServerName,RecIssno,Branch,'I' RecIss,'T' flag,BillType,0 Pcs,ISNULL(CusCode,0) TCusCode,(Select top 1 SalRetTaxCODE from " & conset.MAINDB & ".Dbo.Category with (nolock) where categorycode=D.CategoryCode) Code,isnull(sum(isnull(Tax,0)),0) Amount,0 Wt,0 LessWt,0 NetWt,0 PureWt from " & conset.TRANDB & ".Dbo.Gassales D with (nolock)  where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "' and refno=" & RefNo & "  and recissno=" & BNO & " and RecIss='R' and yearcontrol=" & Str & " and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'  and isnull(Billtype,'') in ('SR') group by CusCode,BillType,RecIssno,Branch,BillNo,CategoryCode"
+            Str2 = Str2 & "Categorycode,'' companyid,BillNo,0 cashcode,'' ServerName,RecIssno,Branch,'I' RecIss,'T' flag,BillType,0 Pcs,ISNULL(CusCode,0) TCusCode,(Select top 1 SalRetTaxCODE from " & conset.MAINDB & ".Dbo.Category with (nolock) where categorycode=D.CategoryCode) Code,isnull(sum(isnull(Tax,0)),0) Amount,0 Wt,0 LessWt,0 NetWt,0 PureWt from " & conset.TRANDB & ".Dbo.Gassales D with (nolock)  where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "' and refno=" & RefNo & "  and recissno=" & BNO & " and RecIss='R' and yearcontrol='" & Str & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'  and isnull(Billtype,'') in ('SR') group by CusCode,BillType,RecIssno,Branch,BillNo,CategoryCode"
             Str2 = Str2 & " union all "
             Str2 = Str2 & "select (Select top 1 SalTaxCGSTCODE from " & conset.MAINDB & ".Dbo.Category  with (nolock) where categorycode=D.CategoryCode) CGSTCODE,"
             Str2 = Str2 & "(Select top 1 SalTaxSGSTCODE from " & conset.MAINDB & ".Dbo.Category  with (nolock) where categorycode=D.CategoryCode) SGSTCODE,"
             Str2 = Str2 & "(Select top 1 SalTaxIGSTCODE from " & conset.MAINDB & ".Dbo.Category with (nolock) where categorycode=D.CategoryCode) IGSTCODE,"
-            Str2 = Str2 & "Categorycode,'' companyid,BillNo,0 cashcode,'' ServerName,RecIssno,Branch,'R' RecIss,'T' flag,BillType,0 Pcs,ISNULL(CusCode,0) TCusCode,(Select top 1 SalTaxCODE from " & conset.MAINDB & ".Dbo.Category with (nolock) where categorycode=D.CategoryCode) Code,isnull(sum(isnull(Tax,0)),0) Amount,0 Wt,0 LessWt,0 NetWt,0 PureWt from " & conset.TRANDB & ".Dbo.Gassales D with (nolock)  where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "' and refno=" & RefNo & "  and recissno=" & BNO & " and RecIss='R' and yearcontrol=" & Str & " and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "' and isnull(Billtype,'') not in ('SR') group by CusCode,BillType,RecIssno,Branch,BillNo,CategoryCode"
+            Str2 = Str2 & "Categorycode,'' companyid,BillNo,0 cashcode,'' ServerName,RecIssno,Branch,'R' RecIss,'T' flag,BillType,0 Pcs,ISNULL(CusCode,0) TCusCode,(Select top 1 SalTaxCODE from " & conset.MAINDB & ".Dbo.Category with (nolock) where categorycode=D.CategoryCode) Code,isnull(sum(isnull(Tax,0)),0) Amount,0 Wt,0 LessWt,0 NetWt,0 PureWt from " & conset.TRANDB & ".Dbo.Gassales D with (nolock)  where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "' and refno=" & RefNo & "  and recissno=" & BNO & " and RecIss='R' and yearcontrol='" & Str & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "' and isnull(Billtype,'') not in ('SR') group by CusCode,BillType,RecIssno,Branch,BillNo,CategoryCode"
             ADORs = conset.SKDATA(Str2, conset.BackCon)
             R = 0
             TotAmt = 0
@@ -473,7 +473,7 @@ Again:
                 End If
                 StrColumn = StrColumn & "flag,"
                 StrInsert = StrInsert & "'LS',"
-                StrColumn = StrColumn & "TCusCode," : StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrColumn = StrColumn & "TCusCode," : StrInsert = StrInsert & "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo," : StrInsert = StrInsert & "" & RefNo & ","
                 StrColumn = StrColumn & "RecIssNo," : StrInsert = StrInsert & "" & BNO & ","
                 StrColumn = StrColumn & "YearControl," : StrInsert = StrInsert & "'" & Str & "',"
@@ -516,7 +516,7 @@ Again:
                 End If
                 StrColumn = StrColumn & "flag,"
                 StrInsert = StrInsert & "'RO',"
-                StrColumn = StrColumn & "TCusCode," : StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrColumn = StrColumn & "TCusCode," : StrInsert = StrInsert & "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo," : StrInsert = StrInsert & "" & RefNo & ","
                 StrColumn = StrColumn & "RecIssNo," : StrInsert = StrInsert & "" & BNO & ","
                 StrColumn = StrColumn & "YearControl," : StrInsert = StrInsert & "'" & Str & "',"
@@ -540,7 +540,7 @@ Again:
                 MainForm.StrSqlT.ExecuteNonQuery()
             End If
             If Trim(CboBillType.Text) = "CREDIT" And Val(TxtTotal.Text) <> 0 Then
-                StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                 StrColumn = StrColumn & "RDate," : StrInsert = StrInsert & ",'" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillNo,"
                 StrInsert = StrInsert & "'S1" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & Val(BNO) & "-" & Str & "" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "',"
@@ -559,7 +559,7 @@ Again:
                 End If
                 StrColumn = StrColumn & "flag,"
                 StrInsert = StrInsert & "'CR',"
-                StrColumn = StrColumn & "TCusCode," : StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrColumn = StrColumn & "TCusCode," : StrInsert = StrInsert & "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo," : StrInsert = StrInsert & "" & RefNo & ","
                 StrColumn = StrColumn & "RecIssNo," : StrInsert = StrInsert & "" & BNO & ","
                 StrColumn = StrColumn & "YearControl," : StrInsert = StrInsert & "'" & Str & "',"
@@ -582,13 +582,13 @@ Again:
                 MainForm.StrSqlT.CommandText = "insert into collection (" & StrColumn & ") values (" & StrInsert & ")"
                 MainForm.StrSqlT.ExecuteNonQuery()
                 'outstanding
-                StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RDate," : StrInsert = StrInsert & "'" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillDate," : StrInsert = StrInsert & "'" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "DueDate," : StrInsert = StrInsert & "'" & Format(DateAdd(DateInterval.Day, 7, DtpDcDate.Value), "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillNo,"
                 StrInsert = StrInsert & "'S1" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & Val(BNO) & "-" & Str & "" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "',"
-                StrColumn = StrColumn & "Amount," : StrInsert = StrInsert & "" & Format(Val(TxtTotal.Text), "0.00") & ","
+                StrColumn = StrColumn & "Amount," : StrInsert = StrInsert & "" & Format(Math.Abs(Val(TxtTotal.Text)), "0.00") & ","
                 StrColumn = StrColumn & "RefNo," : StrInsert = StrInsert & "" & RefNo & ","
                 StrColumn = StrColumn & "RecIssNo," : StrInsert = StrInsert & "" & Val(BNO) & ","
                 StrColumn = StrColumn & "YearControl," : StrInsert = StrInsert & "'" & Str & "',"
@@ -632,7 +632,7 @@ Again:
                     End If
                     StrColumn = StrColumn & "flag,"
                     StrInsert = StrInsert & "'C',"
-                    StrColumn = StrColumn & "TCusCode," : StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrColumn = StrColumn & "TCusCode," : StrInsert = StrInsert & "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                     StrColumn = StrColumn & "RefNo," : StrInsert = StrInsert & "" & RefNo & ","
                     StrColumn = StrColumn & "RecIssNo," : StrInsert = StrInsert & "" & BNO & ","
                     StrColumn = StrColumn & "YearControl," : StrInsert = StrInsert & "'" & Str & "',"
@@ -665,8 +665,10 @@ ErrSave:
             MsgBox(Err.Description)
 RollSave:
             Err.Description = ""
-            TRANS.Rollback()
-            conset.ADOMainCon.RollbackTrans()
+            If Cnt >= 1 AndAlso TRANS.Connection IsNot Nothing Then
+                TRANS.Rollback()
+                conset.ADOMainCon.RollbackTrans()
+            End If
             GoTo EndSave
 Err1:
             TRANS.Commit()
