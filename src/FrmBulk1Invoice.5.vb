@@ -60,8 +60,10 @@ Partial Public Class FrmBulk1Invoice
         ' match the listed bills. Its Sno of 1 and its Null keys set it apart from bill rows.
         qur = qur & " union all select 'TOTAL' CusName,Null RecDate," &
         "sum(Pieces) QTY,Sum(Amount) Amount,sum(Tax) Tax,Null Discount,Null Rnd," &
-        "(Sum(isnull(Total,0))-isnull(Max(Discount),0))+isnull(Max(RoundOff),0) Total," &
-        "Null BillNo,Null RecIssNo,Null RefNo,Null YearControl,Null Branch,Null ProCode,Null CusCode,Null RDate,1 Sno from GasSales D" &
+        "Sum(Total) Total," &
+        "Null BillNo,Null RecIssNo,Null RefNo,Null YearControl,Null Branch,Null ProCode,Null CusCode,Null RDate,1 Sno from (select " &
+        "sum(Pieces) Pieces,Sum(Amount) Amount,sum(Tax) Tax," &
+        "(Sum(isnull(Total,0))-isnull(Max(Discount),0))+isnull(Max(RoundOff),0) Total from GasSales D" &
         " where ISNULL(De,'')<>'Y' and Rdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") &
         "'  and EntryPoint='BULK1 INVOICE ENTRY' "
         If Val(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1)) <> 0 Then
@@ -71,6 +73,7 @@ Partial Public Class FrmBulk1Invoice
         If Trim(TxtVDCNo.Text) <> "" Then
             qur = qur & " and DCNo =@DCNo "
         End If
+        qur = qur & " group by CusCode,RDate,BillNo,RecIssNo,RefNo,YearControl,Branch) D "
         ' Sorting by Sno first keeps the TOTAL row at the bottom.
         qur = qur & " order by Sno,Rdate,CusName,CusCode,RecIssNo "
         da = New SqlDataAdapter(qur, con)
@@ -81,6 +84,7 @@ Partial Public Class FrmBulk1Invoice
         ds = New DataSet
         ' The table name carries Node_Id, and the grid binds by that same name.
         da.Fill(ds, "RENRIVIKBulkSALESView" & conset.Node_Id)
+        con.Close()
         With DataProduct.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -119,6 +123,7 @@ Partial Public Class FrmBulk1Invoice
         If e.KeyCode = Windows.Forms.Keys.Escape Then
             FrameView.Visible = False
         ElseIf e.KeyCode = Keys.Delete Then
+            If Val(DataProduct.Item("Sno", DataProduct.CurrentRow.Index).Value & "") = 1 Then Exit Sub
             ' DefaultButton2 makes No the default answer.
             ans = MsgBox("Confirm Delete", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "A.Sample") = MsgBoxResult.Yes
             If ans = True Then
