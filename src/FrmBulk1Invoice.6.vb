@@ -194,11 +194,11 @@ Partial Public Class FrmBulk1Invoice
         Dim i As Integer
         ' A party code of zero or less, or text with no usable code, stops the load before any
         ' query.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then MsgBox("Invalid Party") : Exit Sub
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then MsgBox("Invalid Party") : Exit Sub
         Dim bool As Boolean = False
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then
             ' A customer whose Category is HOSPITAL switches the HSN code rule used below.
-            Dim rs As SqlDataReader = SKDATA("Select * from Customer where Cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Category='HOSPITAL'", MainCon)
+            Dim rs As SqlDataReader = SKDATA("Select * from Customer where Cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Category='HOSPITAL'", MainCon)
             If rs.Read = True Then
                 bool = True
             End If
@@ -226,7 +226,7 @@ Partial Public Class FrmBulk1Invoice
             ' on or before the DC date are listed. The month is written as a name so the server
             ' cannot swap day and month.
             Str += " from gasdc D where isnull(Weight,0)<>0 and isnull(De,'')<>'Y' and isnull(Adjt,'')<>'Y' and RDate<='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "' "
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then Str += " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then Str += " and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
             ' The DC number is passed as a parameter; the party code is a number from Val.
             If Trim(TxtDcNo.Text) <> "" Then Str += " and isnull(DcNo,'')=@DcNo "
             ' DCTYPE is grouped on but not selected. One DC with two DC types gives two rows, each
@@ -237,6 +237,7 @@ Partial Public Class FrmBulk1Invoice
             SKds = New DataSet
             ' The table name includes Node_Id, giving each node its own table name.
             SKDa.Fill(SKds, "RenriVikBulkDCLoad" & Node_Id)
+            ExSKData.Dispose()
 
             .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.TopLeft
             .ColumnHeadersDefaultCellStyle.Font = New Font(DataSearch.ColumnHeadersDefaultCellStyle.Font.FontFamily, 10, DataSearch.ColumnHeadersDefaultCellStyle.Font.Style Or FontStyle.Bold)
