@@ -99,6 +99,7 @@ Partial Public Class FrmBulk1Invoice
                 SupDa = New SqlClient.SqlDataAdapter(SSQL, SupCon)
                 SupCmd = New SqlClient.SqlCommandBuilder(SupDa)
                 SupDa.Fill(SupDt)
+                SupCon.Close()
                 R = 0
                 Dim DSno As Integer = 0
                 Do While R < SupDt.Rows.Count
@@ -322,6 +323,7 @@ Partial Public Class FrmBulk1Invoice
                                              "TypeName,GasName,RecIssNo,ProCode,TagType,RDate ", TxtCon)
         TxtCmd = New SqlClient.SqlCommandBuilder(TxtDa)
         TxtDa.Fill(TxtDt)
+        TxtCon.Close()
 
         Dim Tot As Double = 0
         R = 0
