@@ -60,7 +60,7 @@ Partial Public Class FrmBulk1Invoice
         strline(0) = LSet("UDAYAM Reg. TN-00-0000000", 47)
         PrintLine(1, strline(0))
         strline(0) = LSet("DL.No : TN00000000", 47)
-        strTemp = "Ph: " & CPhone & CCell
+        strTemp = "Ph: " & CPhone & IIf(Trim(CPhone) <> "" And Trim(CCell) <> "", ", ", "") & CCell
         strline(1) = LSet(strTemp, 48)
         PrintLine(1, strline(0) & Space(1) & strline(1))
 
