@@ -65,8 +65,8 @@ Partial Public Class FrmBulkInvoice
             ' The party text has the form "Name`Code". The number after the backtick is the
             ' customer code, so "Name`17" gives 17. A result of 0 means no usable code was
             ' entered.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
-            MainForm.StrSql = New SqlCommand("select * from Customer" & " where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "", MainCon)
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
+            MainForm.StrSql = New SqlCommand("select * from Customer" & " where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & "", MainCon)
             ' The connection may still be open from an earlier reader. Opening an already open
             ' connection throws, so it is closed first.
             If MainForm.StrSql.Connection.State = ConnectionState.Closed Then Else MainForm.StrSql.Connection.Close()
