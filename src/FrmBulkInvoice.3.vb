@@ -20,7 +20,7 @@ Partial Public Class FrmBulkInvoice
                     For I = 1 To .Rows.Count - 1
                         ' Duplicates are matched on SubCode, not on the typed serial text. The
                         ' reported line is the grid row index.
-                        If Val(Trim(.Item(I, 4))) = Val(Trim(Rs("SubCode") & "")) Then MsgBox("This Serial_No Already Exist at Line " & I) : TxtSLNo.SelectionStart = 0 : TxtSLNo.SelectionLength = Len(TxtSLNo.Text) : Exit Sub
+                        If Val(Trim(.Item(I, 4))) = Val(Trim(Rs("SubCode") & "")) Then Rs.Close() : MsgBox("This Serial_No Already Exist at Line " & I) : TxtSLNo.SelectionStart = 0 : TxtSLNo.SelectionLength = Len(TxtSLNo.Text) : Exit Sub
                     Next
                     .Rows.Count = .Rows.Count + 1
                     .Row = .Rows.Count - 1
@@ -36,6 +36,7 @@ Partial Public Class FrmBulkInvoice
                     .Item(.Row, 4) = Val(Trim(Rs("SubCode") & ""))
                     .Item(.Row, 5) = Val(Trim(Rs("ProCode") & ""))
                     .Item(.Row, 6) = Val(Trim(Rs("TagType") & ""))
+                    Rs.Close()
                     .TopRow = .Row
                     TxtSLNo.Text = ""
                     TxtSLNo.Focus()
