@@ -67,7 +67,7 @@ Partial Public Class FrmBulkInvoice
             Exit Sub
         End If
 
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
@@ -200,7 +200,7 @@ Partial Public Class FrmBulkInvoice
             With Msf
                 For GridRow = 1 To .Rows.Count - 1
                     StrColumn = "CusCode,"
-                    StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                    StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
 
                     StrColumn = StrColumn & "RDate,"
                     StrInsert = StrInsert & ",'" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "',"
@@ -372,7 +372,7 @@ Partial Public Class FrmBulkInvoice
                          " where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "'" &
                          " and refno=" & NewBillNo & "" &
                          " and recissno=" & NewRefNo & " " &
-                         " and RecIss='" & "I" & "' and yearcontrol=" & RCODE & " and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'" &
+                         " and RecIss='" & "I" & "' and yearcontrol='" & RCODE & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'" &
                          " group by CusCode,BillType,RecIssNo,Branch,RecIssno,BillNo,CategoryCode"
             TmpStr = TmpStr & " union all " &
                   "select (Select top 1 SalTaxCGSTCODE from " & MAINDB & ".Dbo.Category  with (nolock) where categorycode=D.CategoryCode) CGSTCODE,(Select top 1 SalTaxSGSTCODE from " & MAINDB & ".Dbo.Category with (nolock)  where categorycode=D.CategoryCode) SGSTCODE,(Select top 1 SalTaxIGSTCODE from " & MAINDB & ".Dbo.Category  with (nolock) where categorycode=D.CategoryCode) IGSTCODE,Categorycode,'' companyid,BillNo,0 cashcode,'' ServerName,RecIssno,Branch,'R' RecIss,'" & "T" & "' flag,BillType,0 Pcs,ISNULL(CusCode,0) TCusCode,(Select top 1 SalTaxCODE from " & MAINDB & ".Dbo.Category with (nolock) where categorycode=D.CategoryCode) Code,isnull(sum(isnull(Tax,0)),0) Amount,0 Wt,0 LessWt,0 NetWt,0 PureWt" &
@@ -380,7 +380,7 @@ Partial Public Class FrmBulkInvoice
                   " where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "'" &
                   " and refno=" & NewBillNo & " " &
                   " and recissno=" & NewRefNo & "" &
-                  " and RecIss='" & "I" & "' and yearcontrol=" & RCODE & " and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'" &
+                  " and RecIss='" & "I" & "' and yearcontrol='" & RCODE & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'" &
                   " group by CusCode,BillType,RecIssno,Branch,BillNo,CategoryCode"
             'Update Collection for Sales Return
             TmpStr = TmpStr & " union all " &
@@ -389,7 +389,7 @@ Partial Public Class FrmBulkInvoice
                   " where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "'" &
                   " and refno=" & NewBillNo & " " &
                   " and recissno=" & NewRefNo & "" &
-                  " and RecIss='" & "R" & "' and yearcontrol=" & RCODE & " and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'" &
+                  " and RecIss='" & "R" & "' and yearcontrol='" & RCODE & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'" &
                   " group by CusCode,BillType,RecIssno,Branch,BillNo,CategoryCode"
 
 
@@ -399,7 +399,7 @@ Partial Public Class FrmBulkInvoice
                   " where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "'" &
                   " and refno=" & NewBillNo & " " &
                   " and recissno=" & NewRefNo & "" &
-                  " and RecIss='" & "R" & "' and yearcontrol=" & RCODE & " and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "' " &
+                  " and RecIss='" & "R" & "' and yearcontrol='" & RCODE & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "' " &
                   " and isnull(Billtype,'') in ('SR') group by CusCode,BillType,RecIssno,Branch,BillNo,CategoryCode"
 
             TmpStr = TmpStr & " union all " &
@@ -408,7 +408,7 @@ Partial Public Class FrmBulkInvoice
            " where RDate='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "'" &
            " and refno=" & NewBillNo & " " &
            " and recissno=" & NewRefNo & "" &
-           " and RecIss='" & "R" & "' and yearcontrol=" & RCODE & " and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'" &
+           " and RecIss='" & "R" & "' and yearcontrol='" & RCODE & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'" &
            " and isnull(Billtype,'') not in ('SR') group by CusCode,BillType,RecIssno,Branch,BillNo,CategoryCode"
 
             RSSs = conset.SKDATA(TmpStr, BackCon)
@@ -890,7 +890,7 @@ Partial Public Class FrmBulkInvoice
                 StrInsert = StrInsert & "'" & "LS" & "',"
 
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
 
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & "" & NewBillNo & ","
@@ -976,7 +976,7 @@ Partial Public Class FrmBulkInvoice
                 StrInsert = StrInsert & "'" & "RO" & "',"
 
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
 
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & "" & NewBillNo & ","
@@ -1033,7 +1033,7 @@ Partial Public Class FrmBulkInvoice
 
             If Trim(CboBillType.Text) = "CREDIT" And Val(TxtTotal.Text) <> 0 Then
                 StrColumn = "CusCode,"
-                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
 
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & ",'" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "',"
@@ -1062,7 +1062,7 @@ Partial Public Class FrmBulkInvoice
                 StrInsert = StrInsert & "'" & "CR" & "',"
 
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
 
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & "" & NewBillNo & ","
@@ -1115,7 +1115,7 @@ Partial Public Class FrmBulkInvoice
                 MainForm.StrSqlT.CommandText = "insert into collection (" & StrColumn & ") values (" & StrInsert & ")"
                 MainForm.StrSqlT.ExecuteNonQuery()
                 StrColumn = "CusCode,"
-                StrInsert = "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
 
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & "'" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "',"
@@ -1130,7 +1130,7 @@ Partial Public Class FrmBulkInvoice
                 StrInsert = StrInsert & "'" & "SA" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & Val(NewRefNo) & "-" & RCODE & "" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "',"
 
                 StrColumn = StrColumn & "Amount,"
-                StrInsert = StrInsert & "" & Format(Val(TxtTotal.Text), "0.00") & ","
+                StrInsert = StrInsert & "" & Format(Math.Abs(Val(TxtTotal.Text)), "0.00") & ","
 
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & "" & NewBillNo & ","
@@ -1214,7 +1214,7 @@ Partial Public Class FrmBulkInvoice
                 StrInsert = StrInsert & "'" & "C" & "',"
 
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
 
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & "" & NewBillNo & ","
@@ -1281,13 +1281,14 @@ ERR1:
                 MsgBox(Err.Description)
 CANCEL1:
                 Err.Description = ""
-                TRANS.Rollback()
-                ADOMainCon.RollbackTrans()
+                If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
+                If Kar > 0 Then ADOMainCon.RollbackTrans()
                 GoTo ERR2
             End If
 
             TRANS.Commit()
             ADOMainCon.CommitTrans()
+            Kar = 0
             MsgBox("Sales No : " & NewRefNo, MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "S.Solsatro")
             FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
             PrintLine(1, "RefNo" & Space(7) & ":" & Val(NewBillNo))
