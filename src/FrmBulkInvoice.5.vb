@@ -52,7 +52,7 @@ Partial Public Class FrmBulkInvoice
         ST = ST & " group by CusCode,RDate,BillNo,RecIssNo,RefNo,YearControl,Branch "
         ' The total row repeats every filter of the first query so that it sums the same rows. Its
         ' Sno of 1 makes the order by place it last.
-        ST = ST & " union all select 'TOTAL' CusName,Null RecDate,sum(Pieces) QTY,Sum(Amount) Amount,sum(Tax) Tax,Null Discount,Null Rnd,(Sum(isnull(Total,0))-isnull(Max(Discount),0))+isnull(Max(RoundOff),0) Total,Null BillNo,Null RecIssNo,Null RefNo,Null YearControl,Null Branch,Null ProCode,Null CusCode,Null RDate,1 Sno from GasSales D where ISNULL(De,'')<>'Y' and Rdate between '" & DtpFrDate.Value.ToString("dd/MMM/yyyy") & "' and '" & DtpToDate.Value.ToString("dd/MMM/yyyy") & "'  and EntryPoint='BULK INVOICE ENTRY' "
+        ST = ST & " union all select 'TOTAL' CusName,Null RecDate,sum(QTY) QTY,Sum(Amount) Amount,sum(Tax) Tax,Null Discount,Null Rnd,Sum(Total) Total,Null BillNo,Null RecIssNo,Null RefNo,Null YearControl,Null Branch,Null ProCode,Null CusCode,Null RDate,1 Sno from (select sum(Pieces) QTY,Sum(Amount) Amount,sum(Tax) Tax,(Sum(isnull(Total,0))-isnull(Max(Discount),0))+isnull(Max(RoundOff),0) Total from GasSales D where ISNULL(De,'')<>'Y' and Rdate between '" & DtpFrDate.Value.ToString("dd/MMM/yyyy") & "' and '" & DtpToDate.Value.ToString("dd/MMM/yyyy") & "'  and EntryPoint='BULK INVOICE ENTRY' "
         If Not Val(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1)) = 0 Then
             ST = ST & " and cusCode =" & Val(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1)) & " "
         End If
@@ -60,12 +60,13 @@ Partial Public Class FrmBulkInvoice
         If Not Trim(TxtVDCNo.Text) = "" Then
             ST = ST & " and DCNo =@DCNo "
         End If
-        ST = ST & " order by Sno,Rdate,CusName,CusCode,RecIssNo "
+        ST = ST & " group by CusCode,RDate,BillNo,RecIssNo,RefNo,YearControl,Branch) X order by Sno,Rdate,CusName,CusCode,RecIssNo "
         Da = New SqlDataAdapter(ST, bSTR)
         ' The parameter is always added, even when the query does not use @DCNo.
         Da.SelectCommand.Parameters.AddWithValue("@DCNo", Trim(TxtVDCNo.Text))
         Ds = New DataSet
         Da.Fill(Ds, "RENRIVIKBulkSALESView" & Node_Id)
+        bSTR.Close()
         Dim Scom As DataGridViewCellStyle
         Scom = DataProduct.ColumnHeadersDefaultCellStyle()
         Scom.Alignment = DataGridViewContentAlignment.TopLeft
@@ -105,8 +106,9 @@ Partial Public Class FrmBulkInvoice
             FrameView.Visible = False
             Exit Sub
         End If
-        ' Delete runs for whichever row is current, including the total row.
+        ' Delete runs for whichever row is current, except the total row.
         If e.KeyCode = Keys.Delete Then
+            If Val(DataProduct.Item("Sno", DataProduct.CurrentRow.Index).Value & "") = 1 Then Exit Sub
             If MsgBox("Confirm Delete", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "P.Kannan") = MsgBoxResult.Yes Then
                 Dim DC, ST As String
                 DC = InputBox("Delete Reason", "P.Kannan", "")
