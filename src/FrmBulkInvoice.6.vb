@@ -225,14 +225,14 @@ Partial Public Class FrmBulkInvoice
 
         ' The same backtick parsing as the vendor box. A missing or non-numeric code is rejected
         ' before any query runs.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then
             MsgBox("Invalid Party")
             Exit Sub
         End If
 
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then
             ' Customers in the HOSPITAL category switch on the alternate HSN code mapping below.
-            Dim StrSql As SqlDataReader = SKDATA("Select * from Customer where Cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Category='HOSPITAL'", MainCon)
+            Dim StrSql As SqlDataReader = SKDATA("Select * from Customer where Cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Category='HOSPITAL'", MainCon)
             If StrSql.Read = True Then
                 B2B = True
             End If
@@ -262,8 +262,8 @@ Partial Public Class FrmBulkInvoice
             ' up to the chosen date. The month is written as a name to avoid day/month ambiguity,
             ' and the time of day is dropped.
             Str = Str & " from gasdc D where isnull(Weight,0)<>0 and isnull(De,'')<>'Y' and isnull(Adjt,'')<>'Y' and RDate<='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "' "
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then
-                Str = Str & " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ""
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then
+                Str = Str & " and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ""
             End If
             If Not Trim(TxtDcNo.Text) = "" Then
                 ' The parameter is added below under the same condition. Both checks must stay in
@@ -278,7 +278,11 @@ Partial Public Class FrmBulkInvoice
                 Da.SelectCommand.Parameters.AddWithValue("@DcNo", Trim(TxtDcNo.Text))
             End If
             Ds = New DataSet
-            Da.Fill(Ds, "RenriVikBulkDCLoad" & Node_Id)
+            Try
+                Da.Fill(Ds, "RenriVikBulkDCLoad" & Node_Id)
+            Finally
+                ConTran.Close()
+            End Try
             .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.TopLeft
             .ColumnHeadersDefaultCellStyle.Font = New Font(.ColumnHeadersDefaultCellStyle.Font.FontFamily, 10, .ColumnHeadersDefaultCellStyle.Font.Style Or FontStyle.Bold)
             .DefaultCellStyle.Font = New Font(.DefaultCellStyle.Font.FontFamily, 10, .DefaultCellStyle.Font.Style Or FontStyle.Bold)
