@@ -42,7 +42,7 @@ Partial Public Class FrmBulkInvoice
         ii(0) = LSet("UDAYAM Reg. XX-00-0000000", 47)
         PrintLine(1, ii(0))
         ii(0) = LSet("DL.No : XX00000000", 47)
-        Cname = "Ph: " + CPhone + CCell
+        Cname = "Ph: " + CPhone & IIf(Trim(CPhone) <> "" And Trim(CCell) <> "", ", ", "") & CCell
         ii(1) = LSet(Cname, 48)
         PrintLine(1, ii(0) + Space(1) + ii(1))
         Cname = "------------------------------------------------------------------------------------------------"
