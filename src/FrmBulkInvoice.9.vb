@@ -103,7 +103,9 @@ Partial Public Class FrmBulkInvoice
         F18 = New Font("Arial", 14, FontStyle.Bold)
         F7 = New Font("Arial", 10, FontStyle.Regular)
         POf = New Font("Times New Roman", 22, FontStyle.Bold)
+        F10B.Dispose()
         F10B = New Font("Arial", 10, FontStyle.Regular)
+        Try
         Y = -100
         X = 75
         fal = 0
@@ -424,6 +426,7 @@ Partial Public Class FrmBulkInvoice
         e.Graphics.DrawLine(pr, X + 14, 10 + (RowNo * 20 + Y), 789, 10 + (RowNo * 20 + Y))
 
         PrLine = 0
+        F10B.Dispose()
         F10B = New Font("Lucida Console", 9, FontStyle.Regular)
 
         With Me.MsfPrint
@@ -857,7 +860,7 @@ Partial Public Class FrmBulkInvoice
                 If RowNo > 47 Then
                     PresentLine = 0
                     e.HasMorePages = True
-                    SKPrint.DefaultPageSettings.Landscape = True
+                    SKPrint.DefaultPageSettings.Landscape = False
                     Exit Sub
                 End If
                 ' RowNo is set outright rather than advanced, so the bank block always sits at the
@@ -928,6 +931,20 @@ Partial Public Class FrmBulkInvoice
                 e.HasMorePages = False
             End If
         End If
+        Finally
+            F12.Dispose()
+            F1.Dispose()
+            F10.Dispose()
+            F14.Dispose()
+            F14B.Dispose()
+            F9.Dispose()
+            F18.Dispose()
+            F7.Dispose()
+            POf.Dispose()
+            F10B.Dispose()
+            pr.Dispose()
+            If po IsNot Nothing Then po.Dispose()
+        End Try
     End Sub
 
 End Class
