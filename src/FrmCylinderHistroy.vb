@@ -108,7 +108,11 @@ Public Class FrmCylinderHistroy
 
         DSet = New DataSet
 
-        DAdap.Fill(DSet, "SKGASCYLHIST" & Node_Id)
+        Try
+            DAdap.Fill(DSet, "SKGASCYLHIST" & Node_Id)
+        Finally
+            CONN.Close()
+        End Try
 
         With Msf
             .DataSource = Nothing
