@@ -59,8 +59,12 @@ Partial Public Class FrmDataBaseUtilities
             On Error GoTo L0
             SKCREATE1("Alter Table [" & Replace(Trim(LBLDATABASENAME.Text), "]", "]]") & "].Dbo.[" & Replace(Trim(LblTableName.Text), "]", "]]") & "] Drop Column [" & Replace(Trim(StrStr), "]", "]]") & "]", CMD)
         End If
+        Rs.Close()
+        CMD.Close()
         Exit Sub
 L0:
         Err.Description = ""
+        Rs.Close()
+        CMD.Close()
     End Sub
 End Class
