@@ -125,6 +125,7 @@ Partial Public Class FrmDataBaseUtilities
             .Focus()
 
         End With
+        OConn3.Close()
         ' R only counts rows returned by the database query, so zero means the name filter matched
         ' nothing.
         If R = 0 Then
@@ -217,6 +218,7 @@ Partial Public Class FrmDataBaseUtilities
                     Rs = SKDATA("ALTER DATABASE [" & Replace(Trim(.Items(i).SubItems(0).Text), "]", "]]") & "] SET RECOVERY SIMPLE WITH NO_WAIT", OConn3)
                     ' SYSFILES and the shrink commands act on the current database, so the
                     ' connection is switched to the selected database.
+                    OConn3.Close()
                     OConn3 = SKConnection(Trim(.Items(i).SubItems(0).Text))
                     If ChkDataSyncronize.Checked = True Then
                         ' Only runs when the box is ticked. It shrinks the whole database and then
@@ -246,6 +248,7 @@ Partial Public Class FrmDataBaseUtilities
                     End If
                     OConn3.ConnectionString = conset.MastStr
                     OConn3.Open()
+                    OConn3.Close()
                 End If
             Next
         End With
