@@ -31,9 +31,8 @@ Partial Public Class FrmDataBaseUtilities
         ' SQL Server allows one identity column per table, so this only succeeds on an existing
         ' TagType that has neither Rno nor another identity column.
         SKCREATE1("Alter table TagType Add Rno int identity(1,1)", MainCon)
-        ' Type, Active and TagTypeCode must stay the first three columns added after Rno, in this
-        ' order, because the seed inserts in TagTypeFill give their values by position without a
-        ' column list.
+        ' Type, Active and TagTypeCode are the columns the seed inserts in TagTypeFill fill, and
+        ' those inserts name them in a column list.
         SKCREATE1("Alter table TAGTYPE Add Type varchar(30)", MainCon)
         SKCREATE1("Alter table TAGTYPE Add Active varchar(1)", MainCon)
         SKCREATE1("Alter table TAGTYPE Add TagTypeCode int", MainCon)
@@ -189,27 +188,27 @@ Partial Public Class FrmDataBaseUtilities
             ' each seed, so seeds added in one run take consecutive codes.
             Rs = SKDATA("select isnull(max(TagTypeCode),0) Code from TagType", MainCon)
             If Rs.Read() Then CodeNew = Val(Trim(Rs.Item("Code") & "")) + 1
-            ' Values are positional. Rno is an identity and is skipped, so they land in Type,
-            ' Active and TagTypeCode.
-            SKCREATE1("insert into TagType values ('HALLMARK','Y'," & Val(CodeNew) & ")", MainCon)
+            ' Values go to the named columns Type, Active and TagTypeCode. Rno is an identity and
+            ' is skipped.
+            SKCREATE1("insert into TagType (Type,Active,TagTypeCode) values ('HALLMARK','Y'," & Val(CodeNew) & ")", MainCon)
         End If
         Rs = SKDATA("select * from TagType where Type='916 KDM'", MainCon)
         If Rs.Read = False Then
             Rs = SKDATA("select isnull(max(TagTypeCode),0) Code from TagType", MainCon)
             If Rs.Read() Then CodeNew = Val(Trim(Rs.Item("Code") & "")) + 1
-            SKCREATE1("insert into TagType values ('916 KDM','Y'," & Val(CodeNew) & ")", MainCon)
+            SKCREATE1("insert into TagType (Type,Active,TagTypeCode) values ('916 KDM','Y'," & Val(CodeNew) & ")", MainCon)
         End If
         Rs = SKDATA("select * from TagType where Type='NON KDM'", MainCon)
         If Rs.Read = False Then
             Rs = SKDATA("select isnull(max(TagTypeCode),0) Code from TagType", MainCon)
             If Rs.Read() Then CodeNew = Val(Trim(Rs.Item("Code") & "")) + 1
-            SKCREATE1("insert into TagType values ('NON KDM','Y'," & Val(CodeNew) & ")", MainCon)
+            SKCREATE1("insert into TagType (Type,Active,TagTypeCode) values ('NON KDM','Y'," & Val(CodeNew) & ")", MainCon)
         End If
         Rs = SKDATA("select * from TagType where Type='NONE'", MainCon)
         If Rs.Read = False Then
             Rs = SKDATA("select isnull(max(TagTypeCode),0) Code from TagType", MainCon)
             If Rs.Read() Then CodeNew = Val(Trim(Rs.Item("Code") & "")) + 1
-            SKCREATE1("insert into TagType values ('NONE','Y'," & Val(CodeNew) & ")", MainCon)
+            SKCREATE1("insert into TagType (Type,Active,TagTypeCode) values ('NONE','Y'," & Val(CodeNew) & ")", MainCon)
         End If
 L0:
         If Err.Description <> "" Then MsgBox(Err.Description)
