@@ -26,6 +26,7 @@ Partial Public Class FrmDataBaseUtilities
                     ' identifier. Simple recovery lets the log be truncated so the shrink below
                     ' can free its space.
                     SqlRd = SKDATA("ALTER DATABASE [" & Replace(Trim(.SubItems(0).Text), "]", "]]") & "] SET RECOVERY SIMPLE WITH NO_WAIT", Cn)
+                    If Cn.State <> 0 Then Cn.Close()
                     Cn = SKConnection(Trim(.SubItems(0).Text))
                     ' File id 2 in sysfiles is the first log file. If no row comes back, the
                     ' shrink is skipped.
@@ -33,7 +34,7 @@ Partial Public Class FrmDataBaseUtilities
                     If SqlRd.Read Then
                         ' The target size is 1, in megabytes, so the log shrinks as far as its
                         ' active part allows.
-                        RdBackUP = SKDATA(" dbcc shrinkfile(" & Trim(SqlRd!Name) & ",1)", Cn)
+                        RdBackUP = SKDATA(" dbcc shrinkfile([" & Replace(Trim(SqlRd!Name), "]", "]]") & "],1)", Cn)
                     End If
                     If Cn.State <> 0 Then Cn.Close()
                     Cn.ConnectionString = MastStr
@@ -43,6 +44,7 @@ Partial Public Class FrmDataBaseUtilities
                     If Cn.State <> 0 Then Cn.Close()
                     Cn.ConnectionString = MastStr
                     Cn.Open()
+                    If Cn.State <> 0 Then Cn.Close()
                 End If
             End With
         Next
@@ -87,7 +89,7 @@ Partial Public Class FrmDataBaseUtilities
                         FileOpen(1, Trim(TxtFile.Text) & "\skde.bat", OpenMode.Output, OpenAccess.Write, , Len(1))
                         PrintLine(1, "@ echo off")
                         PrintLine(1, "CD\")
-                        PrintLine(1, """" & Trim(TxtFile.Text) & "\""")
+                        PrintLine(1, "CD /D """ & Trim(TxtFile.Text) & "\""")
                         If Weekday(DT) = 1 Then PrintLine(1, "del ""SkSun" & Trim(.Items(Cnt).SubItems(0).Text) & ".bak""")
                         If Weekday(DT) = 2 Then PrintLine(1, "del ""SkMon" & Trim(.Items(Cnt).SubItems(0).Text) & ".bak""")
                         If Weekday(DT) = 3 Then PrintLine(1, "del ""SkTue" & Trim(.Items(Cnt).SubItems(0).Text) & ".bak""")
@@ -138,6 +140,7 @@ Partial Public Class FrmDataBaseUtilities
         imgFish.Refresh()
         Exit Sub
 Herr:
+        If Cn IsNot Nothing AndAlso Cn.State <> 0 Then Cn.Close()
         imgFish.Visible = False
         imgFish.Refresh()
         MsgBox(Err.Description)
@@ -145,10 +148,10 @@ Herr:
     End Sub
 
     Private Sub CmdBrowse_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdBrowse.Click
-        SKFolderBrowserDialog.ShowDialog()
-        ' This runs even when the dialog is cancelled, so TxtFile takes whatever SelectedPath
-        ' already held.
-        TxtFile.Text = SKFolderBrowserDialog.SelectedPath
+        If SKFolderBrowserDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            ' This runs only when a folder is chosen, so a cancelled dialog keeps the typed path.
+            TxtFile.Text = SKFolderBrowserDialog.SelectedPath
+        End If
         TxtFile.Focus()
     End Sub
 
