@@ -8,19 +8,19 @@ Partial Public Class FrmDepositNew
             ' The customer code is the number after the backtick in "Name`Code" (e.g. "ABC`12"
             ' gives 12). With no backtick, Val reads the name itself, usually 0, so the entry is
             ' rejected.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid", , ) : CmbParty.Focus() : Exit Sub
             End If
             ' The code must first exist in the head database. Only then are the details read from
             ' the main database below.
-            MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "", conset.HeadMainCon)
+            MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & "", conset.HeadMainCon)
             ' The shared command's connection may still be open from an earlier handler, so it is
             ' closed before being reopened.
             If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open() : MainForm.StrSql.ExecuteNonQuery() : MainForm.RSS = MainForm.StrSql.ExecuteReader() : If MainForm.RSS.Read() = False Then MsgBox("Invalid Vendor", , ) : Exit Sub
             ' AcGroup is the first account subgroup for this code in the transaction database, or
             ' null when there is none.
-            MainForm.StrSql = New SqlCommand("select (Select top 1 AcSubGroup from " & conset.TRANDB & ".Dbo.AcheadMaster with (nolock)  where cuscode=D.Cuscode) AcGroup,* from Customer d  with (nolock) where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "", conset.MainCon)
+            MainForm.StrSql = New SqlCommand("select (Select top 1 AcSubGroup from " & conset.TRANDB & ".Dbo.AcheadMaster with (nolock)  where cuscode=D.Cuscode) AcGroup,* from Customer d  with (nolock) where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & "", conset.MainCon)
             If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open() : MainForm.RSS = MainForm.StrSql.ExecuteReader()
 
