@@ -48,7 +48,11 @@ Partial Public Class FrmDepositNew
         Adp = New SqlClient.SqlDataAdapter(SqlStr, StrSql)
         Ds = New DataSet
         ' The table name carries Node_Id and must match the name used when binding below.
-        Adp.Fill(Ds, "SKSuperOutDepView" & Node_Id)
+        Try
+            Adp.Fill(Ds, "SKSuperOutDepView" & Node_Id)
+        Finally
+            StrSql.Dispose()
+        End Try
 
         With DataProduct.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
@@ -93,11 +97,11 @@ Partial Public Class FrmDepositNew
     Private Sub CmbEParty_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbEParty.KeyDown
         Dim CmbP As ComboBox
         If e.KeyCode = Keys.Enter Then
-            If Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1))) = 0 Then
 
             Else
                 ' Any row returned for the code counts as a valid customer.
-                MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))), HeadMainCon)
+                MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1))), HeadMainCon)
                 ' The connection is shared, so it is closed first to open it from a known state.
                 If Not MainForm.StrSql.Connection.State = ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
                 MainForm.StrSql.Connection.Open()
