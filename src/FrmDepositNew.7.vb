@@ -67,6 +67,7 @@ Partial Public Class FrmDepositNew
             If UCase(Trim(Rdr.Item("RecIss") & "")) = "I" Then
                 Qry = "DEPOSIT RETURN "
             End If
+            Rdr.Close()
         Else
             Rdr.Close()
             Qry = "CASH BILL"
@@ -121,6 +122,7 @@ Partial Public Class FrmDepositNew
         Da = New SqlDataAdapter(Qry, Cnn)
         Db = New SqlCommandBuilder(Da)
         Da.Fill(Dt)
+        Cnn.Close()
         For R = 0 To Dt.Rows.Count - 1
             IntLineSet = IntLineSet + 1
             If Trim(Dt.Rows(R).Item("Remarks2") & "") <> "" Then
@@ -176,7 +178,7 @@ Partial Public Class FrmDepositNew
         ' even if SKCurDir has moved.
         If Dir(SKCurDir & "\SupSalPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SupSales.txt>Prn")
+            PrintLine(1, "type " & Chr(34) & SKCurDir & "\SupSales.txt" & Chr(34) & ">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
@@ -224,7 +226,7 @@ Partial Public Class FrmDepositNew
         DArr(0) = LSet("UDAYAM Reg. TN-00-0000000", 44)
         PrintLine(1, DArr(0))
         DArr(0) = LSet("DL.No : TN00000000", 44)
-        Qry = "Ph: " & CPhone & CCell
+        Qry = "Ph: " & CPhone & IIf(Trim(CPhone) <> "" And Trim(CCell) <> "", ", ", "") & CCell
         DArr(1) = LSet(Qry, 51)
         PrintLine(1, DArr(0) & Space(1) & DArr(1))
         Qry = "------------------------------------------------------------------------------------------------"
