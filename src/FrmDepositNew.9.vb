@@ -118,6 +118,7 @@ Partial Public Class FrmDepositNew
         P1HdFontEng = New Font("Arial", 14, FontStyle.Bold)
         P1ReEngFont = New Font("Arial", 10, FontStyle.Regular)
         P1SmallBoldFont = New Font("Times New Roman", 22, FontStyle.Bold)
+        P1BigBoldFont.Dispose()
         P1BigBoldFont = New Font("Arial", 10, FontStyle.Regular)
 
         Dim BodRight As Integer = -100
@@ -350,6 +351,7 @@ Partial Public Class FrmDepositNew
         e.Graphics.DrawLine(myPen, BodLeft + 14, 10 + (count * 20 + BodRight), 789, 10 + (count * 20 + BodRight))
 
         k = 0
+        P1BigBoldFont.Dispose()
         P1BigBoldFont = New Font("Lucida Console", 9, FontStyle.Regular)
 
         ' This uses the same filter as the customer lookup, but the table name is unqualified
@@ -370,13 +372,6 @@ Partial Public Class FrmDepositNew
                 e.Graphics.DrawString(TmpStr, F, Brushes.Black, NewRect, Stf)
                 TmpStr = Trim(Dr("Remarks2") & "")
                 NewRect = New RectangleF(BodLeft + 10 + 5 + 115, (BodTop) + 0 + (count * 20), 570, 15)
-                e.Graphics.DrawString(TmpStr, F, Brushes.Black, NewRect, Stf)
-
-            End If
-            TmpStr = Trim(Dr("Remarks") & "")
-            If Not Trim(TmpStr) = "" Then
-                count = count + 1
-                NewRect = New RectangleF(BodLeft + 10 + 5, (BodTop) + 0 + (count * 20), 685, 15)
                 e.Graphics.DrawString(TmpStr, F, Brushes.Black, NewRect, Stf)
 
             End If
@@ -599,6 +594,19 @@ Partial Public Class FrmDepositNew
         ' The receipt is always a single page, so anything laid out below the page is lost rather
         ' than continued.
         e.HasMorePages = False
+
+        F.Dispose()
+        P1Font.Dispose()
+        P1EngFont.Dispose()
+        P1ReEngFont.Dispose()
+        P1BoldFont.Dispose()
+        P1VBoldFont.Dispose()
+        P1SmallBoldFont.Dispose()
+        P1BigBoldFont.Dispose()
+        P1HdFont.Dispose()
+        P1HdFontEng.Dispose()
+        myPen.Dispose()
+        myPen1.Dispose()
 
     End Sub
 
