@@ -69,11 +69,11 @@ Partial Public Class FrmEmptyReceive
             ' Party entries have the form "Name`Code". The number after the backtick is the
             ' customer code, so "Steel Works`42" gives 42. Text without a backtick or code gives 0
             ' and is rejected.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 CmbParty.Focus()
             Else
-                MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, (InStr(Trim(CmbParty.Text), "`") + 1)))) & "", MainCon)
+                MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), (InStr(Trim(CmbParty.Text), "`") + 1)))) & "", MainCon)
                 ' The connection is shared, so any state other than Closed is closed before
                 ' reopening.
                 If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
@@ -81,9 +81,11 @@ Partial Public Class FrmEmptyReceive
                 MainForm.StrSql.ExecuteNonQuery()
                 MainForm.RSS = MainForm.StrSql.ExecuteReader
                 If MainForm.RSS.Read() = False Then
+                    MainForm.RSS.Close()
                     MsgBox("Invalid Vendor")
                     Exit Sub
                 End If
+                MainForm.RSS.Close()
                 TxtVehicle.Focus()
             End If
         ElseIf e.KeyCode = Keys.F1 Then
@@ -182,6 +184,7 @@ Partial Public Class FrmEmptyReceive
                     For I As Integer = 1 To .Rows.Count - 1
                         ' Duplicates are found by the SubCode in column 4, not by the serial text.
                         If Val(Trim(.Item(I, 4))) = Val(Trim(RsD("SubCode") & "")) Then
+                            RsD.Close()
                             MsgBox("This Serial_No Already Exist at Line " & I)
                             TxtSLNo.SelectionStart = 0
                             TxtSLNo.SelectionLength = Len(TxtSLNo.Text)
@@ -203,6 +206,7 @@ Partial Public Class FrmEmptyReceive
                     .Item(.Row, 4) = Val(Trim(RsD("SubCode") & ""))
                     .Item(.Row, 5) = Val(Trim(RsD("ProCode") & ""))
                     .Item(.Row, 6) = Val(Trim(RsD("TagType") & ""))
+                    RsD.Close()
                     .TopRow = .Row
                     TxtSLNo.Text = ""
                     TxtSLNo.Focus()
