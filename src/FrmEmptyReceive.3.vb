@@ -23,6 +23,7 @@ Partial Public Class FrmEmptyReceive
                         For I = 1 To .Rows.Count - 1
                             If Val(Trim(.Item(I, 4))) = Val(Trim(RData("SubCode") & "")) Then
                                 MsgBox("This Serial_No Already Exist at Line " & I)
+                                RData.Close()
                                 Exit Sub
                             End If
                         Next I
@@ -39,6 +40,7 @@ Partial Public Class FrmEmptyReceive
                         .Item(.Row, 4) = Val(Trim(RData("SubCode") & ""))
                         .Item(.Row, 5) = Val(Trim(RData("ProCode") & ""))
                         .Item(.Row, 6) = Val(Trim(RData("TagType") & ""))
+                        RData.Close()
                     Else
                         MsgBox("Invalid Serial_No")
                         RData.Close()
@@ -101,6 +103,7 @@ Partial Public Class FrmEmptyReceive
         Dim J As Integer
         Dim Inqno As String
         Dim cmd As SqlCommand
+        Dim CmdLock As SqlCommand
         Dim StrRefNo As Long
         Dim strRecIssNo As Double
         Dim strYearControl As String
@@ -108,7 +111,7 @@ Partial Public Class FrmEmptyReceive
 
         ' The party code is the number after the first backtick in the combo text. With no
         ' backtick the whole text goes to Val, which gives 0 for a plain name and stops the save.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
         ' Compared with the server date on MainForm, not the local clock.
         If DtpDcDate.Value > MainForm.DtpServerDate.Value Then
             MsgBox("Not Accept Future Date ") : Exit Sub
@@ -163,7 +166,8 @@ NextR:
             cmd = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
             cmd.Connection.Open()
             cmd.ExecuteNonQuery()
-            MainForm.RSS = cmd.ExecuteReader
+            CmdLock = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock)", TranCon, TRANS)
+            MainForm.RSS = CmdLock.ExecuteReader
             ' Defaults used when BControl has no row or the counters are null: receipt 1 and RefNo
             ' 0. Otherwise each counter is the stored value plus one, e.g. DCEMPTYNO 41 gives
             ' receipt 42.
@@ -197,14 +201,14 @@ NextR:
 
             With Msf
                 For J = 1 To .Rows.Count - 1
-                    ' Lines whose column 3 does not read as a nonzero number are not stored.
-                    If Val(Trim(.Item(J, 3) & "")) <> 0 Then
+                    ' Lines with no empty count (column 3) and no SubCode (column 4) are not stored.
+                    If Val(Trim(.Item(J, 3) & "")) <> 0 Or Val(Trim(.Item(J, 4) & "")) <> 0 Then
 
                         ' Parameters are cleared for each line because the same command is reused
                         ' and the names repeat.
                         MainForm.StrSqlT.Parameters.Clear()
                         StrColumn = "CusCode,"
-                        StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                        StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                         StrColumn = StrColumn & "RDate,"
                         StrInsert = StrInsert & ",'" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "',"
                         StrColumn = StrColumn & "DCNO,"
@@ -298,14 +302,17 @@ L1:
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
                     Err.Description = ""
                     If Commit = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
-                    Err.Description = "" : GoTo L11
+                    Err.Description = "" : Resume L11
 
-                Else : Err.Description = "" : TRANS.Rollback() : ADOMainCon.RollbackTrans()
+                Else
+                    Err.Description = ""
+                    If Commit = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
                 End If
             Else
 
                 TRANS.Commit()
                 ADOMainCon.CommitTrans()
+                On Error GoTo 0
                 MsgBox("Empty ReceiptNo : " & StrRefNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "J.Doe")
                 ' OpenMode.Output replaces the print file on every save.
                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
