@@ -40,8 +40,8 @@ Partial Public Class FrmEmptyReceive
             ' Party text has the form Name`Code and the code is read after the backtick. For
             ' example, "Name`12" gives 12. With no backtick, InStr returns 0 and the whole text is
             ' read, which usually gives 0, so the lookup is skipped and focus moves on.
-            If Not Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))) = 0 Then
-                MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))), MainCon)
+            If Not Val(Trim(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1))) = 0 Then
+                MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1))), MainCon)
                 ' The command shares a connection with other calls, so the connection is closed
                 ' first if it is not already closed (State 0). Opening a connection that is
                 ' already open would throw.
@@ -248,8 +248,10 @@ Partial Public Class FrmEmptyReceive
                 TxtEmptyCylinder.Focus()
                 Exit Sub
             End If
+            If InStr(Trim(CboProduct.Text), "`") = 0 Then MsgBox("Invalid TYPE") : CboProduct.Focus() : Exit Sub
 
             RS = SKDATA("Select  (Select ProName from Product where Procode=D.ProCode) TypeName,(Select Type from TagType where TagTypeCode=D.TagType) GasName,* from SubProduct D where SubProName='" & Replace(Trim(TxtSLNo.Text), "'", "''") & "' and isnull(Active,'')<>'N' AND ISNULL(TAGED,'')='N' ", MainCon)
+            If Not RS Is Nothing Then RS.Close()
             With Msf
                 For i = 1 To .Rows.Count - 1
                     ' Only one grid row is allowed per product type, matched on the hidden
