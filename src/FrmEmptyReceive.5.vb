@@ -3,7 +3,7 @@ Partial Public Class FrmEmptyReceive
 
 #Region "OK button click"
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        Dim Con As New SqlClient.SqlConnection
+        Using Con As New SqlClient.SqlConnection
         Con.ConnectionString = TranStr
         Con.Open()
         Dim Adp As SqlClient.SqlDataAdapter
@@ -115,6 +115,7 @@ Partial Public Class FrmEmptyReceive
             Next
             .Refresh()
         End With
+        End Using
     End Sub
 #End Region
 #Region "Exit button click"
@@ -179,8 +180,8 @@ Partial Public Class FrmEmptyReceive
             fd.Filter = "(*.xls)|*.xls"
             If fd.ShowDialog() = DialogResult.OK Then
                 strFileName = fd.FileName
-                fd.Dispose()
             End If
+            fd.Dispose()
             ' A cancelled save dialog leaves the name empty.
             If Trim(strFileName) = "" Then
                 MsgBox("InValid File")
@@ -191,7 +192,11 @@ Partial Public Class FrmEmptyReceive
 
             Dim objApp As Object
             ' Late binding, so the project needs no Excel interop reference.
-            objApp = CreateObject("Excel.Application")
+            Try
+                objApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                objApp = Nothing
+            End Try
             If objApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
