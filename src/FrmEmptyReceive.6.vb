@@ -70,6 +70,7 @@ Partial Public Class FrmEmptyReceive
 
         If SKCREATE(Str, TranCon) = False Then
             MsgBox("Create Error Kindly ReTry")
+            Acon.Close()
             Exit Sub
         End If
 
@@ -92,6 +93,7 @@ Partial Public Class FrmEmptyReceive
         Adapter = New SqlClient.SqlDataAdapter(Str, Acon)
         Dset = New DataSet
         Adapter.Fill(Dset, "SKGASEMPTYDCView1" & Node_Id)
+        Acon.Close()
 
         With MsfView
             .DataSource = Nothing
@@ -238,6 +240,10 @@ Partial Public Class FrmEmptyReceive
                 Exit Sub
             End If
             Ds = SKDATA("Select  (Select ProName from Product where Procode=D.ProCode) TypeName,(Select Type from TagType where TagTypeCode=D.TagType) GasName,* from SubProduct D where SubProName='" & Replace(Trim(TxtSLNo.Text), "'", "''") & "' and isnull(Active,'')<>'N' AND ISNULL(TAGED,'')='N' ", MainCon)
+            If InStr(Trim(CboProduct.Text), "`") = 0 Or InStr(Trim(CboTagType.Text), "`") = 0 Then
+                MsgBox("Invalid TYPE")
+                Exit Sub
+            End If
 
 
             With Msf
@@ -258,8 +264,7 @@ Partial Public Class FrmEmptyReceive
                 .Item(.Row, 0) = .Row
                 .Item(.Row, 1) = Trim(TxtSLNo.Text)
                 .Cols(1).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.LeftCenter
-                ' The product text must contain a backtick. Without one, InStr returns 0, Mid gets
-                ' a length of -1 and throws.
+                ' The names shown are the product and tag type texts before their backticks.
                 .Item(.Row, 2) = Trim(Mid(Trim(CboProduct.Text), 1, InStr(Trim(CboProduct.Text), "`") - 1))
                 .Cols(2).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.LeftCenter
                 .Item(.Row, 3) = Trim(Mid(Trim(CboTagType.Text), 1, InStr(Trim(CboTagType.Text), "`") - 1))
