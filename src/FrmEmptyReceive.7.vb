@@ -24,8 +24,8 @@ Partial Public Class FrmEmptyReceive
 
             If DIALOG_SAVE.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 FILEPATHNAME = DIALOG_SAVE.FileName
-                DIALOG_SAVE.Dispose()
             End If
+            DIALOG_SAVE.Dispose()
 
             ' Cancelling the dialog leaves the path empty, so nothing is exported.
             If Trim(FILEPATHNAME) = "" Then
@@ -35,7 +35,9 @@ Partial Public Class FrmEmptyReceive
             MSFEmpty.SaveExcel(FILEPATHNAME, "EMPTYREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
             Dim Exapp As Object
+            On Error Resume Next
             Exapp = CreateObject("Excel.Application")
+            On Error GoTo 0
             If Exapp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -80,7 +82,7 @@ Partial Public Class FrmEmptyReceive
                 Dim RSST As New ADODB.Recordset
                 Dim StrSql As SqlClient.SqlCommand
                 ' The party entry must carry a nonzero number after its backtick.
-                If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+                If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                     MsgBox("Invalid Party Name")
                     Exit Sub
                 End If
@@ -130,7 +132,7 @@ ReTry:
                 StrSql = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
                 StrSql.Connection.Open()
                 StrSql.ExecuteNonQuery()
-                MainForm.RSS = StrSql.ExecuteReader
+                MainForm.RSS = New SqlClient.SqlCommand("Select * from BControl with (updlock, holdlock)", TranCon, TRANS).ExecuteReader
                 ' If BControl returns no row, the receipt number defaults to 1 and RefNo to 0.
                 Dim RECISSNO As Long = 1
                 Dim RefNo As Double = 0
@@ -187,7 +189,7 @@ L1:
                         Err.Description = ""
                         ' Retry starts again from the lock poll. The rollback has already undone
                         ' Lok='Y', so the poll can succeed.
-                        GoTo ReTry
+                        Resume ReTry
                     Else
                         Err.Description = ""
                         If ER = 1 Then
