@@ -63,7 +63,10 @@ Partial Public Class FrmGas1Invoice
         If conset.SKCREATE("Truncate Table GasSales", conset.TranCon) Then
             ' PostCon must be a linked server known to the local SQL Server, and the remote
             ' transaction database must have the same name as the local one (TRANDB).
-            conset.SKCREATE("Insert into GasSales(" & FCol & ") select " & FCol & " from [" & PostCon & "]." & conset.TRANDB & ".Dbo.GasSales", conset.TranCon)
+            If Not conset.SKCREATE("Insert into GasSales(" & FCol & ") select " & FCol & " from [" & PostCon & "]." & conset.TRANDB & ".Dbo.GasSales", conset.TranCon) Then
+                MsgBox("Import of GasSales Failed. The local GasSales table has been emptied; restore it from the BackUp.")
+                Exit Sub
+            End If
         End If
         FCol = conset.FetchCol("Collection", "", conset.TranCon, 1)
         If conset.SKCREATE("Truncate Table Collection", conset.TranCon) Then
