@@ -40,6 +40,7 @@ Partial Public Class FrmGas1Invoice
         Dim DiscLine, ToPrn, Fontsize As Integer
         Dim PageHead As String
 
+        Try
         PrintFont6 = New Font("Lucida Console", 10, FontStyle.Regular)
         C1Pen1 = New Pen(Color.Black, 1)
         SKPrint.DefaultPageSettings.Margins.Top = 0
@@ -93,6 +94,7 @@ Partial Public Class FrmGas1Invoice
         NewFont1 = New Font("Arial", 14, FontStyle.Bold)
         NewFont2 = New Font("Arial", 10, FontStyle.Regular)
         NewFont4 = New Font("Times New Roman", 22, FontStyle.Bold)
+        PrintFont6.Dispose()
         PrintFont6 = New Font("Arial", 10, FontStyle.Regular)
 
         ToPrn = -100
@@ -411,6 +413,7 @@ Partial Public Class FrmGas1Invoice
         ss = 0
         ' From here on PrintFont6 is Lucida Console 9. The colons in the bank block use it, while
         ' the header above used Arial 10.
+        PrintFont6.Dispose()
         PrintFont6 = New Font("Lucida Console", 9, FontStyle.Regular)
 
         With MsfPrint
@@ -877,7 +880,7 @@ Partial Public Class FrmGas1Invoice
         If Y > 47 Then
             PresentLine = 0
             e.HasMorePages = True
-            SKPrint.DefaultPageSettings.Landscape = True
+            SKPrint.DefaultPageSettings.Landscape = False
             Exit Sub
         End If
 
@@ -969,6 +972,15 @@ Partial Public Class FrmGas1Invoice
         e.Graphics.DrawString(ReportCaption, PrintFont3, Brushes.Black, DiscLine + 600, (Y * 20 + ToPrn + 10), StringFormat.GenericTypographic)
         ' Ends the print job after this page.
         e.HasMorePages = False
+        Finally
+            DisposeAll(PrintFont1, PrintFont2, PrintFont3, PrintFont4, PrintFont5, NewFont, NewFont1, NewFont2, NewFont4, PrintFont6, C1Pen1, C1Pen)
+        End Try
+    End Sub
+
+    Private Shared Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 
 End Class
