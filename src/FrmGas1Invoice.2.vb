@@ -75,15 +75,16 @@ Partial Public Class FrmGas1Invoice
         If e.KeyCode = Keys.Enter Then
             ' Party text has the form "Name`Code". For example, "Gas Agency`125" gives 125. Val
             ' gives 0 for a missing or non-numeric code, and 0 is rejected.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
             End If
-            MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))), MainCon)
             ' Open throws on a connection that is already open. Closing it first also ends any
             ' earlier reader on it.
             If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open() : MainForm.StrSql.ExecuteNonQuery() : MainForm.RSS = MainForm.StrSql.ExecuteReader
-            If MainForm.RSS.Read = False Then MsgBox("Invalid Vendor") : Exit Sub
+            If MainForm.RSS.Read = False Then MainForm.RSS.Close() : MsgBox("Invalid Vendor") : Exit Sub
+            MainForm.RSS.Close()
             CboBillType.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             With CmbParty
@@ -98,6 +99,7 @@ Partial Public Class FrmGas1Invoice
                     ' Each entry uses the "Name`Code" form that the Enter branch parses.
                     .Items.Add(IIf(Trim(MainForm.RSS("CusName") & "") = "", "", Trim(MainForm.RSS("CusName") & "")) & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode"))) : R = R + 1
                 Loop
+                MainForm.RSS.Close()
                 If R > 0 Then .Text = .Items(0) : .Focus() Else MsgBox("Party Name Empty")
             End With
         End If
