@@ -51,6 +51,7 @@ Partial Public Class FrmGas1Invoice
                     ' serial text.
                     For I As Integer = 1 To .Rows.Count - 1
                         If Val(Trim(.Item(I, 4))) = Val(Trim(DRd("SubCode") & "")) Then
+                            DRd.Close()
                             MsgBox("This Serial_No Already Exist at Line " & I)
                             TxtSLNo.SelectionStart = 0
                             TxtSLNo.SelectionLength = Len(TxtSLNo.Text)
@@ -71,6 +72,7 @@ Partial Public Class FrmGas1Invoice
                     .Item(.Row, 4) = Val(Trim(DRd("SubCode") & ""))
                     .Item(.Row, 5) = Val(Trim(DRd("ProCode") & ""))
                     .Item(.Row, 6) = Val(Trim(DRd("TagType") & ""))
+                    DRd.Close()
                     ' Scrolls so the newly added line is visible.
                     .TopRow = .Row
                     TxtSLNo.Text = ""
@@ -106,7 +108,9 @@ Partial Public Class FrmGas1Invoice
         ElseIf e.KeyCode = Keys.Delete Then
             If MsgBox("Confirm Delete", 276, "T.Ravi") = vbYes Then
                 ' Removes the current line and recalculates the totals to match.
-                Msf.Rows.Remove(Msf.Row)
+                If Msf.Row > 0 Then
+                    Msf.Rows.Remove(Msf.Row)
+                End If
                 calc()
             End If
 
@@ -173,8 +177,8 @@ Partial Public Class FrmGas1Invoice
                     .Item(.Row, 10) = ""
                 End If
                 If Val(.Item(.Row, 10)) > 0 Then
-                    ' The percentage tax here is formatted to one decimal place.
-                    .Item(.Row, 11) = Format(Val(.Item(.Row, 9)) * (Val(.Item(.Row, 10)) / 100), "0.0")
+                    ' The percentage tax here is formatted to two decimal places.
+                    .Item(.Row, 11) = Format(Val(.Item(.Row, 9)) * (Val(.Item(.Row, 10)) / 100), "0.00")
                 Else
                     .Item(.Row, 11) = TaxVal
                 End If
