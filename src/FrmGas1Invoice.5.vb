@@ -61,7 +61,7 @@ Partial Public Class FrmGas1Invoice
         SqlStr = SqlStr & " group by CusCode,RDate,BillNo,RecIssNo,RefNo,YearControl,Branch "
         ' The TOTAL row repeats the same date, customer, branch and DC filters as the detail rows
         ' so that its sums match them. Any filter added above must be added here too.
-        SqlStr = SqlStr & " union all select 'TOTAL' CusName,Null RecDate,sum(Pieces) Pieces,Sum(Amount) Amount,sum(Tax) Tax,Null Discount,Null Rnd,(Sum(isnull(Total,0))-isnull(Max(Discount),0))+isnull(Max(RoundOff),0) Total,Null BillNo,Null RecIssNo,Null RefNo,Null YearControl,Null Branch,Null ProCode,Null CusCode,Null RDate,1 Sno from GasSales D where ISNULL(De,'')<>'Y' and Rdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and EntryPoint='INVOICE1 ENTRY' "
+        SqlStr = SqlStr & " union all select 'TOTAL' CusName,Null RecDate,sum(Pieces) Pieces,Sum(Amount) Amount,sum(Tax) Tax,Null Discount,Null Rnd,Sum(Total) Total,Null BillNo,Null RecIssNo,Null RefNo,Null YearControl,Null Branch,Null ProCode,Null CusCode,Null RDate,1 Sno from (select sum(Pieces) Pieces,Sum(Amount) Amount,sum(Tax) Tax,(Sum(isnull(Total,0))-isnull(Max(Discount),0))+isnull(Max(RoundOff),0) Total from GasSales D where ISNULL(De,'')<>'Y' and Rdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and EntryPoint='INVOICE1 ENTRY' "
 
         If Val(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1)) = 0 Then
         Else
@@ -74,6 +74,8 @@ Partial Public Class FrmGas1Invoice
             SqlStr = SqlStr & " and DCNo =@DCNo "
         End If
 
+        SqlStr = SqlStr & " group by CusCode,RDate,BillNo,RecIssNo,RefNo,YearControl,Branch) T "
+
         ' Sno is 0 for detail rows and 1 for the TOTAL row, so the total always sorts last.
         SqlStr = SqlStr & " order by Sno,Rdate,CusName,CusCode,RecIssNo "
 
@@ -84,6 +86,7 @@ Partial Public Class FrmGas1Invoice
         End If
         MDs = New DataSet
         MDa.Fill(MDs, "SKGASSALESView" & Node_Id)
+        MCon.Close()
         With MsfView
             .DataSource = Nothing
             .DataSource = Nothing
