@@ -97,6 +97,7 @@ Partial Public Class FrmGas1Invoice
                 If k.Read Then
                     IGST = True
                 End If
+                k.Close()
 
                 ReDim ST(14)
                 ST(0) = "Select (select top 1 Unit from " & MAINDB & ".Dbo.SubProduct where TagType=D.TagType and isnull(Unit,'')<>'') Units,HsnCode,0 Sno,RDate,TagType,ProCode,TypeName,(case when hsncode='28044010' and tagtype=1 then 'OXYGEN-MEDICAL' else gasname end) GasName,RecIssNo,BillNo,RefNo,YearControl,Branch,DcDate,DcNo,cast(DcNo as int) as DCNo1,(select top 1 ProName from " & MAINDB & ".Dbo.Product where ProCode=D.ProCode) ProName,(select top 1 Type from " & MAINDB & ".Dbo.Tagtype where TagTypeCode=D.TagType) GasName0,Sum(Pieces) Pieces,Rate,TaxPer,sum(Total) Total,Sum(Tax) Tax,Sum(Amount) Amount,GasName GasName1,isnull(Remarks,'') Remarks "
@@ -127,6 +128,7 @@ Partial Public Class FrmGas1Invoice
                 Da = New SqlDataAdapter(StrConnect, Con)
                 Cmd = New SqlCommandBuilder(Da)
                 Da.Fill(Dt)
+                Con.Close()
                 Dim CRow As Integer
                 CRow = 0
                 For R = 0 To Dt.Rows.Count - 1
@@ -245,7 +247,7 @@ Partial Public Class FrmGas1Invoice
                     End If
                 Next
 
-                SKPrintDialog.ShowDialog()
+                If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
                 SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                 SKPrint.PrinterSettings.Copies = 1
@@ -314,6 +316,7 @@ Partial Public Class FrmGas1Invoice
             k = SKDATA(ConStr, TranCon)
             If k.Read Then
                 s1 = "CREDIT BILL"
+                k.Close()
             Else
                 k.Close()
                 s1 = "CASH BILL"
@@ -381,6 +384,7 @@ Partial Public Class FrmGas1Invoice
             Da = New SqlDataAdapter(ConStr, Con)
             Cmd = New SqlCommandBuilder(Da)
             Da.Fill(Dt)
+            Con.Close()
             Dim Prntln As Integer
             Dim CRow As Integer
             CRow = 0
