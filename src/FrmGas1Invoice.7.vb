@@ -14,8 +14,8 @@ Partial Public Class FrmGas1Invoice
             ' Party items read "Name`Code"; the number after the backtick is the customer code,
             ' e.g. "RAJ GASES`105" gives 105. With no backtick Val reads the name and gets 0, so
             ' the vendor check is skipped and focus still moves on.
-            If Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))) <> 0 Then
-                MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))), MainCon)
+            If Val(Trim(Mid(CmbEParty.Text, InStr(CmbEParty.Text, "`") + 1))) <> 0 Then
+                MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbEParty.Text, InStr(CmbEParty.Text, "`") + 1))), MainCon)
                 ' State is nonzero once the shared connection is open, so it is closed first; Open
                 ' on an open connection throws, and closing also ends any reader left on it.
                 If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
@@ -227,7 +227,7 @@ Partial Public Class FrmGas1Invoice
     Private Sub DataLoad()
         Dim Str As String = ""
         ' Party code must be positive; a text without a backtick parses to 0 and is rejected here.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then
+        If Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) <= 0 Then
             MsgBox("Invalid Party")
             Exit Sub
         End If
@@ -235,9 +235,9 @@ Partial Public Class FrmGas1Invoice
         Dim Da As SqlDataAdapter
         Dim Cn As SqlConnection
         Dim Iscms As Boolean = False
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then
+        If Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) > 0 Then
             ' Parties whose customer category is HOSPITAL get a different HSN lookup below.
-            Dim RSSD As SqlDataReader = SKDATA("Select * from Customer where Cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Category='HOSPITAL'", MainCon)
+            Dim RSSD As SqlDataReader = SKDATA("Select * from Customer where Cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & " and Category='HOSPITAL'", MainCon)
             If RSSD.Read Then Iscms = True
         End If
         With DataSearch
@@ -261,8 +261,8 @@ Partial Public Class FrmGas1Invoice
             ' Only unweighed challans (Weight null or 0) not flagged in De or Adjt, dated up to
             ' DtpDcDate, are listed; DtpFrDate and DtpToDate are not used here.
             Str = Str & " from gasdc D where isnull(Weight,0)=0 and isnull(De,'')<>'Y' and isnull(Adjt,'')<>'Y' and RDate<='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "' "
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then
-                Str = Str & " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+            If Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) > 0 Then
+                Str = Str & " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
             End If
             If Trim(TxtDcNo.Text) <> "" Then
                 ' The DC number goes in as a parameter, while the party code is joined in as text
@@ -279,6 +279,7 @@ Partial Public Class FrmGas1Invoice
             Ds = New DataSet
             ' The table name carries Node_Id so the name differs per node.
             Da.Fill(Ds, "RenriVikDCLoad" + Node_Id)
+            Cn.Close()
 
             With DataSearch.ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
