@@ -19,6 +19,7 @@ Partial Public Class FrmGasDC
                             ' text.
                             If Val(Trim(.Item(i, 4))) = Val(Trim(MRDR("SubCode") & "")) Then
                                 MsgBox("This Serial_No Already Exist at Line " & i)
+                                MRDR.Close()
                                 Exit Sub
                             End If
                         Next
@@ -37,8 +38,8 @@ Partial Public Class FrmGasDC
                         .Item(.Row, 6) = Val(Trim(MRDR("TagType") & ""))
                     Else
                         MsgBox("Invalid Serial_No")
-                        MRDR.Close()
                     End If
+                    MRDR.Close()
                 End With
             End If
         ElseIf e.KeyCode = Keys.Delete Then
