@@ -20,7 +20,7 @@ Partial Public Class FrmGasDC
         ' The party code is the text after the backtick. For example, "Name`12" gives 12. Without
         ' a backtick the whole text is read, and Val of a leading name gives 0, which rejects the
         ' entry.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
@@ -82,7 +82,7 @@ L0:
             StrSqlC = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
             StrSqlC.Connection.Open()
             StrSqlC.ExecuteNonQuery()
-            MainForm.RSS = StrSqlC.ExecuteReader
+            MainForm.RSS = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock)", TranCon, TRANS).ExecuteReader
             SLNO = 1
             RefNo = 0
             YearControl = ""
@@ -124,7 +124,7 @@ L0:
                         MainForm.StrSqlT.Parameters("@TypeName").Value = UCase(Trim(.Item(K, 2) & ""))
                         MainForm.StrSqlT.Parameters("@GasName").Value = UCase(Trim(.Item(K, 3) & ""))
                         StrColumn = "CusCode,"
-                        StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                        StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                         StrColumn = StrColumn & "RDate,"
                         StrInsert = StrInsert & ",'" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "',"
                         StrColumn = StrColumn & "DCNO,"
@@ -266,12 +266,13 @@ L1:
                     If CHK_RES = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
                     Err.Description = ""
                     ' A retry reruns the whole lock wait, numbering and inserts from the start.
-                    GoTo L0
+                    Resume L0
                 End If
                 Err.Description = ""
-                TRANS.Rollback() : ADOMainCon.RollbackTrans()
+                If CHK_RES = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
             Else
                 TRANS.Commit() : ADOMainCon.CommitTrans()
+                On Error GoTo 0
                 MsgBox("DC IssueNo : " & SLNO, MsgBoxStyle.ApplicationModal + MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                 ' OpenMode.Output replaces the file, so it holds only the last saved challan.
                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
