@@ -38,9 +38,9 @@ Partial Public Class FrmGasDC
     Private Sub CmbEParty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbEParty.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' A zero code skips validation and moves on to the serial number field.
-            If Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1))) = 0 Then
             Else
-                MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))) & "", MainCon)
+                MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1))) & "", MainCon)
                 ' The shared connection is closed if it is left open, because Open on an already
                 ' open connection throws.
                 If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
@@ -243,7 +243,7 @@ Partial Public Class FrmGasDC
         ' throws, it stays false.
         ViewShowTF = False
         PhotoPictureV.Visible = False
-        Dim Main_Con As New SqlConnection
+        Using Main_Con As New SqlConnection
         Main_Con.ConnectionString = TranStr
         Main_Con.Open()
         ' The month is written as a name in the date literals, so the server cannot swap day and
@@ -365,6 +365,7 @@ Partial Public Class FrmGasDC
             .Refresh()
             ViewShowTF = True
         End With
+        End Using
 
 
     End Sub
