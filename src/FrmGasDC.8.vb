@@ -38,6 +38,7 @@ Partial Public Class FrmGasDC
 
         If SKCREATE(SQry1, TranCon) = False Then
             MsgBox("Create Error Kindly ReTry")
+            SCnL.Close()
             Exit Sub
         End If
 
@@ -80,6 +81,7 @@ Partial Public Class FrmGasDC
         Dim ErrorD As New DataSet
 
         SKDA.Fill(ErrorD, "SKGASDCView1" & Node_Id)
+        SCnL.Close()
         With MsfView
             .DataSource = Nothing
 
@@ -234,6 +236,10 @@ Partial Public Class FrmGasDC
             End If
 
             SKDA = SKDATA("Select  (Select ProName from Product where Procode=D.ProCode) TypeName,(Select Type from TagType where TagTypeCode=D.TagType) GasName,* from SubProduct D where SubProName='" & Replace(Trim(TxtSLNo.Text), "'", "''") & "' and isnull(Active,'')<>'N' AND ISNULL(TAGED,'')='N' ", MainCon)
+            If InStr(Trim(CboProduct.Text), "`") = 0 Or InStr(Trim(CboTagType.Text), "`") = 0 Then
+                MsgBox("Invalid TYPE")
+                Exit Sub
+            End If
 
 
             With Msf
