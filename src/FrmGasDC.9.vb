@@ -35,8 +35,8 @@ Partial Public Class FrmGasDC
             SAV.Filter = "(*.xls)|*.xls"
             If SAV.ShowDialog = Windows.Forms.DialogResult.OK Then
                 MyFile = SAV.FileName
-                SAV.Dispose()
             End If
+            SAV.Dispose()
             ' Cancelling the dialog leaves MyFile empty, so nothing is saved.
             If Trim(MyFile) = "" Then MsgBox("InValid File") : Exit Sub
             ' The sheet is written before Excel is looked for, so the file stays on disk even
@@ -99,7 +99,7 @@ Partial Public Class FrmGasDC
         ' and not the previous photo.
         LoadPicture(PhotoPicture, SKCurDir & "\lantalor.jpg")
         LoadPicture(PhotoPicture1, SKCurDir & "\lantalor.jpg")
-        SKOpenFileDialog.ShowDialog()
+        If SKOpenFileDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then SKOpenFileDialog.FileName = ""
         ' Dir returns an empty string for a path that does not exist. Either case falls back to
         ' the placeholder.
         If Trim(SKOpenFileDialog.FileName) = "" Or Dir(SKOpenFileDialog.FileName) = "" Then
@@ -128,7 +128,7 @@ Partial Public Class FrmGasDC
         PhotoPicture1.Left = 0
         PhotoPicture.Refresh()
         PhotoPicture1.Refresh()
-        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, CInt(VB6.PixelsToTwipsX(PhotoPicture1.Width)), CInt(VB6.PixelsToTwipsY(PhotoPicture1.Height)), PhotoPicture1.Handle.ToInt32, 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
         ' Zero means no capture window was made, and then no messages are sent.
         If hCap Then
             SendMessage(hCap, 1034, 0, 0)
@@ -157,6 +157,7 @@ Partial Public Class FrmGasDC
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
         Dim A As Integer
         A = SendMessage(hCap, 1035, 0, 0)
+        SendMessage(hCap, &H10, 0, 0)
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()
