@@ -6,19 +6,20 @@ Partial Public Class FrmGasDC
             ' The party text has the form "Name`Code", and only the part after the backtick is
             ' read as the customer code. For example, "Name`123" gives 123. Val returns 0 when the
             ' text is not numeric, so 0 means no usable code.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 CmbParty.Focus()
             Else
 
-                MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+                MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
                 If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
                 MainForm.StrSql.Connection.Open()
                 MainForm.StrSql.ExecuteNonQuery()
                 MainForm.RSS = MainForm.StrSql.ExecuteReader
                 If MainForm.RSS.Read = False Then
-                    MsgBox("Invalid Vendor") : Exit Sub
+                    MainForm.RSS.Close() : MsgBox("Invalid Vendor") : Exit Sub
                 End If
+                MainForm.RSS.Close()
                 Dim Str As String
                 Dim cn As New SqlClient.SqlConnection
                 Dim da As SqlClient.SqlDataAdapter
@@ -50,6 +51,7 @@ Partial Public Class FrmGasDC
                 ds = New DataSet
                 ' Node_Id in the table name keeps this table name separate for each node.
                 da.Fill(ds, "SKGASDCViews1" & Node_Id)
+                cn.Close()
                 With MSFEmpty
                     .DataSource = Nothing
                     .DataSource = ds.Tables("SKGASDCViews1" & Node_Id)
@@ -199,7 +201,7 @@ Partial Public Class FrmGasDC
                     ' number in the message is the grid row index.
                     For i = 1 To .Rows.Count - 1
                         If Val(Trim(.Item(i, 4))) = Val(Trim(RSS("SubCode") & "")) Then
-                            MsgBox("This Serial_No Already Exist at Line " & i) : TxtSLNo.SelectionStart = 0 : TxtSLNo.SelectionLength = Len(TxtSLNo.Text) : Exit Sub
+                            RSS.Close() : MsgBox("This Serial_No Already Exist at Line " & i) : TxtSLNo.SelectionStart = 0 : TxtSLNo.SelectionLength = Len(TxtSLNo.Text) : Exit Sub
                         End If
                     Next
                     ' Each new row is appended at the end, and column 0 holds its row index as the
@@ -215,6 +217,7 @@ Partial Public Class FrmGasDC
                     .Item(.Row, 4) = Val(Trim(RSS("SubCode") & ""))
                     .Item(.Row, 5) = Val(Trim(RSS("ProCode") & ""))
                     .Item(.Row, 6) = Val(Trim(RSS("TagType") & ""))
+                    RSS.Close()
                     .TopRow = .Row
                     TxtSLNo.Text = "" : TxtSLNo.Focus()
                 End With
