@@ -92,8 +92,10 @@ Partial Public Class FrmGasInvoice
         Dim font10Down As New Font("Arial", 10, FontStyle.Regular)
 
         Dim FontTitle As New Font("Times New Roman", 22, FontStyle.Bold)
+        ItemFont9B.Dispose()
         ItemFont9B = New Font("Arial", 10, FontStyle.Regular)
         Dim recDes As RectangleF
+        Try
 
         Dim voy As Integer = -100
         Dim voyy As Integer = 75
@@ -120,6 +122,7 @@ Partial Public Class FrmGasInvoice
             ' Only the first matching row is used; with no match ChQDueDate stays empty.
             ChQDueDate = Format(ReadInvOutstand!DueDate, "dd/MMM/yyyy")
         End If
+        ReadInvOutstand.Close()
 
         J = 0
         Dim linepen As New Pen(Color.Black, 2)
@@ -772,9 +775,11 @@ Partial Public Class FrmGasInvoice
                 PresentLine = 0
                 e.HasMorePages = True '''''to print another page ..i set the flag to true..
                 SKPrint.DefaultPageSettings.Landscape = portrait
+                ReadInvOutstand.Close()
                 Exit Sub
             End If
         Loop
+        ReadInvOutstand.Close()
 
         SubTotAmount = 0
 
@@ -810,6 +815,7 @@ Partial Public Class FrmGasInvoice
                 J = J + 1
             End If
         End If
+        ReadInvOutstand.Close()
 
         If J > 53 Then
             e.Graphics.DrawLine(blackPen, voyy + 10 + 5 + 505, stlineY, voyy + 10 + 5 + 505, (J + 1) * extra + voy + 10)
@@ -908,7 +914,7 @@ Partial Public Class FrmGasInvoice
         If J > 47 Then
             PresentLine = 0
             e.HasMorePages = True '''''to print another page ..i set the flag to true..
-            SKPrint.DefaultPageSettings.Landscape = True
+            SKPrint.DefaultPageSettings.Landscape = portrait
             Exit Sub
         End If
         ' The footer sits at fixed rows rather than after the last content row, so it always lands
@@ -994,6 +1000,11 @@ Partial Public Class FrmGasInvoice
 
         ' Only this path ends the job; every earlier exit asks for another page.
         e.HasMorePages = False
+        Finally
+            For Each Item As IDisposable In New IDisposable() {ItemFont9B, blackPen, Font12bold, Font10bold, Font10, Font14B, fontBold, Fontbold10, fontbold14, font10Down, FontTitle}
+                Item.Dispose()
+            Next
+        End Try
 
     End Sub
 
