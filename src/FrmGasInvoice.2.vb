@@ -107,13 +107,13 @@ Partial Class FrmGasInvoice
         If e.KeyCode = Keys.Enter Then
             ' The party text has the form Name`Code, and the code is read after the first
             ' backtick. For "ABC`105", InStr gives 4 and Mid from 5 gives "105". With no backtick
-            ' or no number, Val gives 0 and the entry is rejected.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            ' the whole text is the code, and with no number Val gives 0 and the entry is rejected.
+            If Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 CmbParty.Focus()
                 Exit Sub
             Else
-                MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "", MainCon)
+                MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & "", MainCon)
                 ' Opening a SqlConnection that is already open throws, so the shared connection is
                 ' closed first. Closing it also ends any reader left open from an earlier lookup.
                 If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
@@ -123,9 +123,11 @@ Partial Class FrmGasInvoice
 
                 ' No row means the code is not in Customer, so focus stays on the party box.
                 If MainForm.RSS.Read = False Then
+                    MainForm.RSS.Close()
                     MsgBox("Invalid Vendor")
                     Exit Sub
                 End If
+                MainForm.RSS.Close()
                 CboBillType.Focus()
             End If
 
@@ -147,6 +149,7 @@ Partial Class FrmGasInvoice
                     .Items.Add(IIf(Trim(MainForm.RSS!CusName & "") = "", "", Trim(MainForm.RSS!CusName & "")) & "`" & IIf(MainForm.RSS!CusCode & "" = "", "", MainForm.RSS!CusCode))
                     R = R + 1
                 End While
+                MainForm.RSS.Close()
                 If R > 0 Then
                     .Text = .Items.Item(0)
                     .Focus()
