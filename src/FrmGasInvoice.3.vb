@@ -36,6 +36,7 @@ Partial Public Class FrmGasInvoice
                         ' Duplicates are matched on the SubCode in column 4, not on the scanned
                         ' text.
                         If Val(Trim(.Item(I, 4))) = Val(Trim(Temp("SubCode") & "")) Then
+                            Temp.Close()
                             MsgBox("This Serial_No Already Exist at Line " & I)
                             TxtSLNo.SelectionStart = 0
                             TxtSLNo.SelectionLength = Len(TxtSLNo.Text)
@@ -56,6 +57,7 @@ Partial Public Class FrmGasInvoice
                     .Item(.Row, 4) = Val(Trim(Temp("SubCode") & ""))
                     .Item(.Row, 5) = Val(Trim(Temp("ProCode") & ""))
                     .Item(.Row, 6) = Val(Trim(Temp("TagType") & ""))
+                    Temp.Close()
                     .TopRow = .Row
                     TxtSLNo.Text = ""
                     TxtSLNo.Focus()
@@ -95,7 +97,7 @@ Partial Public Class FrmGasInvoice
 
         ElseIf e.KeyCode = Keys.Delete Then
             If MsgBox("Confirm Delete", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "M.Sample") = MsgBoxResult.Yes Then
-                Msf.Rows.Remove(Msf.Row)
+                If Msf.Row > 0 Then Msf.Rows.Remove(Msf.Row)
                 calc()
             End If
         ElseIf e.KeyCode = Keys.Escape Then
@@ -161,7 +163,7 @@ Partial Public Class FrmGasInvoice
                     .Item(.Row, 10) = ""
                 End If
                 If Val(.Item(.Row, 10)) > 0 Then
-                    .Item(.Row, 11) = Format(Val(.Item(.Row, 9)) * (Val(.Item(.Row, 10)) / 100), "0.0")
+                    .Item(.Row, 11) = Format(Val(.Item(.Row, 9)) * (Val(.Item(.Row, 10)) / 100), "0.00")
                 Else
                     ' Cancelling both prompts stores 0, which removes the tax from the line.
                     .Item(.Row, 11) = B
