@@ -47,7 +47,7 @@ Partial Public Class FrmGasInvoice
         End If
         If Val(GSalesCode) = 0 Or Val(GSalesTaxCode) = 0 Then MsgBox("Sales A/c or Sales Tax A/C no Exist") : Exit Sub
 
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
+        If Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
 
 
 
@@ -120,6 +120,8 @@ Partial Public Class FrmGasInvoice
 
             MainForm.StrSqlT = New SqlClient.SqlCommand("select * from BControl", conset.TranCon)
             MainForm.StrSqlT.Transaction = TRANS
+            MainForm.StrSqlT.CommandText = "Update Bcontrol set Lok='Y' where isnull(RefNo,-1)=" & NREFNO - 1 & ""
+            If MainForm.StrSqlT.ExecuteNonQuery() = 0 Then MsgBox("Sorry this Record Not Save") : GoTo ERR
             If Entmode = 2 Then
 
 
@@ -184,7 +186,7 @@ Again1:
                 For Newitem = 1 To .Rows.Count - 1
 
                     StrColumn = "CusCode,"
-                    StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                    StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
 
 
                     StrColumn = StrColumn & "RDate,"
@@ -892,7 +894,7 @@ Again1:
                 StrInsert = StrInsert & "'LS',"
 
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
 
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & "" & NREFNO & ","
@@ -981,7 +983,7 @@ Again1:
                 StrInsert = StrInsert & "'RO',"
 
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
 
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & "" & NREFNO & ","
@@ -1037,7 +1039,7 @@ Again1:
 
             If Trim(CboBillType.Text) = "CREDIT" And Val(TxtTotal.Text) <> 0 Then
                 StrColumn = "CusCode,"
-                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
 
 
                 StrColumn = StrColumn & "RDate,"
@@ -1068,7 +1070,7 @@ Again1:
                 StrInsert = StrInsert & "'CR',"
 
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
 
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & "" & NREFNO & ","
@@ -1123,7 +1125,7 @@ Again1:
 
 
                 StrColumn = "CusCode,"
-                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
 
 
                 StrColumn = StrColumn & "RDate,"
@@ -1139,7 +1141,7 @@ Again1:
                 StrInsert = StrInsert & "'SA" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & "" & Val(NRECISSNO) & "-" & YEARCONTROL & "" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(Me.CboBranch.Text), "`") + 1))) & "',"
 
                 StrColumn = StrColumn & "Amount,"
-                StrInsert = StrInsert & "" & Format(Val(TxtTotal.Text), "0.00") & ","
+                StrInsert = StrInsert & "" & Format(Math.Abs(Val(TxtTotal.Text)), "0.00") & ","
 
 
                 StrColumn = StrColumn & "RefNo,"
@@ -1227,7 +1229,7 @@ Again1:
                     StrInsert = StrInsert & "'C',"
 
                     StrColumn = StrColumn & "TCusCode,"
-                    StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
 
                     StrColumn = StrColumn & "RefNo,"
                     StrInsert = StrInsert & "" & NREFNO & ","
@@ -1295,6 +1297,7 @@ ERR1:
             Else
                 TRANS.Commit()
                 conset.ADOMainCon.CommitTrans()
+                On Error GoTo ERR3
                 MsgBox("Sales No : " & NRECISSNO & "", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
 
 
@@ -1315,6 +1318,10 @@ ERR1:
 
 
             End If
+            GoTo ERR2
+ERR3:
+            FileClose(1)
+            MsgBox(Err.Description)
             GoTo ERR2
 ERR:
             Err.Description = ""
