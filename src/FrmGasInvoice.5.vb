@@ -45,15 +45,20 @@ Partial Public Class FrmGasInvoice
         If Trim(TxtVDCNo.Text) <> "" Then SqlStr = SqlStr & " and DCNo =@DCNo "
         SqlStr = SqlStr & " group by CusCode,RDate,BillNo,RecIssNo,RefNo,YearControl,Branch "
 
-        SqlStr = SqlStr & " union all select 'TOTAL' CusName,Null RecDate,sum(Pieces) Pieces,Sum(Amount) Amount,sum(Tax) Tax,Null Discount,Null Rnd,(Sum(isnull(Total,0))-isnull(Max(Discount),0))+isnull(Max(RoundOff),0) Total,Null BillNo,Null RecIssNo,Null RefNo,Null YearControl,Null Branch,Null ProCode,Null CusCode,Null RDate,1 Sno from GasSales D where ISNULL(De,'')<>'Y' and Rdate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and EntryPoint='INVOICE ENTRY' "
+        SqlStr = SqlStr & " union all select 'TOTAL' CusName,Null RecDate,sum(Pieces) Pieces,Sum(Amount) Amount,sum(Tax) Tax,Null Discount,Null Rnd,Sum(isnull(Total,0)) Total,Null BillNo,Null RecIssNo,Null RefNo,Null YearControl,Null Branch,Null ProCode,Null CusCode,Null RDate,1 Sno from (select sum(Pieces) Pieces,Sum(Amount) Amount,sum(Tax) Tax,(Sum(isnull(Total,0))-isnull(Max(Discount),0))+isnull(Max(RoundOff),0) Total from GasSales D where ISNULL(De,'')<>'Y' and Rdate between '" & Format(Me.DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(Me.DtpToDate.Value, "dd/MMM/yyyy") & "' and EntryPoint='INVOICE ENTRY' "
         If Val(Mid(Trim(Me.CmbEParty.Text), InStr(Trim(Me.CmbEParty.Text), "`") + 1)) <> 0 Then SqlStr = SqlStr & " and cusCode =" & Val(Mid(Trim(Me.CmbEParty.Text), InStr(Trim(Me.CmbEParty.Text), "`") + 1)) & " "
         SqlStr = SqlStr & strBranch
         If Trim(TxtVDCNo.Text) <> "" Then SqlStr = SqlStr & " and DCNo =@DCNo "
+        SqlStr = SqlStr & " group by CusCode,RDate,BillNo,RecIssNo,RefNo,YearControl,Branch) T "
         SqlStr = SqlStr & " order by Sno,Rdate,CusName,CusCode,RecIssNo "
         da = New SqlClient.SqlDataAdapter(SqlStr, SqlCon)
         da.SelectCommand.Parameters.AddWithValue("@DCNo", Trim(TxtVDCNo.Text))
         ds = New DataSet
-        da.Fill(ds, "SKGASSALESView" & Node_Id)
+        Try
+            da.Fill(ds, "SKGASSALESView" & Node_Id)
+        Finally
+            SqlCon.Dispose()
+        End Try
         With MsfView
             .DataSource = Nothing
             .DataSource = Nothing
