@@ -81,6 +81,7 @@ Partial Public Class FrmGasInvoice
                 ' TaxType OTHERSTATE.
                 Rs1 = SKDATA("Select * from GasSales D where refno=" & Val(PreInvNo) & " and RecIssNo=" & Val(PreRecIssNo) & " and yearcontrol='" & Trim(strYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & PreInvDate.ToString("dd/MMM/yyyy") & "' and isnull(TaxType,'')='OTHERSTATE' ", TranCon)
                 If Rs1.Read = True Then IGST = True
+                Rs1.Close()
                 ' The union tags ordinary lines (DcType not 'R') with Sno 0 and replacement lines
                 ' with Sno 1. GasName is renamed here: CO2 for a HOSPITAL customer becomes CO2
                 ' GAS-MEDICAL, and HSN 28044010 with TagType 1 becomes OXYGEN-MEDICAL. GasName1
@@ -93,6 +94,7 @@ Partial Public Class FrmGasInvoice
                 SqlDataAdapterObj = New SqlDataAdapter(SqlStr, SqlConnectionObj)
                 SqlCommandBuilderObj = New SqlCommandBuilder(SqlDataAdapterObj)
                 SqlDataAdapterObj.Fill(DtGet) : R = 0 : lintexit = 0
+                SqlConnectionObj.Close()
                 Do While R < DtGet.Rows.Count
                     ' lintexit stays 0 until the banner is written, which keeps it to a single
                     ' row. The banner leaves the Remarks column unset.
@@ -173,7 +175,7 @@ Partial Public Class FrmGasInvoice
                     R = R + 1
                 Loop
             End With
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
             SKPrint.PrinterSettings.Copies = 1
             SKPrint.DefaultPageSettings.Landscape = False
@@ -208,6 +210,7 @@ Partial Public Class FrmGasInvoice
             SqlStr = Trim(COM)
             Rs1 = SKDATA("Select * from Collection S where refno=" & Val(PreInvNo) & " and RecIssNo=" & Val(PreRecIssNo) & " and yearcontrol='" & Trim(strYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & PreInvDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='CR'", TranCon)
             If Rs1.Read = True Then SqlStr = "CREDIT BILL" Else Rs1.Close() : SqlStr = "CASH BILL"
+            Rs1.Close()
             SqlStr = "CREDIT BILL"
             StrHead = SqlStr
             CusName = "" : CDoorno = "" : CAdd1 = "" : CAdd2 = "" : CArea = "" : CCity = "" : CPincode = "" : CPhone = "" : CCell = "" : CTinNo = "" : CBillDate = "" : CBillNo = ""
@@ -244,6 +247,7 @@ Partial Public Class FrmGasInvoice
             SqlDataAdapterObj = New SqlDataAdapter(SqlStr, SqlConnectionObj)
             SqlCommandBuilderObj = New SqlCommandBuilder(SqlDataAdapterObj)
             SqlDataAdapterObj.Fill(DtGet) : R = 0 : lintexit = 0
+            SqlConnectionObj.Close()
             Do While R < DtGet.Rows.Count
                 If Val(Trim(DtGet.Rows(R).Item("SNo") & "")) = 1 And lintexit = 0 Then
                     IntLineSet = IntLineSet + 1
