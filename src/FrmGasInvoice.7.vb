@@ -12,12 +12,12 @@ Partial Public Class FrmGasInvoice
         If e.KeyCode = Keys.Enter Then
             ' The combo text has the form "Name`Code" and Val reads the code after the backtick. A
             ' blank or non-numeric code gives zero, so the lookup is skipped and focus moves on.
-            If Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(CmbEParty.Text, InStr(CmbEParty.Text, "`") + 1))) = 0 Then
                 TxtVSLNo.Focus()
             Else
                 ' A non-zero code must exist in Customer on MainCon. Otherwise the message shows
                 ' and focus stays here.
-                MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))), MainCon)
+                MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbEParty.Text, InStr(CmbEParty.Text, "`") + 1))), MainCon)
                 ' A SqlConnection allows one open reader unless MARS is on. Closing the connection
                 ' first releases any reader an earlier lookup left open on it.
                 If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
@@ -238,15 +238,15 @@ Partial Public Class FrmGasInvoice
     Private Sub DataLoad()
         Dim StrSqlStr As String = ""
         ' A party must be chosen. Code zero or below stops the load before any query runs.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then
+        If Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) <= 0 Then
             MsgBox("Invalid Party")
             Exit Sub
         End If
         Dim HosFlg As Boolean = False
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then
+        If Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) > 0 Then
             ' The party counts as a hospital only when Customer has this code with Category
             ' 'HOSPITAL'. This choice picks the HSN expression below.
-            Dim RdrHos As SqlDataReader = SKDATA("Select * from Customer where Cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Category='HOSPITAL'", MainCon)
+            Dim RdrHos As SqlDataReader = SKDATA("Select * from Customer where Cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & " and Category='HOSPITAL'", MainCon)
             If RdrHos.Read = True Then HosFlg = True
         End If
         With DataSearch
@@ -273,8 +273,8 @@ Partial Public Class FrmGasInvoice
             ' are listed. The month is written as a name, which avoids day/month mix-ups under an
             ' English server language.
             StrSqlStr = StrSqlStr & " from gasdc D where isnull(Weight,0)=0 and isnull(De,'')<>'Y' and isnull(Adjt,'')<>'Y' and RDate<='" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "' "
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) > 0 Then
-                StrSqlStr = StrSqlStr & " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+            If Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) > 0 Then
+                StrSqlStr = StrSqlStr & " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
             End If
 
             If Trim(TxtDcNo.Text) <> "" Then
@@ -292,6 +292,7 @@ Partial Public Class FrmGasInvoice
             ' The table name carries Node_Id, for example RenriVikDCLoad plus the node id. The
             ' same name is used to bind the grid below.
             StrAdp.Fill(StrSet, "RenriVikDCLoad" & Node_Id)
+            TranStrCon.Close()
 
             With DataSearch.ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
