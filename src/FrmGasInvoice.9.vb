@@ -84,15 +84,19 @@ Partial Public Class FrmGasInvoice
             SSaveDialog.Filter = "(*.xls)|*.xls"
             If SSaveDialog.ShowDialog() = DialogResult.OK Then
                 MFileName = SSaveDialog.FileName
-                SSaveDialog.Dispose()
             End If
+            SSaveDialog.Dispose()
             ' Cancelling the dialog leaves the name empty, which ends here.
             If Trim(MFileName) = "" Then MsgBox("InValid File") : Exit Sub
             ' The file is saved before Excel is started, so it stays on disk even if Excel cannot
             ' open it.
             MsfView.SaveExcel(MFileName, "SALESREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim XlApp As Object
-            XlApp = CreateObject("Excel.Application")
+            Dim XlApp As Object = Nothing
+            Try
+                XlApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                XlApp = Nothing
+            End Try
             If XlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                 Exit Sub
