@@ -241,6 +241,7 @@ Partial Public Class FrmPO
                 rectf = New RectangleF(PXX + 5, (Ctr * 20) + PYY, 475, 25)
                 e.Graphics.DrawString(Remarks, BFont10, System.Drawing.Brushes.Black, rectf, LeftFormat)
 
+                LSCFont.Dispose()
                 LSCFont = New Font("Lucida Console", 9, FontStyle.Bold)
                 'Cst
                 Remarks = Trim(ooDr.Item("Cof") & "")
@@ -812,6 +813,7 @@ Partial Public Class FrmPO
                 ' dividers, the amount in words and the signature.
                 If SKCREATE(ssql, TranCon) = False Then
                     MsgBox("Create Error Kindly ReTry")
+                    DisposeAll(LeftFormat, RightFormat, CenterFormat, aPen, aBrush, NFont6, BFont6, NFont8, BFont8, NFont9, BFont9, NFont10, BFont10, NFont11, BFont11, NFont12, BFont12, NFont14, BFont14, BFont16, LSCFont, LSCNFont)
                     Exit Sub
                 End If
 
@@ -997,8 +999,15 @@ Partial Public Class FrmPO
             e.Graphics.DrawString(Remarks, TxtFont10.Font, System.Drawing.Brushes.Black, 600, (Ctr * 20) + 50)
         End If
 
+        DisposeAll(LeftFormat, RightFormat, CenterFormat, aPen, aBrush, NFont6, BFont6, NFont8, BFont8, NFont9, BFont9, NFont10, BFont10, NFont11, BFont11, NFont12, BFont12, NFont14, BFont14, BFont16, LSCFont, LSCNFont)
         SKPrint.Dispose()
 
+    End Sub
+
+    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 
 End Class
