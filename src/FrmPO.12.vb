@@ -17,6 +17,9 @@ SamePage:
                         GoTo SamePage
                     End If
                 Next
+                For Count = 1 To .Rows.Count - 1
+                    .Item(Count, 0) = Count
+                Next
             End With
             Calc()
             TxtDiscount.Text = ""
@@ -270,6 +273,7 @@ SamePage:
                     TxtCreditCardCharge.Text = Val(RS.Item("Commission") & "")
                 End If
             Loop
+            RS.Close()
             TxtCreditCardNo.Text = ""
             TxtCreditCardAmt.Text = ""
             TxtCreditCardNo.Focus()
