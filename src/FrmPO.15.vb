@@ -43,15 +43,15 @@ Partial Public Class FrmPO
         If e.KeyCode = Keys.Enter Then
             TxtName.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
-            ' F1 loads only the active branch tied to this node's active cash counter, and a null
+            ' F1 loads only the active branches tied to this node's active cash counters, and a null
             ' Active flag counts as active. Single quotes in Node_Id are doubled before the value
             ' goes into the SQL text.
-            CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+            CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
             If CboBranch.Items.Count > 1 Then
                 CboBranch.Focus()
             ElseIf CboBranch.Items.Count = 1 Then
                 CboBranch.Text = CboBranch.Items(0)
-                CboBranch_KeyDown(CboBranch, e)
+                CboBranch_KeyDown(CboBranch, New KeyEventArgs(Keys.Enter))
             Else
                 ' An empty list means no active branch is linked to this node.
                 MsgBox("Please Create Branch")
@@ -223,10 +223,10 @@ Partial Public Class FrmPO
                     .Item(.Row, 6) = ""
                     calcAdv()
                 Else
-                    ' The total is recalculated before the new credit is filled in, so it is
-                    ' picked up on the next recalculation.
-                    calcAdv()
+                    ' The new credit is filled in before the total is recalculated, so it is
+                    ' included right away.
                     .Item(.Row, 6) = Format(Val(.Item(.Row, 5) & ""), "0.00")
+                    calcAdv()
                 End If
             ElseIf e.KeyCode = Keys.Escape Then
                 ' Escape and the numpad * key do the same thing: final total, hide the grid, move
@@ -312,7 +312,7 @@ Partial Public Class FrmPO
     Private Sub TxtDeliveryDate_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDeliveryDate.KeyPress
         ' Each typed character is upper-cased before it reaches the text box, so the field holds
         ' capitals only.
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtDeliveryDate_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtDeliveryDate.Leave
@@ -348,7 +348,7 @@ Partial Public Class FrmPO
     End Sub
 
     Private Sub TxtDiscountDetail_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDiscountDetail.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtDiscountDetail_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtDiscountDetail.Leave
@@ -371,7 +371,7 @@ Partial Public Class FrmPO
     End Sub
 
     Private Sub TxtDelInstruction_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDelInstruction.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtDelInstruction_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtDelInstruction.Leave
@@ -393,7 +393,7 @@ Partial Public Class FrmPO
     End Sub
 
     Private Sub TxtDispatchMode_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDispatchMode.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtDispatchMode_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtDispatchMode.Leave
@@ -415,7 +415,7 @@ Partial Public Class FrmPO
     End Sub
 
     Private Sub TxtPackingForwarding_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtPackingForwarding.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtPackingForwarding_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtPackingForwarding.Leave
@@ -437,7 +437,7 @@ Partial Public Class FrmPO
     End Sub
 
     Private Sub TxtPaymentTerms_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtPaymentTerms.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtPaymentTerms_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtPaymentTerms.Leave
