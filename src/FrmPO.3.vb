@@ -36,9 +36,9 @@ Partial Public Class FrmPO
         Else
             MsgBox("Project Name Empty")
         End If
-        ' Only the branch of the active cash counter for this Node_Id is listed. Quotes in Node_Id
+        ' Only the branches of the active cash counters for this Node_Id are listed. Quotes in Node_Id
         ' are doubled so the value stays inside the SQL string literal.
-        CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+        CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
         ' With more than one branch the user must pick one, so focus goes there instead of
         ' choosing for them.
         If CboBranch.Items.Count > 1 Then
@@ -232,6 +232,7 @@ Partial Public Class FrmPO
             ' The next number is the stored one plus 1, e.g. PurOrderNo 41 gives 42.
             If sr("PurOrderNo") IsNot DBNull.Value Then TxtInvoiceNo.Text = sr("PurOrderNo") + 1
         End If
+        sr.Close()
         ' The date is set from its own text form, so the value carries no time of day.
         DtpTranDate.Value = Now.ToString("dd/MMM/yyyy")
         DtpChqDate.Value = Now.ToString("dd/MMM/yyyy")
@@ -433,7 +434,8 @@ Partial Public Class FrmPO
                 .Item(.Row, 7) = Format(Val(.Item(.Row, 6)) * Val(.Item(.Row, 5)) / 100, "0.00")
                 .Item(.Row, 8) = Format(Val(.Item(.Row, 6)) + Val(.Item(.Row, 7)), "0.00")
             Else
-                ' Without a tax rate the amount equals PAMOUNT and the TAX cell is left as it was.
+                ' Without a tax rate the amount equals PAMOUNT and the TAX cell is set to zero.
+                .Item(.Row, 7) = Format(0, "0.00")
                 .Item(.Row, 8) = .Item(.Row, 6)
             End If
         End With
