@@ -11,6 +11,9 @@ l1:
                 For I = 1 To .Rows.Count - 1
                     If Val(.Item(I, 8)) = 0 Then .RemoveItem(I) : GoTo l1
                 Next
+                For I = 1 To .Rows.Count - 1
+                    .Item(I, 0) = I
+                Next
             End With
             Calc()
             TxtDiscount.Text = ""
@@ -173,9 +176,9 @@ l1:
             ' 1184.56 shows as 1185.
             TxtBalance.Text = Format(Val(TxtTotal.Text) - Val(TxtDiscount.Text), "0")
 
-            ' The round-off is what the rounding took away. In that example, 1234.56 − (1185 +
-            ' 50.00) = −0.44, so it is negative when the balance rounds up.
-            TxtRoundOff.Text = Format(Val(TxtTotal.Text) - Val(Val(TxtBalance.Text) + Val(TxtDiscount.Text)), "0.00")
+            ' The round-off is what the rounding added, as CashFill works it out. In that example,
+            ' (1185 + 50.00) − 1234.56 = 0.44, so it is positive when the balance rounds up.
+            TxtRoundOff.Text = Format(Val(Val(TxtBalance.Text) + Val(TxtDiscount.Text)) - Val(TxtTotal.Text), "0.00")
             TxtRoundOff.Focus()
         End If
     End Sub
