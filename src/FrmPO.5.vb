@@ -95,6 +95,7 @@ Partial Public Class FrmPO
                     End If
 
                     If Val(TxtDiscount.Text) <> 0 Then
+                        NetBankCode = 0
                         StrSqlRead = "select * from paramcontrol where paramcode='DISCOUNTCODE'"
                         RSS = SKDATA(StrSqlRead, MainCon)
                         If RSS.Read Then
@@ -125,6 +126,7 @@ Partial Public Class FrmPO
                     End If
 
                     If Val(TxtRoundOff.Text) <> 0 Then
+                        NetBankCode = 0
                         StrSqlRead = "select * from paramcontrol where paramcode='ROUNDOFFCODE'"
                         RSS = SKDATA(StrSqlRead, MainCon)
                         If RSS.Read Then
@@ -292,7 +294,7 @@ Partial Public Class FrmPO
 
     Private Sub TxtLRNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtLRNo.KeyPress
         ' Typed characters are upper-cased as they are entered.
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtLRNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtLRNo.Leave
@@ -300,7 +302,7 @@ Partial Public Class FrmPO
     End Sub
 
     Private Sub TxtPONo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtPONo.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtPONo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPONo.Leave
@@ -344,7 +346,7 @@ Partial Public Class FrmPO
     End Sub
 
     Private Sub TxtTrackNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtTrackNo.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtTrackNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTrackNo.Leave
@@ -352,7 +354,7 @@ Partial Public Class FrmPO
     End Sub
 
     Private Sub TxtTransPorterNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtTransPorterNo.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtTransPorterNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTransPorterNo.Leave
