@@ -277,23 +277,23 @@ Partial Public Class FrmPO
     Private Sub TxtSo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         ' Changes each typed character before the box receives it. Backspace and other control
         ' characters pass through unchanged. Pasted text does not go through KeyPress.
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtName.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtCo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtCo.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtDoorNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDoorNo.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtAddress1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtAddress1.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtCusCode_Leave(sender As Object, e As EventArgs) Handles TxtCusCode.Leave
@@ -426,7 +426,7 @@ Partial Public Class FrmPO
             TxtAddress2.Focus()
         ElseIf e.KeyCode = Keys.Escape Then
             cusflx.Visible = False
-            TxtPanNo_KeyDown(TxtPanNo, e)
+            TxtPanNo_KeyDown(TxtPanNo, New KeyEventArgs(Keys.Enter))
         End If
     End Sub
 
@@ -451,10 +451,10 @@ Partial Public Class FrmPO
             TxtAddress3.Focus()
         ElseIf e.KeyCode = Keys.Escape Then
             cusflx.Visible = False
-            TxtPanNo_KeyDown(TxtPanNo, e)
+            TxtPanNo_KeyDown(TxtPanNo, New KeyEventArgs(Keys.Enter))
         End If
     End Sub
     Private Sub TxtAddress2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TxtAddress2.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 End Class
