@@ -128,7 +128,7 @@ Recpt:
 
     Private Sub TxtAddress3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtAddress3.KeyPress
         ' Upper-cases each character as it is typed.
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
@@ -184,7 +184,7 @@ Recpt:
         SCmd = SCmd & " union all select 'Total' CusName,Null BillNo,Null RDATE1,Null UpTime,Null Node_ID,"
         SCmd = SCmd & " count(distinct billno) Item,isnull(sum(Pieces),0) Pieces,isnull(sum(Amount),0) Amount,isnull(sum(Tax),0) Tax,"
         SCmd = SCmd & " isnull(sum(Total),0) Total,"
-        SCmd = SCmd & "Null [C/Q],Null RefNo,Null YearControl,Null CusCode,Null branch,Null CashCounterCode,Null Rdate,1 Sno,0 STmpNo from POInvoice S "
+        SCmd = SCmd & "Null [C/Q],Null RefNo,Null YearControl,Null CusCode,Null branch,Null CashCounterCode,Null Rdate,1 Sno,0 STmpNo from (select *,isnull(sum(Total) over (partition by flag,CashCounterCode,branch,RecIssNo,Rdate,Node_ID,CusCode,RefNo,YearControl),0) BillTotal from POInvoice "
         SCmd = SCmd & " with (nolock) where isnull(de,'')<>'Y' and Rdate between '" & Format(DtpView.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpViewTo.Value, "dd/MMM/yyyy") & "' "
         If Val(TxtSearchBillNo.Text) > 0 Then
             SCmd = SCmd + " and RecIssNo between " & Val(TxtSearchBillNo.Text) & " and " & Val(TxtSearchBillNoTo.Text) & " "
@@ -201,10 +201,11 @@ Recpt:
         End If
 
 
-        ' With no GROUP BY, this HAVING tests the grand total of all matched lines and either
-        ' keeps or drops the single Total row.
+        ' Each line carries its own bill's summed Total, so the amount range keeps the same bills
+        ' as the list above.
+        SCmd = SCmd & ") S "
         If Val(TxtFrAmt.Text) <> 0 Then
-            SCmd = SCmd + " having isnull(sum(Total),0) between " & Val(TxtFrAmt.Text) & " and " & Val(TxtToAmt.Text) & " "
+            SCmd = SCmd + " where BillTotal between " & Val(TxtFrAmt.Text) & " and " & Val(TxtToAmt.Text) & " "
         End If
 
         SCmd = SCmd & " order by Sno,RecIssNo "
@@ -212,6 +213,7 @@ Recpt:
         Dim SqlDatAdap As New SqlDataAdapter(SCmd, grandcon)
         Dim GridDs As New Data.DataSet
         SqlDatAdap.Fill(GridDs, "SKCamaraView" & Node_Id)
+        grandcon.Close()
 
         With DataView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
