@@ -55,7 +55,9 @@ Partial Public Class FrmPO
             ' bckup counts as not backed up.
             SqlQy = "select * from collection C where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("BillNo", DataView.CurrentRow.Index).Value) & " and YearControl='" & Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value) & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and isnull(bckup,'')='Y'"
             dmt = SKDATA(SqlQy, TranCon)
-            If dmt.Read = True Then MsgBox("Not Allow Delete") : Exit Sub
+            Dim Blocked As Boolean = dmt.Read
+            dmt.Close()
+            If Blocked = True Then MsgBox("Not Allow Delete") : Exit Sub
             If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "P.Smith") = MsgBoxResult.Yes Then
                 Grn = False
                 Reason = InputBox("Enter the Reason")
