@@ -274,9 +274,11 @@ Partial Public Class FrmProformaInvoice
             If .Rows.Count <= 1 Then Exit Sub
 
             ' The amount (column 6) is column 2 times column 4, for example 2 × 450 = 900.00. If
-            ' either value is zero, the existing amount is left as it is.
+            ' either value is zero, the amount is cleared.
             If Val(.Item(.Row, 2)) <> 0 And Val(.Item(.Row, 4)) <> 0 Then
                 .Item(.Row, 6) = Format(Val(.Item(.Row, 2)) * Val(.Item(.Row, 4)), "0.00")
+            Else
+                .Item(.Row, 6) = ""
             End If
             If Val(.Item(.Row, 5)) <> 0 And Val(.Item(.Row, 6)) <> 0 Then
                 ' Column 5 is a percentage. For example, 5 on 900.00 gives a tax of 45.00 and a
@@ -284,8 +286,8 @@ Partial Public Class FrmProformaInvoice
                 .Item(.Row, 7) = Format(Val(.Item(.Row, 6)) * Val(.Item(.Row, 5)) / 100, "0.00")
                 .Item(.Row, 8) = Format(Val(.Item(.Row, 6)) + Val(.Item(.Row, 7)), "0.00")
             Else
-                ' With no tax rate or no amount, the total equals the amount, and the tax column
-                ' is not changed.
+                ' With no tax rate or no amount, the tax is zero and the total equals the amount.
+                .Item(.Row, 7) = Format(0, "0.00")
                 .Item(.Row, 8) = .Item(.Row, 6)
             End If
         End With
