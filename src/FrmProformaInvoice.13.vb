@@ -241,9 +241,14 @@ Partial Public Class FrmProformaInvoice
             TxtCreditCardTotAmt.Text = ""
             For J = 0 To .Items.Count - 1
                 TxtCreditCardTotNos.Text = J + 1
-                ' Card rows are added without looking at their I/R flag in column 3.
-                TxtCreditCardCharges.Text = Val(TxtCreditCardCharges.Text) + Val(.Items(J).SubItems(7).Text)
-                TxtCreditCardTotAmt.Text = Val(TxtCreditCardTotAmt.Text) + Val(.Items(J).SubItems(2).Text)
+                ' A card row flagged "R" in column 3 subtracts both its amount and its charge.
+                If UCase(Trim(.Items(J).SubItems(3).Text)) = "R" Then
+                    TxtCreditCardCharges.Text = Val(TxtCreditCardCharges.Text) - Val(.Items(J).SubItems(7).Text)
+                    TxtCreditCardTotAmt.Text = Val(TxtCreditCardTotAmt.Text) - Val(.Items(J).SubItems(2).Text)
+                Else
+                    TxtCreditCardCharges.Text = Val(TxtCreditCardCharges.Text) + Val(.Items(J).SubItems(7).Text)
+                    TxtCreditCardTotAmt.Text = Val(TxtCreditCardTotAmt.Text) + Val(.Items(J).SubItems(2).Text)
+                End If
             Next
         End With
         If Val(Val(TxtCreditCardTotAmt.Text) - Val(TxtCreditCardCharges.Text)) <> 0 Then
