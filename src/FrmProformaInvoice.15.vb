@@ -54,7 +54,7 @@ Partial Public Class FrmProformaInvoice
                 CboBranch.Focus()
             ElseIf CboBranch.Items.Count = 1 Then
                 CboBranch.Text = CboBranch.Items(0)
-                CboBranch_KeyDown(CboBranch, e)
+                CboBranch_KeyDown(CboBranch, New System.Windows.Forms.KeyEventArgs(Keys.Enter))
             Else
                 MsgBox("Please Create Branch")
                 Exit Sub
@@ -186,6 +186,7 @@ Partial Public Class FrmProformaInvoice
                     ' transaction date.
                     .Item(.Row, 2) = DateDiff(DateInterval.Day, BillDt, DtpTranDate.Value)
                 Loop
+                Chk.Close()
                 ' The Credit column is empty after a reload, so this sets TxtAdvance back to 0.
                 calcAdv()
             End With
@@ -218,8 +219,8 @@ Partial Public Class FrmProformaInvoice
                     .Item(.Row, 6) = ""
                     calcAdv()
                 Else
-                    calcAdv()
                     .Item(.Row, 6) = Format(Val(.Item(.Row, 5) & ""), "0.00")
+                    calcAdv()
                 End If
             ElseIf e.KeyCode = Keys.Escape Then
                 calcAdv()
@@ -300,7 +301,7 @@ Partial Public Class FrmProformaInvoice
     Private Sub TxtDeliveryDate_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDeliveryDate.KeyPress
         ' Each typed character is turned to upper case before it reaches the box. The other text
         ' fields with this handler do the same.
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtDeliveryDate_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtDeliveryDate.Leave
@@ -335,7 +336,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtDiscountDetail_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDiscountDetail.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtDiscountDetail_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtDiscountDetail.Leave
@@ -359,7 +360,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtDelInstruction_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDelInstruction.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtDelInstruction_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtDelInstruction.Leave
@@ -381,7 +382,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtDispatchMode_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtDispatchMode.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtDispatchMode_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtDispatchMode.Leave
@@ -403,7 +404,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtPackingForwarding_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtPackingForwarding.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtPackingForwarding_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPackingForwarding.Leave
@@ -425,7 +426,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtPaymentTerms_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtPaymentTerms.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtPaymentTerms_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPaymentTerms.Leave
