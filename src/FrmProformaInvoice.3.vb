@@ -148,6 +148,7 @@ Partial Public Class FrmProformaInvoice
                 TxtInvoiceNo.Text = RsTemp1("POEnqNo") + 1
             End If
         End If
+        RsTemp1.Close()
         ' The date is assigned as formatted text, which leaves no time of day in the value.
         Me.DtpTranDate.Value = Now.ToString("dd/MMM/yyyy")
         Me.DtpChqDate.Value = Now.ToString("dd/MMM/yyyy")
@@ -339,9 +340,9 @@ Partial Public Class FrmProformaInvoice
     Private Sub Msf_CellChanged(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
         With Msf
             If Msf.Rows.Count <= 1 Then Exit Sub
-            ' PAMOUNT is set only when both QTY and RATE are non-zero. For example, quantity 3 at
-            ' rate 12.50 gives 37.50.
-            If Val(.Item(.Row, 2)) <> 0 And Val(.Item(.Row, 4)) <> 0 Then .Item(.Row, 6) = Format(Val(.Item(.Row, 2)) * Val(.Item(.Row, 4)), "0.00")
+            ' PAMOUNT is computed only when both QTY and RATE are non-zero, and is cleared otherwise.
+            ' For example, quantity 3 at rate 12.50 gives 37.50.
+            If Val(.Item(.Row, 2)) <> 0 And Val(.Item(.Row, 4)) <> 0 Then .Item(.Row, 6) = Format(Val(.Item(.Row, 2)) * Val(.Item(.Row, 4)), "0.00") Else .Item(.Row, 6) = ""
             ' TAX is PAMOUNT times TAX % over 100, and AMOUNT is PAMOUNT plus TAX. For example,
             ' 37.50 at 18 gives 6.75 tax and 44.25 in all.
             If Val(.Item(.Row, 5)) <> 0 And Val(.Item(.Row, 6)) <> 0 Then
