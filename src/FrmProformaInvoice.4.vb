@@ -84,9 +84,10 @@ Partial Public Class FrmProformaInvoice
             ' The balance is the total less the discount, rounded to a whole number by the "0"
             ' format.
             TxtBalance.Text = Format(Val(TxtTotal.Text) - Val(TxtDiscount.Text), "0")
-            ' Round off is whatever the whole-number balance left out. For example, total 970.00
-            ' and discount 48.55 give 921.45, so the balance is 921 and the round off is 0.45.
-            TxtRoundOff.Text = Format(Val(TxtTotal.Text) - Val(Val(TxtBalance.Text) + Val(TxtDiscount.Text)), "0.00")
+            ' Round off is what rounding added to the balance, as CashFill works it out. For
+            ' example, total 970.00 and discount 48.55 give 921.45, so the balance is 921 and the
+            ' round off is -0.45.
+            TxtRoundOff.Text = Format(Val(Val(TxtBalance.Text) + Val(TxtDiscount.Text)) - Val(TxtTotal.Text), "0.00")
             TxtRoundOff.Focus()
         End If
     End Sub
@@ -179,6 +180,7 @@ Partial Public Class FrmProformaInvoice
                     End If
                     If Val(TxtDiscount.Text) <> 0 Then
                         Strsql = "select * from paramcontrol where paramcode='DISCOUNTCODE'"
+                        NeedCash = 0
                         Dim sdr1 As SqlDataReader = SKDATA(Strsql, mainCon)
                         If sdr1.Read Then
                             If sdr1("paramlong") IsNot DBNull.Value Then
@@ -207,6 +209,7 @@ Partial Public Class FrmProformaInvoice
                     End If
                     If Val(TxtRoundOff.Text) <> 0 Then
                         Strsql = "select * from paramcontrol where paramcode='ROUNDOFFCODE'"
+                        NeedCash = 0
                         Dim sdr1 As SqlDataReader = SKDATA(Strsql, mainCon)
                         If sdr1.Read Then
                             If sdr1("paramlong") IsNot DBNull.Value Then
@@ -360,13 +363,13 @@ Partial Public Class FrmProformaInvoice
 
     Private Sub TxtLRNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtLRNo.KeyPress
         ' Typed letters are turned to upper case as they arrive.
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtLRNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtLRNo.Leave
         BackColorSk(sender, 0)
     End Sub
     Private Sub TxtPONo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtPONo.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtPONo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPONo.Leave
         BackColorSk(sender, 0)
@@ -405,7 +408,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtTrackNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtTrackNo.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtTrackNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTrackNo.Leave
         BackColorSk(sender, 0)
