@@ -118,7 +118,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtAddress2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtAddress2.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar))) ''''Convert A simple letter to uppercase letter.
+        e.KeyChar = UCase(e.KeyChar) ''''Convert A simple letter to uppercase letter.
     End Sub
 #End Region
 
