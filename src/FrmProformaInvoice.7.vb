@@ -58,7 +58,7 @@ Partial Public Class FrmProformaInvoice
 CHECKPROCEED:
         PrevSLNo = ""
         If MsgBox("Do You Want Add Record", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Lantalor Question?") = vbYes Then
-            ' From here on, any runtime error jumps to ProcessOver.
+            ' From here until the commit, any runtime error jumps to ProcessOver.
             On Error GoTo ProcessOver
             StrSql = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
 LoopStart:
@@ -131,7 +131,7 @@ LoopControl:
             StrSql = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
             StrSql.Connection.Open()
             StrSql.ExecuteNonQuery()
-            MainForm.RSS = StrSql.ExecuteReader
+            MainForm.RSS = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock)", conset.TranCon, TRANS).ExecuteReader
             ' These are the defaults when BControl has no row: invoice number 1, RefNo 0, empty
             ' year. For example, POEnqNo 41 gives NewRec 42, and a null RefNo leaves 0.
             NewRec = 1
@@ -444,14 +444,15 @@ ProcessOver:
                         TRANS.Rollback()
                     End If
                     Err.Description = ""
-                    GoTo LoopStart
+                    Resume LoopStart
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If trancontrol = 1 Then TRANS.Rollback()
                     Exit Sub
                 End If
             Else
                 TRANS.Commit()
+                On Error GoTo 0
                 MsgBox("PI No : " & NewRec, vbInformation + vbMsgBoxSetForeground, "S.Solsatro")
             End If
             ' This is only reached after a commit. The file is overwritten on each save and holds
