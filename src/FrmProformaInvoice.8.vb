@@ -137,6 +137,7 @@ Partial Public Class FrmProformaInvoice
         RepBranchIssueReport.CmdReport_Click(RepBranchIssueReport.CmdReport, E1)
         Exit Sub
 ErrHand:
+        MsgBox(Err.Description)
         FileClose(1)
         Exit Sub
     End Sub
@@ -144,7 +145,7 @@ ErrHand:
     ''' Forces upper case while typing in TxtAddress3.
     ''' </summary>
     Private Sub TxtAddress3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtAddress3.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
 #End Region
@@ -234,14 +235,22 @@ ErrHand:
         End If
 
         If Val(TxtFrAmt.Text) <> 0 Then
-            SSQL = SSQL & " having isnull(sum(Total),0) between " & Val(TxtFrAmt.Text) & " and " & Val(TxtToAmt.Text) & " "
+            SSQL = SSQL & " and (select isnull(sum(T.Total),0) from ProformaInvoice T with (nolock) where isnull(T.de,'')<>'Y'" & SameKey("flag") & SameKey("CashCounterCode") & SameKey("branch") & SameKey("RecIssNo") & SameKey("Rdate") & SameKey("Node_ID") & SameKey("CusCode") & SameKey("RefNo") & SameKey("YearControl")
+            If InStr(Trim(cbouser.Text), "`") > 0 Then
+                SSQL = SSQL & " and T.upstaff=S.upstaff"
+            End If
+            SSQL = SSQL & ") between " & Val(TxtFrAmt.Text) & " and " & Val(TxtToAmt.Text) & " "
         End If
         ' Sno is 0 for bills and 1 for the total, so the total always sorts last.
         SSQL = SSQL & " order by Sno,RecIssNo "
         da = New SqlClient.SqlDataAdapter(SSQL, con)
         da.SelectCommand.Parameters.AddWithValue("@NodeId", Trim(CboNode.Text))
         ds = New DataSet
-        da.Fill(ds, "SKCamaraView" & Node_Id)
+        Try
+            da.Fill(ds, "SKCamaraView" & Node_Id)
+        Finally
+            con.Dispose()
+        End Try
         With DataView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -285,6 +294,9 @@ ErrHand:
         End With
         ViewDate = False
     End Sub
+    Private Function SameKey(ByVal Col As String) As String
+        Return " and (T." & Col & "=S." & Col & " or (T." & Col & " is null and S." & Col & " is null))"
+    End Function
     Private Sub ViewShow()
 
     End Sub
