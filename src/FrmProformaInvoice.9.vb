@@ -13,13 +13,16 @@ Partial Public Class FrmProformaInvoice
             With DataView '  **** For Note Print *****
                 ' Each D press overwrites SupSalPrint.txt in SKCurDir with the selected bill's
                 ' fields. This happens before RecPrint runs.
+                Try
                 FileOpen(1, conset.SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(.Item("RefNo", .CurrentRow.Index).Value))
                 PrintLine(1, "RecIssNo" & Space(4) & ":" & Trim(.Item("BillNo", .CurrentRow.Index).Value))
                 PrintLine(1, "BillType" & Space(4) & ":" & "I")
                 PrintLine(1, "YearControl" & Space(1) & ":" & Trim(.Item("YearControl", .CurrentRow.Index).Value))
                 PrintLine(1, "BillDate" & Space(4) & ":" & Format(.Item("RDate", .CurrentRow.Index).Value, "dd/MMM/yyyy"))
+                Finally
                 FileClose(1)
+                End Try
             End With
             RecPrint()
             Exit Sub
@@ -32,13 +35,16 @@ Partial Public Class FrmProformaInvoice
                 ' Pressing S on the last grid row does nothing.
                 If .CurrentCell.RowIndex = .Rows.Count - 1 Then Exit Sub
                 If (ViewShowTF = False) Then Exit Sub
+                Try
                 FileOpen(1, conset.SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(.Item("RefNo", .CurrentCell.RowIndex).Value))
                 PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(.Item("BillNo", .CurrentCell.RowIndex).Value))
                 PrintLine(1, "BillType" & Space(4) & ":" & "I")
                 PrintLine(1, "YearControl" & Space(1) & ":" & Trim(.Item("YearControl", .CurrentCell.RowIndex).Value))
                 PrintLine(1, "BillDate" & Space(4) & ":" & Format(.Item("RDate", .CurrentCell.RowIndex).Value, "dd/MMM/yyyy"))
+                Finally
                 FileClose(1)
+                End Try
 
                 ' The table names are set before ViewShow is called.
                 SalesTable = "Sales"
@@ -64,7 +70,9 @@ Partial Public Class FrmProformaInvoice
             Qstr = "select * from collection C where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("BillNo", DataView.CurrentRow.Index).Value) & " and YearControl='" & Replace(Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and isnull(bckup,'')='Y'"
             RD = SKDATA(Qstr, TranCon)
 
-            If RD.Read = True Then
+            Dim Found As Boolean = RD.Read
+            RD.Close()
+            If Found = True Then
                 MsgBox("Not Allow Delete")
                 Exit Sub
             End If
