@@ -86,7 +86,7 @@ Partial Public Class FrmPurchaseOrder
 
         ' Sno holds the MsgBox result. An Entmode other than 1 or 2 leaves it empty, so nothing is
         ' saved.
-        If Sno = vbYes Then
+        If Sno <> "" AndAlso Sno = vbYes Then
             On Error GoTo ErrHand
 
             StrSql = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", conset.MainCon)
@@ -379,14 +379,18 @@ ErrHand:
 ' further message, which also undoes the Lok flags.
 ErrHand1:
                 Err.Description = ""
-                TRANS.Rollback()
-                ADOMainCon.RollbackTrans()
+                If K = 1 Then
+                    TRANS.Rollback()
+                    ADOMainCon.RollbackTrans()
+                End If
+                If K = 2 Then FileClose(1)
             Else
                 GoTo ErrHand2
 ErrHand2:
 
                 TRANS.Commit()
                 ADOMainCon.CommitTrans()
+                K = 2
 
                 MsgBox("PO No : " & BillNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
                 ' Overwrites the reference file that the print routine reads. Labels are padded to
