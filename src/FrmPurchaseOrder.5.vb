@@ -227,7 +227,11 @@ ext:
             ' IncludeFixedCells also writes the header cells into the sheet.
             MsfView.SaveExcel(fileName, "POREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim oExcel As Object
-            oExcel = CreateObject("Excel.Application")
+            Try
+                oExcel = CreateObject("Excel.Application")
+            Catch
+                oExcel = Nothing
+            End Try
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -262,7 +266,11 @@ ext:
 
             dtadapter = New SqlDataAdapter(SqlStr, sqlconn)
             dtset = New DataSet
-            dtadapter.Fill(dtset, "SKGASPOView" & Node_Id)
+            Try
+                dtadapter.Fill(dtset, "SKGASPOView" & Node_Id)
+            Finally
+                sqlconn.Dispose()
+            End Try
             With MsfView
                 .DataSource = Nothing
                 .DataSource = Nothing
