@@ -20,6 +20,7 @@ Partial Public Class FrmRentalCharges
             If ConBill.State <> ConnectionState.Closed Then ConBill.Close()
             ConBill.ConnectionString = MainStr
             ConBill.Open()
+            ConBill.Close()
             Dim rs As SqlDataReader
             Dim Strsql As String
             Dim Da1 As SqlDataAdapter
