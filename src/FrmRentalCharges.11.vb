@@ -70,6 +70,7 @@ Partial Public Class FrmRentalCharges
                         ' gives 30.
                         .Item(.Row, 2) = DateDiff(DateInterval.Day, rpdt, DtpTranDate.Value)
                     End While
+                    Rs.Close()
                     TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
                 End With
 
