@@ -54,6 +54,7 @@ Partial Public Class FrmRentalCharges
                 .Item(.Row, 5) = Format(Val(.Item(.Row, 4)) - Val(.Item(.Row, 3)), "0.00") : .Item(.Row, 2) = DateDiff(DateInterval.Day, InvDate, DtpTranDate.Value)
             Loop
         End With
+        rsDemo.Close()
 
 
         Me.LstName.Items.Clear()
@@ -117,10 +118,10 @@ Partial Public Class FrmRentalCharges
                 ' When taking this row's figure would push the allocations past the received
                 ' total, the row gets only the remainder. For example, a total of 1000.00 with
                 ' 700.00 already allocated gives 300.00.
-                If Val((Val(RecTotal) + (Val(.Item(.Row, 4)) * -1))) > Val(TxtTotal.Text) Then
+                If Val((Val(RecTotal) + (Val(.Item(.Row, 5)) * -1))) > Val(TxtTotal.Text) Then
                     .Item(.Row, 6) = Format(Val(TxtTotal.Text) - Val(RecTotal), "0.00")
                 Else
-                    .Item(.Row, 6) = Format(Val(.Item(.Row, 4)) * -1, "0.00")
+                    .Item(.Row, 6) = Format(Val(.Item(.Row, 5)) * -1, "0.00")
                 End If
             ElseIf e.KeyCode = 106 Then
                 Call calc1()
