@@ -120,7 +120,8 @@ Partial Public Class FrmRentalCharges
             ' with bckup 'Y' blocks the delete.
             Str = "select * from Collection C where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and reciss='R' and YearControl='" & Replace(Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and cashcountercode='" & Replace(Trim(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value), "'", "''") & "' and node_id='" & Replace(Trim(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value), "'", "''") & "' and isnull(bckup,'')='Y'"
             aRs = SKDATA(Str, TranCon)
-            If aRs.Read Then MsgBox("Not Allow Delete") : Exit Sub
+            If aRs.Read Then aRs.Close() : MsgBox("Not Allow Delete") : Exit Sub
+            aRs.Close()
             If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "S.Solsatro") = MsgBoxResult.Yes Then
                 Dim f As Boolean = False
                 ' InputBox returns an empty string on Cancel, so cancelling fails the length check
