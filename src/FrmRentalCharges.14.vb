@@ -77,6 +77,7 @@ Partial Public Class FrmRentalCharges
                     If Rdr1.Read Then
                         If Not Rdr1("paramlong") Is DBNull.Value Then PartyCode = Rdr1("ParamLong")
                     End If
+                    Rdr1.Close()
                     If Val(PartyCode) = 0 Then MsgBox("Please Fill ParamControl Set Cash Account Code") : TxtBal.Focus() : Exit Sub
                     .Items.Add(.Items.Count + 1)
                     ' The row stores the party code, amount, a mode flag (C, CR, R or Q, always
@@ -109,6 +110,7 @@ Partial Public Class FrmRentalCharges
                     If Rdr1.Read Then
                         If Not Rdr1("paramlong") Is DBNull.Value Then PartyCode = Rdr1("ParamLong")
                     End If
+                    Rdr1.Close()
                     If Val(PartyCode) = 0 Then MsgBox("Please Fill ParamControl Set CREDIT CARD Account Code") : TxtBal.Focus() : Exit Sub
                     .Items.Add(.Items.Count + 1)
                     .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(PartyCode)
@@ -126,6 +128,7 @@ Partial Public Class FrmRentalCharges
                     If Rdr1.Read Then
                         If Not Rdr1("paramlong") Is DBNull.Value Then PartyCode = Rdr1("ParamLong")
                     End If
+                    Rdr1.Close()
                     If Val(PartyCode) = 0 Then MsgBox("Please Fill ParamControl Set BANK Account Code") : TxtBal.Focus() : Exit Sub
                     .Items.Add(.Items.Count + 1)
                     ' A bank entry carrying a backtick code replaces the BANKCODE account, but
@@ -212,7 +215,7 @@ Partial Public Class FrmRentalCharges
         S(0) = LSet("UDAYAM Reg. TN-00-0000000", 44)
         PrintLine(1, S(0))
         S(0) = LSet("DL.No : TN00000000", 44)
-        Str = "Ph: " & CPhone & CCell
+        Str = "Ph: " & CPhone & IIf(Trim(CPhone) = "" Or Trim(CCell) = "", "", ", ") & CCell
         S(1) = LSet(Str, 51)
         PrintLine(1, S(0) + Space(1) + S(1))
         Str = "------------------------------------------------------------------------------------------------"
