@@ -122,6 +122,7 @@ Partial Public Class FrmRentalCharges
         Fnt = New Font("Arial", 8, FontStyle.Regular)
 
         Dim FStf As Font
+        Try
         FStf = New Font("Arial", 6, FontStyle.Bold)
 
         SmFont = New Font("Arial", 10, FontStyle.Regular)
@@ -138,6 +139,7 @@ Partial Public Class FrmRentalCharges
 
         Logofont = New Font("Times New Roman", 22, FontStyle.Bold)
 
+        ItmFontsmall.Dispose()
         ItmFontsmall = New Font("Arial", 10, FontStyle.Regular)
 
         BPOS = -100
@@ -170,6 +172,7 @@ Partial Public Class FrmRentalCharges
 
         Dim TPen1 As Pen
         TPen1 = New Pen(Color.Black, 2)
+        TPen1.Dispose()
 
         Dim rect1 As Rectangle
         rect1 = New Rectangle(30, 38, 120, 70)
@@ -464,6 +467,7 @@ Partial Public Class FrmRentalCharges
 
         ' From here on, every use of ItmFontsmall (including the footer colons) gets 9-point
         ' Lucida Console instead of the 10-point Arial above.
+        ItmFontsmall.Dispose()
         ItmFontsmall = New Font("Lucida Console", 9, FontStyle.Regular)
 
         Dim RentalAccode As Double = 0
@@ -830,12 +834,12 @@ Partial Public Class FrmRentalCharges
             e.Graphics.DrawLine(TPen, tPos + 10 + 5 + 505, gline, tPos + 10 + 5 + 505, 10 + ((i * 20) + BPOS))
         End If
         ' The footer uses fixed rows 48 to 53. If the content has passed row 47, it moves to a new
-        ' page, which also sets Landscape for the following page.
+        ' page, which keeps the following page in portrait.
         If i > 47 Then
             PresentLine = 0
             e.HasMorePages = True
 
-            SKPrint.DefaultPageSettings.Landscape = True
+            SKPrint.DefaultPageSettings.Landscape = False
             Exit Sub
         End If
         ' From here the footer is placed at fixed rows, whatever the height of the content above.
@@ -936,6 +940,15 @@ Partial Public Class FrmRentalCharges
         ' they hold now.
         e.HasMorePages = False
 
+        Finally
+            DisposeAll(Fnt, FStf, SmFont, STitFont, STitBFont, Etitfont, Etitbigfont, SigFont, LogoFont, ItmFontsmall, TPen)
+        End Try
+    End Sub
+
+    Private Shared Sub DisposeAll(ParamArray items() As IDisposable)
+        For Each d As IDisposable In items
+            If d IsNot Nothing Then d.Dispose()
+        Next
     End Sub
 
 
