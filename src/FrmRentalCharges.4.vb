@@ -708,11 +708,13 @@ L1:
                         ADOMainCon.RollbackTrans()
                     End If
                     Err.Description = ""
-                    GoTo L0
+                    Resume L0
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
-                    ADOMainCon.RollbackTrans()
+                    If intk = 1 Then
+                        TRANS.Rollback()
+                        ADOMainCon.RollbackTrans()
+                    End If
                 End If
             Else
                 TRANS.Commit()
