@@ -17,6 +17,7 @@ Partial Public Class FrmRentalCharges
         ' File number 1 is fixed here and reused for the batch file, so this file must be closed
         ' before that one opens.
         FileOpen(1, conset.SKCurDir & "\OutStandPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+        Try
 
         Dim S1 As String = conset.COM
         ' Indent is 24 minus half the name length, rounded. A 10-character name gets 19 spaces; a
@@ -38,6 +39,7 @@ Partial Public Class FrmRentalCharges
         ' The customer code is whatever follows the first backtick in the combo text. Val reads
         ' its leading digits and gives 0 when there are none.
         RsList = conset.SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), conset.MainCon)
+        Try
         If RsList.Read Then
             S1 = "------------------------------------------------------------------"
             PrintLine(1, S1)
@@ -85,7 +87,9 @@ Partial Public Class FrmRentalCharges
             End If
 
         End If
-        RsList.Close()
+        Finally
+            RsList.Close()
+        End Try
         S1 = "------------------------------------------------------------------"
         PrintLine(1, S1)
         S1 = "OutStanding Print"
@@ -216,12 +220,14 @@ Partial Public Class FrmRentalCharges
         PrintLine(1, ".")
         PrintLine(1, Chr(27) & "i")
         ' The file must be closed so its contents are on disk before the batch reads it.
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         ' The batch file is written only when it is missing. An existing one is run unchanged, so
         ' edits to these lines do not reach it.
         If Dir(conset.SKCurDir & "\OutStandPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, conset.SKCurDir & "\OutStandPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-            PrintLine(1, "type " & conset.SKCurDir & "\OutStandPrint.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\OutStandPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
