@@ -34,7 +34,7 @@ Partial Public Class FrmRentalCharges
             SalesTable = "GasSales"
             CollectionTable = "Collection"
 
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
 
             SKPrint.PrinterSettings.Copies = 1
@@ -104,6 +104,7 @@ Partial Public Class FrmRentalCharges
         End If
 
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+        Try
         Bline = Trim(COM)
 
         Bline = "RENTAL BILL"
@@ -120,6 +121,7 @@ Partial Public Class FrmRentalCharges
                 Paramisc = Val(DrMisc("ParamLong") & "")
             End If
         End If
+        DrMisc.Close()
         If Val(Paramisc) = 0 Then
             MsgBox("Please Fill ParamControl Set RENTAL CHARGES Account Code")
             ' SupSales.txt is already open on file number 1, so it is closed before leaving.
@@ -237,6 +239,7 @@ Partial Public Class FrmRentalCharges
         End If
 
 
+        D.Close()
         Tax = 0
         TaxPer = 0
         ' Tax rows are those with flag = 'T', netted with the same R/other sign rule and grouped
@@ -246,6 +249,7 @@ Partial Public Class FrmRentalCharges
             Tax = Val(D("Tax") & "")
             TaxPer = Val(D("TaxPer") & "")
         End If
+        D.Close()
         If Val(Tax) <> 0 Then
             ' The tax is split evenly into CGST and SGST. TaxPer 18 and Tax 36 print as CGST % : 9
             ' AMT 18.00 and SGST % : 9 AMT 18.00.
@@ -303,13 +307,15 @@ Partial Public Class FrmRentalCharges
         PrintLine(1, "")
         PrintLine(1, Space(35) & "Customer's Signature                      For NORTHWIND FUELS")
         PrintLine(1, Chr(12))
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
         ' The batch file is written only when it does not already exist. It copies the text bill
         ' to the PRN device.
         If Dir(SKCurDir & "\SupSalPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SupSales.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SupSales.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
 
