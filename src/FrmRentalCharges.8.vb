@@ -144,6 +144,8 @@ Partial Public Class FrmRentalCharges
         End If
         DsFindCusView = New DataSet
         Da.Fill(DsFindCusView, "SKSuperOutView" & Node_Id)
+        Da.Dispose()
+        TransportCon.Dispose()
         Dim ColumnCount As DataGridViewCellStyle
         ColumnCount = DataView.ColumnHeadersDefaultCellStyle
         ColumnCount.Alignment = DataGridViewContentAlignment.TopLeft
