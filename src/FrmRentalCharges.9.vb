@@ -26,6 +26,7 @@ Partial Public Class FrmRentalCharges
                 If ConTmp.State Then ConTmp.Close()
                 ConTmp.ConnectionString = MainStr
                 ConTmp.Open()
+                ConTmp.Dispose()
                 Dim Dr As SqlDataReader
                 Dr = SKDATA("Select getdate() from Bcontrol", TranCon) : Dr.Close()
                 ' The customer code goes through Val, so only its leading number reaches the SQL;
