@@ -15,11 +15,12 @@ Partial Public Class FrmRepairCharges
             TxtBal.Text = ""
             ' The entry is expected as a bill number, a backtick, then the customer code: "B12`45"
             ' gives bill "B12" and customer 45. Every query below splits the text this way.
-            If Trim(CboTranNo.Text) <> "" And Trim(CboTranNo.Text) <> "NONE" Then
+            If Trim(CboTranNo.Text) <> "" And Trim(CboTranNo.Text) <> "NONE" And InStr(CboTranNo.Text, "`") > 0 Then
                 Dim aSqlConnection As New SqlConnection
                 If aSqlConnection.State Then aSqlConnection.Close()
                 aSqlConnection.ConnectionString = MainStr
                 aSqlConnection.Open()
+                aSqlConnection.Close()
 
                 Dim aSqlDataReader As SqlDataReader
                 aSqlDataReader = SKDATA("Select getdate() from Bcontrol", TranCon)
