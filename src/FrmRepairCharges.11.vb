@@ -23,6 +23,7 @@ Partial Public Class FrmRepairCharges
             If ConnAmt.State Then ConnAmt.Close()
             ConnAmt.ConnectionString = MainStr
             ConnAmt.Open()
+            ConnAmt.Close()
             Ds = SKDATA("Select getdate() from Bcontrol", TranCon)
             Ds.Close()
             ' Single quotes in the bill number are doubled so it stays inside the SQL string
@@ -188,7 +189,7 @@ Partial Public Class FrmRepairCharges
         With LstAdd
             ' Delete removes the first selected row. The remaining rows are then renumbered 1..n
             ' in their Text, and calc() recomputes from what is left.
-            If e.KeyCode = Keys.Delete And .Items.Count > 0 Then
+            If e.KeyCode = Keys.Delete And .Items.Count > 0 And .SelectedItems.Count > 0 Then
                 .SelectedItems.Item(0).Remove()
                 For i As Integer = 1 To .Items.Count
                     .Items.Item(i - 1).Text = i
