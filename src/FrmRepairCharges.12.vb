@@ -68,6 +68,7 @@ Partial Public Class FrmRepairCharges
                 End While
                 TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
             End With
+            RS.Close()
             LstName.Items.Clear() : LstName.Clear()
 
             RS = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
