@@ -130,9 +130,11 @@ Partial Public Class FrmRepairCharges
 
             Dim Dr As SqlDataReader = SKDATA(Sql, TranCon)
             If Dr.Read = True Then
+                Dr.Close()
                 MsgBox("Not Allow Delete")
                 Exit Sub
             End If
+            Dr.Close()
 
 
             If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "M.Ravi") = MsgBoxResult.Yes Then
