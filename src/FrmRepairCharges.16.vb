@@ -60,7 +60,7 @@ Partial Public Class FrmRepairCharges
         PrintLine(1, Rcount(0))
 
         Rcount(0) = LSet("DL.No : TN00000000", 44)
-        Str = "Ph: " & CPhone & CCell
+        Str = "Ph: " & CPhone & IIf(Trim(CPhone) <> "" And Trim(CCell) <> "", ", ", "") & CCell
         Rcount(1) = LSet(Str, 51)
         PrintLine(1, Rcount(0) & Space(1) & Rcount(1))
 
