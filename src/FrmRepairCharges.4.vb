@@ -81,9 +81,7 @@ Partial Public Class FrmRepairCharges
             TRANS = TranCon.BeginTransaction
             ADOMainCon.BeginTrans()
             TCOUNT = 1
-            If cmdcompany.Connection.State <> ConnectionState.Closed Then cmdcompany.Connection.Close()
-            cmdcompany = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            cmdcompany.Connection.Open()
+            cmdcompany = New SqlClient.SqlCommand("Select * from BControl with (updlock, holdlock)", TranCon, TRANS)
             cmdcompany.ExecuteNonQuery()
             MainForm.RSS = cmdcompany.ExecuteReader
             bilno = 1
@@ -582,11 +580,10 @@ Partial Public Class FrmRepairCharges
                     Err.Description = ""
                     If TCOUNT = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
                     Err.Description = ""
-                    GoTo 101
+                    Resume 101
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
-                    ADOMainCon.RollbackTrans()
+                    If TCOUNT = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
                 End If
             Else
                 TRANS.Commit()
