@@ -218,7 +218,7 @@ Partial Public Class FrmRepairCharges
         If Dir$(SKCurDir & "\OutStandPrint.Bat") = "" Then
             FileOpen(1, SKCurDir & "\OutStandPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' Copies the text file to the PRN device.
-            PrintLine(1, "type " & SKCurDir & "\OutStandPrint.txt>Prn")
+            PrintLine(1, "type " & Chr(34) & SKCurDir & "\OutStandPrint.txt" & Chr(34) & ">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
