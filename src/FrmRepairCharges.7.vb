@@ -81,6 +81,7 @@ Partial Public Class FrmRepairCharges
                         ' A null ParamLong leaves BankCode at 0, which the next check reports.
                         If Not ParamRs!paramlong Is DBNull.Value Then BankCode = ParamRs!ParamLong
                     End If
+                    ParamRs.Close()
                     If Val(BankCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set Cash Account Code")
                         TxtBal.Focus()
@@ -126,6 +127,7 @@ Partial Public Class FrmRepairCharges
                     If ParamRs.Read Then
                         If Not ParamRs!paramlong Is DBNull.Value Then BankCode = ParamRs!ParamLong
                     End If
+                    ParamRs.Close()
                     If Val(BankCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set CREDIT CARD Account Code")
                         TxtBal.Focus()
@@ -154,6 +156,7 @@ Partial Public Class FrmRepairCharges
                     If ParamRs.Read Then
                         If Not ParamRs!paramlong Is DBNull.Value Then BankCode = ParamRs!ParamLong
                     End If
+                    ParamRs.Close()
                     If Val(BankCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
                         TxtBal.Focus()
@@ -233,6 +236,7 @@ Partial Public Class FrmRepairCharges
                     .Items.Add(LSet(IIf(MainForm.RSS.Item("CusName") & "" = "", "", Trim(MainForm.RSS.Item("CusName"))), 100) & "`" & IIf(MainForm.RSS.Item("CusCode") & "" = "", "", MainForm.RSS.Item("CusCode")))
                     R = R + 1
                 Loop
+                MainForm.RSS.Close()
                 ' R counts only database rows, so a list holding just "ALL" still reports empty.
                 If R > 0 Then
                     .Text = .Items.Item(0)
