@@ -25,6 +25,7 @@ Partial Public Class FrmRepairCharges
 
         cn.ConnectionString = TranStr
         cn.Open()
+        Try
 
         ' Deleted rows (de = 'Y') are left out, and only repair-charge receipts are listed. Dates
         ' go in as dd/MMM/yyyy so the month is a name and cannot be read as a day. The column
@@ -70,6 +71,9 @@ Partial Public Class FrmRepairCharges
         DS = New DataSet
         ' The table name carries Node_Id, and the DataSource line below must use the same name.
         DAP.Fill(DS, "SKSuperOutView" & Node_Id)
+        Finally
+            cn.Dispose()
+        End Try
 
         With DataView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
