@@ -70,6 +70,7 @@ Partial Public Class FrmSparesSales
                 ' sign.
                 TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
             End With
+            MyTable.Close()
             Dim MyList As ListView = LstName
             MyList.Items.Clear()
             MyList.Clear()
