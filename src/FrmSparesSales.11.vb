@@ -40,7 +40,7 @@ Partial Public Class FrmSparesSales
             ' the bill total. Days runs from the bill's first date to the transaction date: 01/Mar
             ' to 15/Mar gives 14.
             Msf1(Msf1.Row, 5) = Format(Val(Msf1(Msf1.Row, 4)) - Val(Msf1(Msf1.Row, 3)), "0.00") : Msf1(Msf1.Row, 2) = DateDiff(DateInterval.Day, RDate, DtpTranDate.Value)
-        End While : Msf1 = Nothing : LstName.Items.Clear() : LstName.Clear()
+        End While : Dd.Close() : Msf1 = Nothing : LstName.Items.Clear() : LstName.Clear()
         ' R counts matching customer rows. Zero means the code found no customer.
         Dd = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid$(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon) : R = 0
         While Dd.Read
@@ -68,17 +68,17 @@ Partial Public Class FrmSparesSales
         With Msf
             If e.KeyCode = Keys.Enter Then
                 ' Enter toggles the row. A non-zero Credit is cleared. Otherwise the row's
-                ' Receipt, negated, is offered, capped so the credits do not pass TxtTotal. The
+                ' Balance, negated, is offered, capped so the credits do not pass TxtTotal. The
                 ' Credit is zero here, so RecTotal covers only the other rows. With Total 1000 and
-                ' RecTotal 300, a Receipt of -400 gives 400, and a Receipt of -900 gives 700.
+                ' RecTotal 300, a Balance of -400 gives 400, and a Balance of -900 gives 700.
                 If Val(.Item(.Row, 6)) <> 0 Then
                     .Item(.Row, 6) = "" : calc1()
                 Else
                     calc1()
-                    If Val(Val(RecTotal) + Val(.Item(.Row, 4)) * -1) > Val(TxtTotal.Text) Then
+                    If Val(Val(RecTotal) + Val(.Item(.Row, 5)) * -1) > Val(TxtTotal.Text) Then
                         .Item(.Row, 6) = Format(Val(TxtTotal.Text) - Val(RecTotal), "0.00")
                     Else
-                        .Item(.Row, 6) = Format(Val(.Item(.Row, 4)) * -1, "0.00")
+                        .Item(.Row, 6) = Format(Val(.Item(.Row, 5)) * -1, "0.00")
                     End If
                 End If
             ElseIf e.KeyCode = Keys.Multiply Then
