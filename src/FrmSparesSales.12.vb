@@ -118,7 +118,8 @@ Partial Public Class FrmSparesSales
             Dim DE As SqlDataReader
             DE = SKDATA(Sqlstr, TranCon)
             ' A single matching row is enough to refuse the delete.
-            If DE.Read Then MsgBox("Not Allow Delete") : Exit Sub
+            If DE.Read Then DE.Close() : MsgBox("Not Allow Delete") : Exit Sub
+            DE.Close()
             If MsgBox("Confirm Delete", vbYesNo, "Sales Desk") = vbYes Then
                 Dim D As Boolean = False
                 Dim DeletReason As String
