@@ -87,6 +87,7 @@ Partial Public Class FrmSparesSales
                             CashCode = Reader("ParamLong")
                         End If
                     End If
+                    Reader.Close()
                     If Val(CashCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set Cash Account Code")
                         TxtBal.Focus()
@@ -134,6 +135,7 @@ Partial Public Class FrmSparesSales
                             CREDITCARDCode = Reader("ParamLong")
                         End If
                     End If
+                    Reader.Close()
                     If Val(CREDITCARDCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set CREDIT CARD Account Code")
                         TxtBal.Focus()
@@ -160,6 +162,7 @@ Partial Public Class FrmSparesSales
                             BankCode = Reader("ParamLong")
                         End If
                     End If
+                    Reader.Close()
                     If Val(BankCode) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
                         TxtBal.Focus()
@@ -264,8 +267,7 @@ Partial Public Class FrmSparesSales
 
         Str(0) = LSet("DL.No : TN00000000", 44)
 
-        ' Phone and cell are joined with no separator.
-        strcusadd = "Ph: " & CPhone & CCell
+        strcusadd = "Ph: " & CPhone & IIf(Trim(CPhone) <> "" And Trim(CCell) <> "", ", ", "") & CCell
         Str(1) = LSet(strcusadd, 51)
         PrintLine(1, Str(0) & Space(1) & Str(1))
 
