@@ -37,6 +37,7 @@ Partial Public Class FrmSparesSales
         Dim mc As Integer
         Dim Command As String
         Dim ReadOnlyRecord As SqlDataReader
+        Try
         smallFont = New System.Drawing.Font("Lucida Console", 10, System.Drawing.FontStyle.Regular)
         objPen = New Pen(Color.Black, 1)
         SKPrint.DefaultPageSettings.Margins.Top = 0
@@ -662,12 +663,11 @@ Partial Public Class FrmSparesSales
             e.Graphics.DrawLine(objPen, curX + 10 + 5 + 505, mc, curX + 10 + 5 + 505, 10 + (PgCnt * LineHgt + curY))
         End If
         ' The footer takes fixed rows 48 to 54, so content must end by row 47. Beyond that,
-        ' another page is requested before the footer is drawn, and the next page is set to
-        ' landscape.
+        ' another page is requested before the footer is drawn.
         If PgCnt > 47 Then
             PresentLine = 0
             e.HasMorePages = True
-            SKPrint.DefaultPageSettings.Landscape = True
+            SKPrint.DefaultPageSettings.Landscape = False
             Exit Sub
         End If
         ' The footer is placed at absolute rows, whatever the content above. For example, row 48
@@ -758,5 +758,15 @@ Partial Public Class FrmSparesSales
         ' Reaching here means the whole invoice fit, so the print job ends after this page.
         e.HasMorePages = False : Exit Sub
 
+        Finally
+            DisposeAll(objPen, smallFont, tinyFont, newFont, newFont1, newFont2, newFont3, newFont4,
+                       newFont5, newFont6, newFont7, newFont10, newFont11)
+        End Try
+    End Sub
+
+    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 End Class
