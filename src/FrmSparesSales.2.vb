@@ -103,9 +103,9 @@ Partial Public Class FrmSparesSales
         Dim ToolTip1 As New ToolTip()
         ToolTip1.SetToolTip(CboCashCounter, "Cash Counter Name")
 
-        ' The branch list holds only the branch linked to this node's active cash counter, not
+        ' The branch list holds only the branches linked to this node's active cash counters, not
         ' every active branch.
-        CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+        CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
         CboCashCounter = conset.FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_Id), "'", "''") & "'", MainCon, "")
         ' Without a cash counter the load stops here, so the branch check below is skipped.
         If CboCashCounter.Items.Count > 0 Then
@@ -214,10 +214,10 @@ Partial Public Class FrmSparesSales
         DataProduct.Refresh()
         DataAll.DataSource = Nothing
         DataAll.Refresh()
-        Dim ToolTip1 As New ToolTip()
+        Static ToolTip1 As New ToolTip()
         ToolTip1.SetToolTip(CboCashCounter, "Cash Counter Name")
 
-        CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+        CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Replace(Trim(Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
         ' The counter list is reloaded only when none is chosen, so a counter picked from another
         ' node through F1 stays in place across new entries.
         If CboCashCounter.Text = "" Then
