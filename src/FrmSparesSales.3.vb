@@ -106,8 +106,8 @@ Partial Public Class FrmSparesSales
     Private Sub LstAdd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         ' This local R hides the form-level R.
         Dim R As Integer
-        With LstName
-            If e.KeyCode = Keys.Delete And .Items.Count > 0 Then
+        With LstAdd
+            If e.KeyCode = Keys.Delete AndAlso .SelectedItems.Count > 0 Then
                 .SelectedItems(0).Remove()
                 ' Renumbers the Nos column 1 to n so it has no gaps after a removal.
                 For R = 1 To .Items.Count
