@@ -22,7 +22,7 @@ Partial Public Class FrmSparesSales
         STR = ""
         If EntMode = 1 Then STR = MsgBox("Do You Want Save", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "M.ANAND")
         If EntMode = 2 Then STR = MsgBox("Do You Want Edit", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, "M.ANAND")
-        If STR = vbYes Then
+        If STR <> "" AndAlso STR = vbYes Then
             On Error GoTo L1
             STRSQL = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
 L:
@@ -33,6 +33,7 @@ L:
                 If SDR.Read Then
                     If Not SDR.Item("paramlong") Is DBNull.Value Then CUSTCODE = SDR.Item("ParamLong")
                 End If
+                If Not SDR.IsClosed Then SDR.Close()
                 If Val(CUSTCODE) = 0 Then MsgBox("Please Fill ParamControl Set SPARES SALES Account Code") : TxtBal.Focus() : Exit Sub
 TRY1:
                 SDR = SKDATA("Select * from BControl where isnull(Lok,'')<>'Y'", TranCon)
@@ -56,14 +57,16 @@ TRY1:
                 TRANS = TranCon.BeginTransaction
                 ADOMainCon.BeginTrans()
                 I = 1
-                If STRSQL.Connection.State Then STRSQL.Connection.Close()
-                STRSQL = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-                STRSQL.Connection.Open()
+                STRSQL = New SqlCommand("Select * from BControl with (updlock, holdlock)", TranCon, TRANS)
                 STRSQL.ExecuteNonQuery()
                 MainForm.RSS = STRSQL.ExecuteReader
                 KK = 1 : RefNo = 0 : YearNo = ""
                 If MainForm.RSS.Read Then
-                    If Not MainForm.RSS.Item("OtherIssueNo") Is DBNull.Value Then KK = MainForm.RSS.Item("OtherIssueNo") + 1
+                    If cboPayRec.Text = "PAYMENT" Then
+                        If Not MainForm.RSS.Item("RentPaymentNo") Is DBNull.Value Then KK = MainForm.RSS.Item("RentPaymentNo") + 1
+                    Else
+                        If Not MainForm.RSS.Item("OtherIssueNo") Is DBNull.Value Then KK = MainForm.RSS.Item("OtherIssueNo") + 1
+                    End If
                     If Not MainForm.RSS.Item("RefNo") Is DBNull.Value Then RefNo = MainForm.RSS.Item("RefNo") + 1
                     YearNo = IIf(MainForm.RSS.Item("YearControl") & "" = "", "", MainForm.RSS.Item("YearControl"))
                 End If
@@ -598,16 +601,17 @@ TRY1:
         End If
 L1:
         If Trim(Err.Description) <> "" Then
-            If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
+            FileClose(1)
+            If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = vbYes AndAlso I <> 2 Then
                 Err.Description = ""
                 If I = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
                 Err.Description = ""
-                GoTo L
-            Else : Err.Description = "" : TRANS.Rollback() : ADOMainCon.RollbackTrans()
+                Resume L
+            Else : Err.Description = "" : If I = 1 Then TRANS.Rollback() : ADOMainCon.RollbackTrans()
             End If
 
         Else
-            TRANS.Commit() : ADOMainCon.CommitTrans()
+            TRANS.Commit() : ADOMainCon.CommitTrans() : I = 2
             If cboPayRec.Text = "PAYMENT" Then
                 MsgBox("PaymentNo : " & KK, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "M.Anand")
             Else
