@@ -29,7 +29,7 @@ Partial Public Class FrmSparesSales
         If MsgBox("Lazer", MsgBoxStyle.YesNo) = vbYes Then
             SalesTable = "GasSales"
             CollectionTable = "Collection"
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
             SKPrint.PrinterSettings.Copies = 1
             SKPrint.DefaultPageSettings.Landscape = False
@@ -92,6 +92,7 @@ Partial Public Class FrmSparesSales
             If SRS.Read Then
                 If SRS("paramlong") IsNot DBNull.Value Then CusCode = Val(SRS("ParamLong") & "")
             End If
+            SRS.Close()
             If Val(CusCode) = 0 Then
                 MsgBox("Please Fill ParamControl Set SPARES SALES Account Code")
                 FileClose(1)
@@ -178,13 +179,15 @@ Partial Public Class FrmSparesSales
                     CompanyHead()
                 End If
             End If
+            SRS.Close()
             Tax = 0
             Dim Taxper As Double = 0
             SRS = SKDATA("Select (select top 1 Tax from Category where Categorycode=S.CategoryCode) TaxPer,sum(Case when RecIss='R' then Amount else -Amount end) Tax from " & TRANDB & ".Dbo.Collection S where flag='T' and refno=" & Val(refno) & " and RecIssNo=" & Val(Billno) & " and yearcontrol='" & Replace(Trim(Additon), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & BillDate.ToString("dd/MMM/yyyy") & "' Group by CategoryCode", MainCon)
-            If SRS.Read Then
-                Tax = Val("" & SRS("Tax") & "")
+            While SRS.Read
+                Tax = Tax + Val("" & SRS("Tax") & "")
                 Taxper = Val("" & SRS("TaxPer") & "")
-            End If
+            End While
+            SRS.Close()
             If Not Val(Tax) = 0 Then
                 PrnText = "SPARES SALES " & Format(Val(CSD), "0.00") & " CGST % : " & Val(Taxper) / 2 & " AMT " & Format(Val(Tax) / 2, "0.00") & " SGST % : " & Val(Taxper) / 2 & " AMT " & Format(Val(Tax) / 2, "0.00")
                 If Not Trim(PrnText) = "" Then
@@ -233,7 +236,7 @@ Partial Public Class FrmSparesSales
             FileClose(1)
             If Dir(SKCurDir & "\SupSalPrint.Bat") = "" Then
                 FileOpen(1, SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-                PrintLine(1, "type " & SKCurDir & "\SupSales.txt>Prn")
+                PrintLine(1, "type " & Chr(34) & SKCurDir & "\SupSales.txt" & Chr(34) & ">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If
