@@ -50,6 +50,7 @@ Partial Public Class FrmSparesSales
                     ' before the comparison.
                     .Items.Add(LSet(IIf(MainForm.RSS("CusName") & "" = "", "", Trim(MainForm.RSS("CusName"))), 100) & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode"))) : R += 1
                 Loop
+                MainForm.RSS.Close()
                 If R > 0 Then .Text = .Items(0) : .Focus() Else MsgBox("Party Branch Name Empty")
             End If
         End With
@@ -77,7 +78,12 @@ Partial Public Class FrmSparesSales
     Private Sub cboProject_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProject.GotFocus
         ' This runs on every focus arrival, so any earlier project choice is reset to the first
         ' item. The F4 keystroke opens the drop-down.
-        If cboProject.Items.Count > 0 Then cboProject.Text = cboProject.Items(0) Else MsgBox("Project Name Empty")
+        Static EmptyShown As Boolean
+        If cboProject.Items.Count > 0 Then
+            cboProject.Text = cboProject.Items(0) : EmptyShown = False
+        ElseIf Not EmptyShown Then
+            EmptyShown = True : MsgBox("Project Name Empty")
+        End If
         SendKeys.Send("{f4}")
     End Sub
 
