@@ -137,7 +137,11 @@ Partial Public Class FrmSparesSales
         Da.SelectCommand.Parameters.AddWithValue("@NodeId", Trim(CboNode.Text))
         Ds = New DataSet
         ' The table name carries Node_Id and must match the name bound below.
-        Da.Fill(Ds, "SKSuperSparesView" & Node_Id)
+        Try
+            Da.Fill(Ds, "SKSuperSparesView" & Node_Id)
+        Finally
+            Cn.Dispose()
+        End Try
         With DataView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -216,6 +220,7 @@ Partial Public Class FrmSparesSales
             ' Each print overwrites SupSalPrint.txt. Labels are padded so every colon falls at
             ' column 12, for example "RefNo" (5) plus 7 spaces.
             FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+            Try
             '1RefNo
             '0123456789
             PrintLine(1, "RefNo" & Space(7) & ":" & Val(DataGrid.Item("RefNo", DataGrid.CurrentRow.Index).Value))
@@ -230,7 +235,9 @@ Partial Public Class FrmSparesSales
             DtpTranDate.Value = Trim(DataGrid.Item("REDate", DataGrid.CurrentRow.Index).Value)
             PrintLine(1, "BillDate" & Space(4) & ":" & Format(DtpTranDate.Value, "dd/MMM/yyyy"))
             ' Closing writes the slip to disk before RecPrint runs.
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
             RecPrint()
         End If
     End Sub
