@@ -18,6 +18,7 @@ Partial Public Class FrmSparesSales
                 conn.Open()
                 dr = SKDATA("Select getdate() from Bcontrol", TranCon)
                 dr.Close()
+                conn.Close()
                 Dim da, daAll, daMouth As SqlDataAdapter
                 Dim Str As String
 
