@@ -31,6 +31,7 @@ Partial Public Class FrmSparesSales
             If ConSparesSales.State Then ConSparesSales.Close()
             ConSparesSales.ConnectionString = MainStr
             ConSparesSales.Open()
+            ConSparesSales.Close()
 
             RdrSparesSales = SKDATA("Select getdate() from Bcontrol", TranCon)
             RdrSparesSales.Close()
