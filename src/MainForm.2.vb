@@ -76,6 +76,7 @@ Partial Public Class MainForm
         If SqlrDR.Read Then
             conset.DefaultBranchName = SqlrDR.Item("Branch") & ""
         End If
+        SqlrDR.Close()
 
         ' The caption is rebuilt here because the captions set earlier in this method used the
         ' branch name from before the lookup.
@@ -138,6 +139,7 @@ Partial Public Class MainForm
         Dim Dtset As DataSet = New DataSet
         ' The table name contains Node_Id, and the binding below must use exactly the same name.
         ViewDa.Fill(Dtset, "SKViewMaster" & conset.Node_Id)
+        ViewCon.Close()
         With DataProduct.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .BackColor = ColorTranslator.FromOle(&H80FF80)
@@ -178,6 +180,7 @@ Partial Public Class MainForm
                 conset.ServerDate = Format(drrr.Item("CurDate"), "dd/MMM/yyyy")
             End If
         End If
+        drrr.Close()
         DtpServerDate.Value = Format(conset.ServerDate, "dd/MMM/yyyy")
         DtpFrDate.Value = Format(conset.ServerDate, "dd/MMM/yyyy")
 
