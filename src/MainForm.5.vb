@@ -14,12 +14,12 @@ Partial Public Class MainForm
         If VFrmOperDepartMent = False Then
 
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             ' Deleting before inserting keeps one ViewMaster row per node and view name. Reopening
             ' a screen moves it to the end of the history with the new FormCode.
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuOperDepartment.Tag & "'", MainCon)
             ' The ViewCode column takes FormCode, not ViewCode, so Next and Previous walk the
-            ' order in which screens were opened. Both counters are incremented together.
+            ' order in which screens were opened. ViewCode is set to the new FormCode.
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuOperDepartment.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuOperDepartment.Text & "')", MainCon)
 
         End If
@@ -55,7 +55,7 @@ Partial Public Class MainForm
         If VFrmCashChequeReciptsPayments = False Then
 
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuCashReceiptsPayments.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuCashReceiptsPayments.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuCashReceiptsPayments.Text & "')", MainCon)
 
@@ -185,7 +185,7 @@ ERR_HAND:
         ' This screen has no open flag. Every click adds a history entry, then closes and reshows
         ' the form so it restarts instead of being restored.
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuOperatorLogRelease.Tag & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuOperatorLogRelease.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuOperatorLogRelease.Text & "')", MainCon)
 
@@ -201,7 +201,7 @@ ERR_HAND:
         If VAreaMaster = False Then
 
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuAreaMaster.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuAreaMaster.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuAreaMaster.Text & "')", MainCon)
 
@@ -225,7 +225,7 @@ ERR_HAND:
         If VCustomerform = False Then
 
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuCustomerMaster.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuCustomerMaster.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuCustomerMaster.Text & "')", MainCon)
 
@@ -248,7 +248,7 @@ ERR_HAND:
         If VFrmSupplierMaster = False Then
 
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuSupplierMaster.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuSupplierMaster.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuSupplierMaster.Text & "')", MainCon)
 
@@ -271,7 +271,7 @@ ERR_HAND:
         If VFrmAccountHead = False Then
 
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuAccountHead.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuAccountHead.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuAccountHead.Text & "')", MainCon)
 
@@ -299,7 +299,7 @@ ERR_HAND:
             If VFrmSuperMarketOutStanding = False Then
 
                 FormCode = FormCode + 1
-                ViewCode = ViewCode + 1
+                ViewCode = FormCode
                 SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuSuperMarketOutStandReceipts.Tag & "'", MainCon)
                 SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuSuperMarketOutStandReceipts.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuSuperMarketOutStandReceipts.Text & "')", MainCon)
 
