@@ -300,7 +300,8 @@ Partial Public Class FrmPO
                 .Item(.Row, 8) = Format(Val(.Item(.Row, 6)) + Val(.Item(.Row, 7)), "0.00")
             Else
                 ' With no percentage or no amount, column 8 copies column 6 as it stands, and
-                ' column 7 keeps its old value.
+                ' column 7 is set to zero.
+                .Item(.Row, 7) = Format(0, "0.00")
                 .Item(.Row, 8) = .Item(.Row, 6)
             End If
         End With
