@@ -73,6 +73,7 @@ Partial Public Class FrmRepairCharges
                 .Item(.Row, 2) = DateDiff(DateInterval.Day, RCTDT, DtpTranDate.Value)
             End While
         End With
+        RS.Close()
         With LstName
             .Items.Clear()
             .Clear()
@@ -141,13 +142,13 @@ Partial Public Class FrmRepairCharges
                 End If
 
                 Call calc1()
-                ' The fill amount is the Receipt column negated, capped so the allocated sum never
+                ' The fill amount is the Balance column negated, capped so the allocated sum never
                 ' passes the entered total. With a total of 1000, 700 already allocated and a row
                 ' amount of 500, only 300 is assigned.
-                If Val(Val(RecTotal) + Val(.Item(.Row, 4)) * -1) > Val(TxtTotal.Text) Then
+                If Val(Val(RecTotal) + Val(.Item(.Row, 5)) * -1) > Val(TxtTotal.Text) Then
                     .Item(.Row, 6) = Format(Val(TxtTotal.Text) - Val(RecTotal), "0.00")
                 Else
-                    .Item(.Row, 6) = Format(Val(.Item(.Row, 4)) * -1, "0.00")
+                    .Item(.Row, 6) = Format(Val(.Item(.Row, 5)) * -1, "0.00")
                 End If
             ElseIf e.KeyCode = Keys.Multiply Then
                 calc1()
