@@ -113,7 +113,7 @@ Partial Public Class MainForm
         If VFrmSecurity = False Then
 
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             ' On the first open per flag, the row for this workstation and menu Tag is deleted and
             ' re-inserted, so the node keeps one row per view name. The ViewCode column takes the
             ' FormCode value. Neither result is checked, so the screen opens even if a write
@@ -137,7 +137,7 @@ Partial Public Class MainForm
         If VfrmOperator = False Then
             'for menu options
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuOperator.Tag), "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuOperator.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuOperator.Text, "'", "''") & "')", MainCon)
 
@@ -153,7 +153,7 @@ Partial Public Class MainForm
         If VFrmParamControl = False Then
             'for menu options
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuParamControl.Tag), "'", "''") & "'", MainCon)
             ' The entry is stored under the menu Tag as ViewName and the menu caption as
             ' ViewName1.
@@ -174,7 +174,7 @@ Partial Public Class MainForm
             If VfrmBranch = False Then
                 'for menu options
                 FormCode = FormCode + 1
-                ViewCode = ViewCode + 1
+                ViewCode = FormCode
                 SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuBranch.Tag), "'", "''") & "'", MainCon)
                 SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuBranch.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuBranch.Text, "'", "''") & "')", MainCon)
             End If
@@ -190,7 +190,7 @@ Partial Public Class MainForm
         If VfrmCashCounter = False Then
             'for menu options
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuCashCounter.Tag), "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuCashCounter.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuCashCounter.Text, "'", "''") & "')", MainCon)
         End If
@@ -209,7 +209,7 @@ Partial Public Class MainForm
     Private Sub MnuOpeningBalance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOpeningBalance.Click
         'for menu options
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuOpeningBalance.Tag), "'", "''") & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuOpeningBalance.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuOpeningBalance.Text, "'", "''") & "')", MainCon)
         'end of Menu options 
@@ -227,7 +227,7 @@ Partial Public Class MainForm
         If VCashBankFrm = False Then
             'for menu options
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuCashBankEntry.Tag), "'", "''") & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuCashBankEntry.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuCashBankEntry.Text, "'", "''") & "')", MainCon)
             'end of Menu options 
@@ -244,7 +244,7 @@ Partial Public Class MainForm
     Private Sub MnuArea_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuArea.Click
         'for menu options
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuArea.Tag), "'", "''") & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuArea.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuArea.Text, "'", "''") & "')", MainCon)
         'end of Menu options 
@@ -264,7 +264,7 @@ Partial Public Class MainForm
 
     Private Sub MnuCity_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCity.Click
         FormCode = FormCode + 1
-        ViewCode = ViewCode + 1
+        ViewCode = FormCode
         SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(Node_Id), "'", "''") & "' and ViewName='" & Replace(CStr(MnuCity.Tag), "'", "''") & "'", MainCon)
         SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuCity.Tag), "'", "''") & "'," & Val(FormCode) & ",'" & Replace(Trim(Node_Id), "'", "''") & "','" & Replace(MnuCity.Text, "'", "''") & "')", MainCon)
         ' end of Menu options 

@@ -14,7 +14,7 @@ Partial Public Class MainForm
         ' Both counters go up on every click, even when the same menu is chosen again. Each click
         ' therefore logs a higher code than the one before.
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
 
         ' The delete must run before the insert so that each workstation keeps one ViewMaster row
         ' per view name. If the insert ran first, the delete would remove the new row as well.
@@ -38,7 +38,7 @@ Partial Public Class MainForm
 
     Private Sub MnuNameWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuNameWise.Click
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
 
         conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuNameWise.Tag) & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuNameWise.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuNameWise.Text) & "')", conset.MainCon)
@@ -57,7 +57,7 @@ Partial Public Class MainForm
 
     Private Sub MnuSofWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSofWise.Click
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
 
         conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuSofWise.Tag) & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuSofWise.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuSofWise.Text) & "')", conset.MainCon)
@@ -72,7 +72,7 @@ Partial Public Class MainForm
 
     Private Sub MnuCofWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCofWise.Click
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
 
         conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuCofWise.Tag) & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuCofWise.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuCofWise.Text) & "')", conset.MainCon)
@@ -87,7 +87,7 @@ Partial Public Class MainForm
 
     Private Sub MnuDoorNoWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDoorNoWise.Click
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
 
         conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuDoorNoWise.Tag) & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuDoorNoWise.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuDoorNoWise.Text) & "')", conset.MainCon)
@@ -102,7 +102,7 @@ Partial Public Class MainForm
 
     Private Sub MnuAddress1Wise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAddress1Wise.Click
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
 
         conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuAddress1Wise.Tag) & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuAddress1Wise.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuAddress1Wise.Text) & "')", conset.MainCon)
@@ -117,7 +117,7 @@ Partial Public Class MainForm
 
     Private Sub MnuAddress2Wise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAddress2Wise.Click
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
 
         conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuAddress2Wise.Tag) & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuAddress2Wise.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuAddress2Wise.Text) & "')", conset.MainCon)
@@ -132,7 +132,7 @@ Partial Public Class MainForm
 
     Private Sub MnuAddress3Wise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAddress3Wise.Click
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
 
         conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuAddress3Wise.Tag) & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuAddress3Wise.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuAddress3Wise.Text) & "')", conset.MainCon)
@@ -147,7 +147,7 @@ Partial Public Class MainForm
 
     Private Sub MnuAreaWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAreaWise.Click
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
 
         conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuAreaWise.Tag) & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuAreaWise.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuAreaWise.Text) & "')", conset.MainCon)
@@ -162,7 +162,7 @@ Partial Public Class MainForm
 
     Private Sub MnuCityWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCityWise.Click
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
 
         conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuCityWise.Tag) & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuCityWise.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuCityWise.Text) & "')", conset.MainCon)
@@ -178,7 +178,7 @@ Partial Public Class MainForm
 
     Private Sub MnuPhoneNoWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPhoneNoWise.Click
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
 
         conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuPhoneNoWise.Tag) & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuPhoneNoWise.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuPhoneNoWise.Text) & "')", conset.MainCon)
@@ -193,7 +193,7 @@ Partial Public Class MainForm
 
     Private Sub MnuCellNoWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCellNoWise.Click
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
 
         conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuCellNoWise.Tag) & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuCellNoWise.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuCellNoWise.Text) & "')", conset.MainCon)
@@ -209,7 +209,7 @@ Partial Public Class MainForm
 
     Private Sub MnuCategoryWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCategoryWise.Click
         conset.FormCode = conset.FormCode + 1
-        conset.ViewCode = conset.ViewCode + 1
+        conset.ViewCode = conset.FormCode
 
         conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuCategoryWise.Tag) & "'", conset.MainCon)
         conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuCategoryWise.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuCategoryWise.Text) & "')", conset.MainCon)
@@ -230,7 +230,7 @@ Partial Public Class MainForm
         ' the first opening is logged.
         If conset.VfrmYearEnd = False Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
 
             conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuYearEnd.Tag) & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuYearEnd.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuYearEnd.Text) & "')", conset.MainCon)
@@ -260,7 +260,7 @@ Partial Public Class MainForm
         ' VFrmDepartMent is False.
         If conset.VFrmDepartMent = False Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
 
             conset.SKCREATE("Delete from ViewMaster where node_Id='" + SqlText(Trim(conset.Node_Id)) + "' and ViewName='" & SqlText(MnuDepartment.Tag) & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & SqlText(MnuDepartment.Tag) & "'," & Val(conset.FormCode) & ",'" & SqlText(Trim(conset.Node_Id)) & "','" & SqlText(MnuDepartment.Text) & "')", conset.MainCon)

@@ -10,12 +10,12 @@ Partial Public Class MainForm
             ' FormCode rises by one per first open of any screen. For example, 4 becomes 5, and 5
             ' is stored in the row below.
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             ' The delete must run before the insert, so that each node and ViewName pair keeps a
             ' single row. Reversing them would remove the row just added.
             SKCREATE("Delete from ViewMaster where node_Id='" + Trim(conset.Node_Id) + "' and ViewName='" & MnuSuperMarketOutStandPayment.Tag & "'", MainCon)
             ' Tag is the ViewName key and Text is stored as ViewName1. The ViewCode column takes
-            ' FormCode; conset.ViewCode is advanced above but is not written here.
+            ' FormCode, which conset.ViewCode is set to above.
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuSuperMarketOutStandPayment.Tag & "'," & Val(conset.FormCode) & ",'" & (Trim(conset.Node_Id)) & "','" & MnuSuperMarketOutStandPayment.Text & "')", MainCon)
 
         End If
@@ -54,7 +54,7 @@ Partial Public Class MainForm
     Private Sub MnuBankReceiptsPayments_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuBankReceiptsPayments.Click
         If VFrmChequeReciptsPayments = False Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" + Trim(conset.Node_Id) + "' and ViewName='" & MnuBankReceiptsPayments.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuBankReceiptsPayments.Tag & "'," & Val(conset.FormCode) & ",'" & (Trim(conset.Node_Id)) & "','" & MnuBankReceiptsPayments.Text & "')", MainCon)
 
@@ -70,7 +70,7 @@ Partial Public Class MainForm
     Private Sub MnuSuperMarketOutStandGeneral_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSuperMarketOutStandGeneral.Click
         If VFrmOutStandingMulty = False Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" + Trim(conset.Node_Id) + "' and ViewName='" & MnuSuperMarketOutStandGeneral.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuSuperMarketOutStandGeneral.Tag & "'," & Val(conset.FormCode) & ",'" & (Trim(conset.Node_Id)) & "','" & MnuSuperMarketOutStandGeneral.Text & "')", MainCon)
         End If
@@ -107,7 +107,7 @@ Partial Public Class MainForm
         ' VFrmTagType is the open flag for FrmGasMaster.
         If VFrmTagType = False Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" + Trim(conset.Node_Id) + "' and ViewName='" & MnuGasMaster.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuGasMaster.Tag & "'," & Val(conset.FormCode) & ",'" & (Trim(conset.Node_Id)) & "','" & MnuGasMaster.Text & "')", MainCon)
 
@@ -123,7 +123,7 @@ Partial Public Class MainForm
         ' VfrmProduct is the open flag for FrmCylinderType.
         If VfrmProduct = False Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" + Trim(conset.Node_Id) + "' and ViewName='" & MnuCylinderType.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuCylinderType.Tag & "'," & Val(conset.FormCode) & ",'" & (Trim(conset.Node_Id)) & "','" & MnuCylinderType.Text & "')", MainCon)
 
@@ -139,7 +139,7 @@ Partial Public Class MainForm
         ' VfrmSubProduct is the open flag for FrmCylinderMaster.
         If VfrmSubProduct = False Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" + Trim(conset.Node_Id) + "' and ViewName='" & MnuCylinder.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuCylinder.Tag & "'," & Val(conset.FormCode) & ",'" & (Trim(conset.Node_Id)) & "','" & MnuCylinder.Text & "')", MainCon)
 
@@ -154,7 +154,7 @@ Partial Public Class MainForm
     Private Sub MnuPCategory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPCategory.Click
         If VfrmCategory = False Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" + Trim(conset.Node_Id) + "' and ViewName='" & MnuPCategory.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuPCategory.Tag & "'," & Val(conset.FormCode) & ",'" & (Trim(conset.Node_Id)) & "','" & MnuPCategory.Text & "')", MainCon)
         End If
@@ -168,7 +168,7 @@ Partial Public Class MainForm
     Private Sub MnuCylinderRemarks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCylinderRemarks.Click
         If VFrmCylinderRemarks = False Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" + Trim(conset.Node_Id) + "' and ViewName='" & MnuCylinderRemarks.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuCylinderRemarks.Tag & "'," & Val(conset.FormCode) & ",'" & (Trim(conset.Node_Id)) & "','" & MnuCylinderRemarks.Text & "')", MainCon)
         End If
@@ -184,7 +184,7 @@ Partial Public Class MainForm
         ' VFrmRateMaster is the open flag for FrmCylinderRateMaster.
         If VFrmRateMaster = False Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" + Trim(conset.Node_Id) + "' and ViewName='" & MnuRateMaster.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuRateMaster.Tag & "'," & Val(conset.FormCode) & ",'" & (Trim(conset.Node_Id)) & "','" & MnuRateMaster.Text & "')", MainCon)
         End If

@@ -14,7 +14,7 @@ Partial Public Class MainForm
         ' and does not bump the counters.
         If VFrmGasDC = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             ' Deleting any earlier row for this workstation and menu Tag first keeps at most one
             ' ViewMaster row per node and view. Without it, reopening a form in a later session
             ' would add duplicates.
@@ -44,7 +44,7 @@ Partial Public Class MainForm
     Private Sub MnuDepositEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDepositEntry.Click
         If VFrmGasDeposit = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlText(Trim(Node_Id)) & "' and ViewName='" & SqlText(MnuDepositEntry.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values " _
                    & "('" & SqlText(MnuDepositEntry.Tag) & "'," & Val(FormCode) & ",'" & SqlText(Trim(Node_Id)) & "','" & SqlText(MnuDepositEntry.Text) & "')", MainCon)
@@ -61,7 +61,7 @@ Partial Public Class MainForm
     Private Sub MnuInvoices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuInvoices.Click
         If VFrmGasInvoice = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlText(Trim(Node_Id)) & "' and ViewName='" & SqlText(MnuInvoices.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values " _
                    & "('" & SqlText(MnuInvoices.Tag) & "'," & Val(FormCode) & ",'" & SqlText(Trim(Node_Id)) & "','" & SqlText(MnuInvoices.Text) & "')", MainCon)
@@ -78,7 +78,7 @@ Partial Public Class MainForm
     Private Sub MnuDayBook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDayBook.Click
         If VFrmSavDayBook = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlText(Trim(Node_Id)) & "' and ViewName='" & SqlText(MnuDayBook.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values " _
                    & "('" & SqlText(MnuDayBook.Tag) & "'," & Val(FormCode) & ",'" & SqlText(Trim(Node_Id)) & "','" & SqlText(MnuDayBook.Text) & "')", MainCon)
@@ -98,7 +98,7 @@ Partial Public Class MainForm
         If MnuSuperOutstandingReport.Visible = False Then Exit Sub
         If VFrmOutStandingReport = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlText(Trim(Node_Id)) & "' and ViewName='" & SqlText(MnuSuperOutstandingReport.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values " _
                    & "('" & SqlText(MnuSuperOutstandingReport.Tag) & "'," & Val(FormCode) & ",'" & SqlText(Trim(Node_Id)) & "','" & SqlText(MnuSuperOutstandingReport.Text) & "')", MainCon)
@@ -115,7 +115,7 @@ Partial Public Class MainForm
     Private Sub MnuPartyLedger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPartyLedger.Click
         If VLedgerfrm = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlText(Trim(Node_Id)) & "' and ViewName='" & SqlText(MnuPartyLedger.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values " _
                     & "('" & SqlText(MnuPartyLedger.Tag) & "'," & Val(FormCode) & ",'" & SqlText(Trim(Node_Id)) & "','" & SqlText(MnuPartyLedger.Text) & "')", MainCon)
@@ -132,7 +132,7 @@ Partial Public Class MainForm
     Private Sub MnuBulkDC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuBulkDC.Click
         If VFrmBulkDC = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlText(Trim(Node_Id)) & "' and ViewName='" & SqlText(MnuBulkDC.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values " _
                    & "('" & SqlText(MnuBulkDC.Tag) & "'," & Val(FormCode) & ",'" & SqlText(Trim(Node_Id)) & "','" & SqlText(MnuBulkDC.Text) & "')", MainCon)
@@ -149,7 +149,7 @@ Partial Public Class MainForm
     Private Sub MnuBulkInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuBulkInvoice.Click
         If VFrmBulkInvoice = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlText(Trim(Node_Id)) & "' and ViewName='" & SqlText(MnuBulkInvoice.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values " _
                    & "('" & SqlText(MnuBulkInvoice.Tag) & "'," & Val(FormCode) & ",'" & SqlText(Trim(Node_Id)) & "','" & SqlText(MnuBulkInvoice.Text) & "')", MainCon)
@@ -166,7 +166,7 @@ Partial Public Class MainForm
     Private Sub MnuCylinderHistroy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCylinderHistroy.Click
         If VFrmCylinderHistroy = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlText(Trim(Node_Id)) & "' and ViewName='" & SqlText(MnuCylinderHistroy.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values " _
                    & "('" & SqlText(MnuCylinderHistroy.Tag) & "'," & Val(FormCode) & ",'" & SqlText(Trim(Node_Id)) & "','" & SqlText(MnuCylinderHistroy.Text) & "')", MainCon)
@@ -183,7 +183,7 @@ Partial Public Class MainForm
     Private Sub MnuAccountsReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAccountsReport.Click
         If VFrmLedger = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlText(Trim(Node_Id)) & "' and ViewName='" & SqlText(MnuAccountsReport.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values " _
                    & "('" & SqlText(MnuAccountsReport.Tag) & "'," & Val(FormCode) & ",'" & SqlText(Trim(Node_Id)) & "','" & SqlText(MnuAccountsReport.Text) & "')", MainCon)
@@ -223,7 +223,7 @@ Partial Public Class MainForm
     Private Sub MnuRentalCharges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRentalCharges.Click
         If VFrmRentalCharges = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlText(Trim(Node_Id)) & "' and ViewName='" & SqlText(MnuRentalCharges.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values " _
                    & "('" & SqlText(MnuRentalCharges.Tag) & "'," & Val(FormCode) & ",'" & SqlText(Trim(Node_Id)) & "','" & SqlText(MnuRentalCharges.Text) & "')", MainCon)
@@ -242,7 +242,7 @@ Partial Public Class MainForm
     Private Sub MnuRepairCharges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRepairCharges.Click
         If VFrmRepairCharges = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlText(Trim(Node_Id)) & "' and ViewName='" & SqlText(MnuRepairCharges.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values " _
                    & "('" & SqlText(MnuRepairCharges.Tag) & "'," & Val(FormCode) & ",'" & SqlText(Trim(Node_Id)) & "','" & SqlText(MnuRepairCharges.Text) & "')", MainCon)
@@ -259,7 +259,7 @@ Partial Public Class MainForm
     Private Sub MnuTrialBalance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTrialBalance.Click
         If VFrmSavTrialBalance = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & SqlText(Trim(Node_Id)) & "' and ViewName='" & SqlText(MnuTrialBalance.Tag) & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values " _
                    & "('" & SqlText(MnuTrialBalance.Tag) & "'," & Val(FormCode) & ",'" & SqlText(Trim(Node_Id)) & "','" & SqlText(MnuTrialBalance.Text) & "')", MainCon)

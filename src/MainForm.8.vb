@@ -15,7 +15,7 @@ Partial Public Class MainForm
             ' FormCode, not ViewCode, is what gets stored in the ViewCode column. For example, if
             ' FormCode is 4, this open stores 5.
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             ' The delete runs before the insert so each node keeps at most one ViewMaster row per
             ' ViewName. Reversing the order would leave any earlier row beside the new one.
             ' Node_Id is trimmed in both statements so the delete matches the rows the insert
@@ -40,7 +40,7 @@ Partial Public Class MainForm
         If MnuGSTR1.Visible = False Then Exit Sub
         If conset.VFrmGSTR1 = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuGSTR1.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuGSTR1.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuGSTR1.Text & "')", MainCon)
         End If
@@ -54,7 +54,7 @@ Partial Public Class MainForm
         If MnuGSTR3.Visible = False Then Exit Sub
         If conset.VFrmGSTR3 = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuGSTR3.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuGSTR3.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuGSTR3.Text & "')", MainCon)
         End If
@@ -68,7 +68,7 @@ Partial Public Class MainForm
         If MnuSalesTaxWise.Visible = False Then Exit Sub
         If conset.VFrmSalesReportsT = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuSalesTaxWise.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuSalesTaxWise.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuSalesTaxWise.Text & "')", MainCon)
         End If
@@ -82,7 +82,7 @@ Partial Public Class MainForm
         If MnuPurchase.Visible = False Then Exit Sub
         If conset.VFrmSuperMarketPurchase = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuPurchase.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuPurchase.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuPurchase.Text & "')", MainCon)
         End If
@@ -98,7 +98,7 @@ Partial Public Class MainForm
         If MnuEmptyEntry.Visible = False Then Exit Sub
         If conset.VFrmEmptyReceive = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuEmptyEntry.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuEmptyEntry.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuEmptyEntry.Text & "')", MainCon)
         End If
@@ -112,7 +112,7 @@ Partial Public Class MainForm
         If MnuSparesSales.Visible = False Then Exit Sub
         If conset.VFrmSparesSales = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuSparesSales.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuSparesSales.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuSparesSales.Text & "')", MainCon)
         End If
@@ -126,7 +126,7 @@ Partial Public Class MainForm
         If MnuSales.Visible = False Then Exit Sub
         If conset.VFrmCamphorSales = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuSales.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuSales.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuSales.Text & "')", MainCon)
         End If
@@ -142,7 +142,7 @@ Partial Public Class MainForm
         If MnuCreditNote.Visible = False Then Exit Sub
         If conset.VFrmCreditNote = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuCreditNote.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuCreditNote.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuCreditNote.Text & "')", MainCon)
         End If
@@ -158,7 +158,7 @@ Partial Public Class MainForm
         If MnuDebitNote.Visible = False Then Exit Sub
         If conset.VFrmDebitNote = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuDebitNote.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuDebitNote.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuDebitNote.Text & "')", MainCon)
         End If
@@ -173,7 +173,7 @@ Partial Public Class MainForm
         If MnuPurchaseOrder.Visible = False Then Exit Sub
         If conset.VFrmPurchaseOrder = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuPurchaseOrder.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuPurchaseOrder.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuPurchaseOrder.Text & "')", MainCon)
         End If
@@ -187,7 +187,7 @@ Partial Public Class MainForm
     Private Sub MnuInvoicess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuInvoicess.Click
         If conset.VFrmGas1Invoice = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuInvoicess.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuInvoicess.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuInvoicess.Text & "')", MainCon)
         End If
@@ -202,7 +202,7 @@ Partial Public Class MainForm
     Private Sub MnuBulkInvoices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuBulkInvoices.Click
         If conset.VFrmBulk1Invoice = False Then
             FormCode = FormCode + 1
-            ViewCode = ViewCode + 1
+            ViewCode = FormCode
             SKCREATE("Delete from ViewMaster where node_Id='" & Trim(Node_Id) & "' and ViewName='" & MnuBulkInvoices.Tag & "'", MainCon)
             SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & MnuBulkInvoices.Tag & "'," & Val(FormCode) & ",'" & Trim(Node_Id) & "','" & MnuBulkInvoices.Text & "')", MainCon)
         End If

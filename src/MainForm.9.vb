@@ -5,7 +5,7 @@ Partial Public Class MainForm
         ' Counters and the ViewMaster row change only on the first open; later clicks skip them.
         If conset.VFrmProformaInvoice = False Then
             conset.FormCode = conset.FormCode + 1
-            conset.ViewCode = conset.ViewCode + 1
+            conset.ViewCode = conset.FormCode
             ' Deleting first leaves one ViewMaster row per workstation and menu tag.
             conset.SKCREATE("Delete from ViewMaster where node_Id='" & Replace(Trim(conset.Node_Id), "'", "''") & "'" & " and ViewName='" & Replace(CStr(MnuProformaInvoice.Tag), "'", "''") & "'", conset.MainCon)
             conset.SKCREATE("Insert into ViewMaster(ViewName,ViewCode,Node_Id,ViewName1) values ('" & Replace(CStr(MnuProformaInvoice.Tag), "'", "''") & "'," & Val(conset.FormCode) & ",'" & Replace(Trim(conset.Node_Id), "'", "''") & "','" & Replace(MnuProformaInvoice.Text, "'", "''") & "')", conset.MainCon)
