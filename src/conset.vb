@@ -116,7 +116,11 @@ Public Module conset
         If Con.State <> ConnectionState.Closed Then Con.Close()
         Con.Open()
         Dim ReadCon As SqlConnection = Nothing
-        If Not ReadCons.TryGetValue(Con, ReadCon) Then ReadCon = New SqlConnection : ReadCons(Con) = ReadCon
+        If Not ReadCons.TryGetValue(Con, ReadCon) Then
+            ReadCon = New SqlConnection : ReadCons(Con) = ReadCon
+            ' Closing Con closes its reader too, as it would if the reader ran on Con itself.
+            AddHandler Con.StateChange, Sub(Sender, E) If E.CurrentState = ConnectionState.Closed Then ReadCon.Close()
+        End If
         If ReadCon.State <> ConnectionState.Closed Then ReadCon.Close()
         ReadCon.ConnectionString = Con.ConnectionString
         ReadCon.Open()
@@ -264,7 +268,7 @@ Public Module conset
         For Each Line As String In IO.File.ReadAllLines(PathName.Replace("\"c, "/"c))
             Dim Cmd As String = LCase(Trim(Line))
             If Cmd.StartsWith("cd") Then
-                Folder = IO.Path.Combine(Folder, Mid(Trim(Line), 3).Trim(" "c, """"c).Replace("\"c, "/"c))
+                Folder = IO.Path.Combine(Folder, Mid(Trim(Line), If(Cmd.StartsWith("cd /d "), 7, 3)).Trim(" "c, """"c).Replace("\"c, "/"c))
             ElseIf Cmd.StartsWith("del ") Then
                 Dim Target As String = IO.Path.Combine(Folder, Mid(Trim(Line), 5).Trim(" "c, """"c).Replace("\"c, "/"c))
                 If IO.File.Exists(Target) Then IO.File.Delete(Target)
