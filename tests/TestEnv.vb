@@ -160,8 +160,17 @@ Public Class FileAnswer
         For Each Open As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Open.GetType().Name <> "DialogForm" OrElse Not Open.Visible Then Continue For
             Dim Dlg = Open.GetType().GetField("owner", Flags).GetValue(Open)
-            CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(Dlg), ComboBox).Text = Name
-            CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(Dlg), Button).PerformClick()
+            ' Mono's dialog hangs if it closes while its thumbnail thread holds this lock.
+            Dim View = GetType(FileDialog).GetField("mwfFileView", Flags).GetValue(Dlg)
+            Dim Thumbs = View.GetType().GetField("thumbCreator", Flags).GetValue(View)
+            Dim Lock As Object = If(Thumbs Is Nothing, New Object, Thumbs.GetType().GetField("lockobject", Flags).GetValue(Thumbs))
+            If Not Threading.Monitor.TryEnter(Lock) Then Continue For
+            Try
+                CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(Dlg), ComboBox).Text = Name
+                CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(Dlg), Button).PerformClick()
+            Finally
+                Threading.Monitor.Exit(Lock)
+            End Try
         Next
     End Sub
 
