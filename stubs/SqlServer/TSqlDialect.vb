@@ -196,13 +196,16 @@ Public Module TSqlDialect
     ' ---------------------------------------------------------------- names and hints
     ' X.dbo.T and X..T -> X.T (T alone when X is the current database), dbo.T -> T, a linked
     ' server's S.X.dbo.T -> "S.X".T (its database X kept here as the database named S.X),
-    ' with (nolock) dropped, collate <server collation> -> collate nocase.
+    ' the table hints with (nolock) and with (updlock[, holdlock]) dropped (SQLite lets one transaction
+    ' write at a time), collate <server collation> -> collate nocase.
     Private Sub Names(ts As List(Of Tok), db As String)
         Dim ci = StringComparison.OrdinalIgnoreCase
         Dim i = 0
         While i < ts.Count
-            If W(ts, i) = "with" AndAlso P(ts, i + 1, "(") AndAlso W(ts, i + 2) = "nolock" AndAlso P(ts, i + 3, ")") Then
-                ts.RemoveRange(i, 4) : Continue While
+            If W(ts, i) = "with" AndAlso P(ts, i + 1, "(") AndAlso {"nolock", "updlock", "holdlock"}.Contains(W(ts, i + 2)) Then
+                Dim e = i + 2
+                While e < ts.Count - 1 AndAlso Not P(ts, e, ")") : e += 1 : End While
+                ts.RemoveRange(i, e - i + 1) : Continue While
             End If
             If W(ts, i) = "collate" AndAlso i + 1 < ts.Count Then ts(i + 1).Text = "nocase"
             If ts(i).Kind = "w"c OrElse ts(i).Kind = "q"c Then
