@@ -115,6 +115,21 @@ Public Class FrmRentalChargesTests
     End Sub
 
     <Fact>
+    Public Sub EnterOnAPartlyPaidBillOffersItsBalanceAsCredit()
+        For Each V In {"'I',1000", "'R',300"}
+            Exec("insert into OutStanding (CusCode,RecIss,Amount,BillNo,RDate,RecIssNo,De) values (21," & V & ",'SA5-251','" & Today.ToString("dd/MMM/yyyy") & "',5,'N')", TranDb)
+        Next
+        Dim F = Screen()
+        F.CmbParty.Text = F.CmbParty.Items(F.CmbParty.FindString("KAVIN"))
+        Press(F.CmbParty, Keys.Enter)
+        Assert.Equal("1000.00 300.00 -700.00", F.Msf(1, 3) & " " & F.Msf(1, 4) & " " & F.Msf(1, 5))
+        F.TxtTotal.Text = "1000.00"
+        F.Msf.Row = 1
+        Press(F.Msf, Keys.Enter)
+        Assert.Equal("700.00", F.Msf(1, 6))
+    End Sub
+
+    <Fact>
     Public Sub ViewListsTheBillsOfTheDatesAndBillNumbers()
         SavedBill()
         Exec("insert into Collection (CusCode,Amount,RecIss,BType,TCusCode,RDate,RefNo,RecIssNo,YearControl,EntryPoint,De) values (603,590,'I','RENC',21,'" & Today.ToString("dd/MMM/yyyy") & "',2,2,'25','RENTAL CHARGES','N')", TranDb)
