@@ -11,7 +11,7 @@ Partial Public Class FrmDepositNew
         ' The party code is the number after the backtick in the combo text, so "ABC`42" gives 42.
         ' If there is no backtick, InStr returns 0 and the whole text is read. A name reads as 0
         ' and is rejected.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
@@ -127,7 +127,7 @@ L4:
             ' StrColumn and StrInsert are built in step. Each column must be added in the same
             ' position as its value.
             StrColumn = "CusCode,"
-            StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+            StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
             StrColumn = StrColumn & "RDate,"
             ' A named month keeps the date from being read as day/month or month/day.
             StrInsert = StrInsert & ",'" & Format(DtpDepDate.Value, "dd/MMM/yyyy") & "',"
