@@ -68,7 +68,7 @@ NxtStp:
                             Sql = "Select * from CylinderRateMaster s  where isnull(S.de,'')<>'Y' and isnull(Active,'')<>'N' "
                             ' The customer code is the number after the first backtick in the
                             ' party text. Val turns a missing or non-numeric code into 0.
-                            Sql = Sql & " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ""
+                            Sql = Sql & " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ""
                             Sql = Sql & " and TagType=" & Val(Trim(DataSearch.Item("TagType", J).Value & "")) & ""
                             Sql = Sql & " and ProCode=" & Val(Trim(DataSearch.Item("ProCode", J).Value & "")) & ""
                             ' The rate used is the latest one effective on or before the note
