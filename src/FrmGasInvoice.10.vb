@@ -67,7 +67,10 @@ Partial Public Class FrmGasInvoice
             ' The bracketed four-part name reads the table through SQL Server's linked server
             ' named PCServer. The brackets are needed because a name such as CLIENTPC.EXAMPLE
             ' contains a dot.
-            SKCREATE("Insert into GasSales(" & Column & ") select " & Column & " from [" & PCServer & "]." & TRANDB & ".Dbo.GasSales", TranCon)
+            If Not SKCREATE("Insert into GasSales(" & Column & ") select " & Column & " from [" & PCServer & "]." & TRANDB & ".Dbo.GasSales", TranCon) Then
+                MsgBox("Import of GasSales Failed. The local GasSales table has been emptied; restore it from the BackUp.")
+                Exit Sub
+            End If
         End If
         Column = FetchCol("Collection", "", TranCon, 1)
         If SKCREATE("Truncate Table Collection", TranCon) Then
