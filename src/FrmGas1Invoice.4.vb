@@ -61,7 +61,7 @@ Partial Public Class FrmGas1Invoice
             MsgBox("Sales A/c or Sales Tax A/C no Exist")
             Exit Sub
         End If
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
@@ -130,6 +130,8 @@ On Error GoTo ErrHand
             If MainForm.rss.IsClosed = False Then MainForm.rss.Close()
             MainForm.strsqlt = New SqlCommand("select * from BControl", conset.TranCon)
             MainForm.strsqlt.Transaction = TRANS
+            MainForm.strsqlt.commandtext = "Update Bcontrol set Lok='Y' where isnull(RefNo,-1)=" & PSI - 1 & ""
+            If MainForm.strsqlt.ExecuteNonQuery() = 0 Then MsgBox("Sorry this Record Not Save") : GoTo ErrHand1
             If Entmode = 2 Then
 
             Else
@@ -180,7 +182,7 @@ CheckIT:
             With Msf
                 For v = 1 To .Rows.Count - 1
                     StrColumn = "CusCode,"
-                    StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                    StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
                     StrColumn = StrColumn & "RDate,"
                     StrInsert = StrInsert & ",'" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "',"
                     StrColumn = StrColumn & "DCNo,"
@@ -651,7 +653,7 @@ CheckIT:
                 StrColumn = StrColumn & "flag,"
                 StrInsert = StrInsert & "'LS',"
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & PSI & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -714,7 +716,7 @@ CheckIT:
                 StrColumn = StrColumn & "flag,"
                 StrInsert = StrInsert & "'RO',"
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & PSI & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -753,7 +755,7 @@ CheckIT:
             End If
             If Trim(CboBillType.Text) = "CREDIT" And Val(TxtTotal.Text) <> 0 Then
                 StrColumn = "CusCode,"
-                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & ",'" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillNo,"
@@ -778,7 +780,7 @@ CheckIT:
                 StrColumn = StrColumn & "flag,"
                 StrInsert = StrInsert & "'CR',"
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & PSI & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -817,7 +819,7 @@ CheckIT:
                 MainForm.strsqlt.ExecuteNonQuery()
 
                 StrColumn = "CusCode,"
-                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & "'" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillDate,"
@@ -829,7 +831,7 @@ CheckIT:
                 StrInsert = StrInsert & "@BillNo,"
 
                 StrColumn = StrColumn & "Amount,"
-                StrInsert = StrInsert & Format(Val(TxtTotal.Text), "0.00") & ","
+                StrInsert = StrInsert & Format(Math.Abs(Val(TxtTotal.Text)), "0.00") & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & PSI & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -890,7 +892,7 @@ CheckIT:
                     StrColumn = StrColumn & "flag,"
                     StrInsert = StrInsert & "'C',"
                     StrColumn = StrColumn & "TCusCode,"
-                    StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1))) & ","
                     StrColumn = StrColumn & "RefNo,"
                     StrInsert = StrInsert & PSI & ","
                     StrColumn = StrColumn & "RecIssNo,"
@@ -946,6 +948,7 @@ ErrHand1:
 
             TRANS.Commit()
             conset.ADOMainCon.CommitTrans()
+            On Error GoTo ErrHand2
 
             MsgBox("Sales No : " & RecIssNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro")
 
@@ -961,6 +964,10 @@ ErrHand1:
                 Call RecPrint()
             End If
             Call CmdAdd_Click(CmdAdd, SKClick)
+            GoTo Line1
+ErrHand2:
+            FileClose(1)
+            MsgBox(Err.Description)
         Else
             MsgBox("No Record Save")
         End If
