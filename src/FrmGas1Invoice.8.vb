@@ -95,7 +95,7 @@ Partial Public Class FrmGas1Invoice
                     SS = "Select * from CylinderRateMaster s  where isnull(S.de,'')<>'Y' and isnull(Active,'')<>'N' "
                     ' The customer code is read as the number after the backtick in the party
                     ' text.
-                    SS = SS & " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                    SS = SS & " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(CmbParty.Text, "`") + 1)))
                     SS = SS & " and TagType=" & Val(Trim(DataSearch.Item("TagType", T).Value & ""))
                     SS = SS & " and ProCode=" & Val(Trim(DataSearch.Item("ProCode", T).Value & ""))
                     SS = SS & " and FrDate<='" & Format(DataSearch.Item("RDate", T).Value, "dd/MMM/yyyy") & "' "
