@@ -97,8 +97,8 @@ Partial Public Class FrmGas1Invoice
             SavDlg.Filter = "(*.xls)|*.xls"
             If SavDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FilNam = SavDlg.FileName
-                SavDlg.Dispose()
             End If
+            SavDlg.Dispose()
             ' Cancelling the dialog leaves FilNam empty.
             If Trim(FilNam) = "" Then MsgBox("InValid File") : Exit Sub
 
@@ -107,7 +107,11 @@ Partial Public Class FrmGas1Invoice
             MsfView.SaveExcel(FilNam, "SALESREPORT", FileFlags.IncludeFixedCells)
             ' Excel is late-bound through Object, so the project needs no compile-time Excel
             ' reference.
-            objApp = CreateObject("Excel.Application")
+            Try
+                objApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                objApp = Nothing
+            End Try
             If objApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
