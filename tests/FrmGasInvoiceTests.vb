@@ -199,6 +199,30 @@ Public Class FrmGasInvoiceTests
         Assert.Equal({"2", "12"}, {F.DataSearch.Rows.Count & "", F.DataSearch(0, 0).Value & ""})
     End Sub
 
+    ' T with 2.25% on the 500.00 line: the tax keeps two decimals, as the R key's does.
+    <Fact>
+    Public Sub TaxPercentageOnALineKeepsTwoDecimals()
+        Data()
+        Dim F = Open()
+        Using Box As New Dialogs(), Answer As New InputAnswer("2.25")
+            ImportDc(F)
+            F.Msf.Row = 1
+            Press(F.Msf, Keys.T)
+        End Using
+        Assert.Equal({"11.25", "511.25", "511.25"}, {F.Msf(1, 11) & "", F.Msf(1, 12) & "", F.TxtTotal.Text})
+    End Sub
+
+    <Fact>
+    Public Sub DeleteOnAnEmptyGridRemovesNothing()
+        Data()
+        Dim F = Open()
+        Using Box As New Dialogs("Yes")
+            Press(F.Msf, Keys.Delete)
+            Assert.Equal({"Confirm Delete"}, Box.Messages)
+        End Using
+        Assert.Equal(1, F.Msf.Rows.Count)
+    End Sub
+
     <Fact>
     Public Sub RefusesAnInvoiceWithoutAPartyOrWithoutItems()
         Data()
@@ -233,6 +257,18 @@ Public Class FrmGasInvoiceTests
         F.TxtVDCNo.Text = "12"
         F.CmdView.PerformClick()
         Assert.Equal(2, F.MsfView.Rows.Count)
+    End Sub
+
+    ' Two bills with a discount and a round-off each: the TOTAL row is the sum of the bills'.
+    <Fact>
+    Public Sub ViewTotalAddsEveryBillsDiscountAndRoundOff()
+        Data()
+        Dim F = Open()
+        For Each Bill In {"1,590,10,0.4", "2,118,3,0.2"}
+            Exec("insert into GasSales (CusCode,RDate,DCNo,Pieces,Amount,Tax,RecIssNo,Total,Discount,RoundOff,BillNo,RefNo,YearControl,Branch,EntryPoint) values (101,'" & Format(Today, "dd/MMM/yyyy") & "','11',1,100,18," & Bill & ",'SA',1,'25',1,'INVOICE ENTRY')", TranDb)
+        Next
+        F.CmdView.PerformClick()
+        Assert.Equal({"580.40", "115.20", "TOTAL", "695.60"}, {Format(F.MsfView(1, "Total"), "0.00"), Format(F.MsfView(2, "Total"), "0.00"), F.MsfView(3, "CusName"), Format(F.MsfView(3, "Total"), "0.00")})
     End Sub
 
     <Fact>
@@ -310,6 +346,29 @@ Public Class FrmGasInvoiceTests
         End Using
         Assert.Equal(2, Rows("select * from GasDC", TranDb).Rows.Count)
         Assert.Equal(1, Rows("select * from Customer").Rows.Count)
+    End Sub
+End Class
+
+' Answers VB's InputBox, under Mono a plain Form with a text box and OK, with the texts given in order.
+Friend Class InputAnswer
+    Implements IDisposable
+    Private ReadOnly Answers As Queue(Of String)
+    Private WithEvents Ticker As New Timer With {.Interval = 150}
+
+    Public Sub New(ParamArray Answer As String())
+        Answers = New Queue(Of String)(Answer)
+        Ticker.Start()
+    End Sub
+
+    Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        For Each Open As Form In Application.OpenForms.Cast(Of Form).Where(Function(w) w.GetType() Is GetType(Form) AndAlso w.Visible AndAlso w.Controls.OfType(Of TextBox).Any()).ToList()
+            Open.Controls.OfType(Of TextBox).First().Text = If(Answers.Count > 0, Answers.Dequeue(), "")
+            Open.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ticker.Stop()
     End Sub
 End Class
 
