@@ -115,6 +115,37 @@ Public Class FrmGas1InvoiceTests
         Assert.Equal(2, F.MsfView.Rows.Count)
     End Sub
 
+    ' Two bills with a discount and a round-off each: the TOTAL row is the sum of the bills'.
+    <Fact>
+    Public Sub ViewTotalAddsEveryBillsDiscountAndRoundOff()
+        Invoice(101, 1, 0, 590)
+        Invoice(101, 2, 0, 118)
+        Exec("update GasSales set Discount=RecIssNo*5,RoundOff=0.4", TranDb)
+        F.CmdView.PerformClick()
+        Assert.Equal({585.4D, 108.4D, 693.8D}, {CDec(F.MsfView(1, "Total")), CDec(F.MsfView(2, "Total")), CDec(F.MsfView(3, "Total"))})
+    End Sub
+
+    ' T with 2.25% on a 500.00 line: the tax keeps two decimals, as the R key's does.
+    <Fact>
+    Public Sub TaxPercentageOnALineKeepsTwoDecimals()
+        F.Msf.Rows.Count = 2
+        F.Msf.Row = 1
+        F.Msf(1, 9) = "500.00"
+        Using New InputAnswer("2.25")
+            Press(F.Msf, Keys.T)
+        End Using
+        Assert.Equal({"11.25", "511.25"}, {F.Msf(1, 11) & "", F.TxtTotal.Text})
+    End Sub
+
+    <Fact>
+    Public Sub DeleteOnAnEmptyGridRemovesNothing()
+        Using Box As New Dialogs("Yes")
+            Press(F.Msf, Keys.Delete)
+            Assert.Equal({"Confirm Delete"}, Box.Messages)
+        End Using
+        Assert.Equal(1, F.Msf.Rows.Count)
+    End Sub
+
     <Fact>
     Public Sub PrintWritesTheBillOfTheViewedInvoice()
         Invoice(101, 1, 0, 590)
