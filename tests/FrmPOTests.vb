@@ -155,4 +155,54 @@ Public Class FrmPOTests
         Assert.Equal(0, Rows("select * from POInvoice", TranDb).Rows.Count)
         Assert.Equal("100|41", String.Join("|", Rows("select RefNo,PurOrderNo from BControl", TranDb).Rows(0).ItemArray.Select(Function(V) CInt(V))))
     End Sub
+    <Fact>
+    Public Sub F1OnTheBranchTakesTheOnlyBranchAndListsSeveral()
+        Frm.CboBranch.Text = ""
+        Press(Frm.CboBranch, Keys.F1)
+        Assert.EndsWith("`2", Frm.CboBranch.Text)
+        Exec("insert into Branch (BranchCode,Branch,Active) values (4,'NORTH','Y')")
+        Exec("insert into CashCounter (CashCounter,CashCounterCode,Node_Id,BranchCode,Active) values ('C2','5','0001',4,'Y')")
+        Press(Frm.CboBranch, Keys.F1)
+        Assert.Equal(2, Frm.CboBranch.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub EnterOnAnAdvanceRowAddsItToTheAdvance()
+        Exec("delete from Outstanding", TranDb)
+        Exec("insert into Outstanding (CusCode,RDate,BillNo,Flag,Amount,RecIssNo,RecIss) values (5,'" & Today.ToString("dd/MMM/yyyy") & "','AD1','AD',250,1,'R')", TranDb)
+        Frm.TxtCusCode.Text = "5"
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Frm.TxtAdvance, {EventArgs.Empty})
+        Frm.MsfAdvance.Row = 1
+        Press(Frm.MsfAdvance, Keys.Enter)
+        Assert.Equal("250", Frm.TxtAdvance.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AnAmountRangeTotalsOnlyTheBillsListed()
+        Line(6, 8, 500, "Q") : Line(5, 9, 50, "Q")
+        Frm.TxtFrAmt.Text = "100" : Frm.TxtToAmt.Text = "1000"
+        Frm.CmdView.PerformClick()
+        Assert.Equal("ANU AGENCY 8 500,Total  500", String.Join(",", CType(Frm.DataView.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(R) R("CusName") & " " & R("BillNo") & " " & CInt(R("Total")))))
+    End Sub
+
+    <Fact>
+    Public Sub ClearingTheTaxPercentClearsTheTax()
+        Item("VALVE", "10", "250.50", "18")
+        Frm.Msf(1, 5) = ""
+        Assert.Equal("0.00|2505.00", Frm.Msf(1, 7) & "|" & Frm.Msf(1, 8))
+    End Sub
+
+    <Fact>
+    Public Sub EscapeInAnAddressBoxKeepsThePickedCustomer()
+        Frm.TxtName.Text = "RAVI"
+        Frm.cusflx.Row = 1
+        Press(Frm.cusflx, Keys.Enter)
+        Press(Frm.TxtAddress1, Keys.Escape)
+        Item("VALVE", "2", "10", "")
+        Using Box As New Dialogs("Yes", "OK", "No")
+            Frm.CmdSave.PerformClick()
+        End Using
+        Assert.Equal(5, CInt(Rows("select CusCode from POInvoice", TranDb).Rows.Cast(Of DataRow).Single()(0)))
+        Assert.Equal(2, Rows("select * from Customer").Rows.Count)
+    End Sub
 End Class
