@@ -11,6 +11,7 @@ Partial Public Class FrmSparesSales
         Dim CLN(5) As String, COM As String, Tot(1) As Double
         Dim Rule As String = StrDup(66, "-")
         FileOpen(1, SKCurDir & "\OutStandPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
         COM = conset.COM
         PrintLine(1, Space(Format((24 - Len(Trim(COM)) / 2), "0")) & Chr(27) + Chr(33) & " " & Trim(COM) & Chr(27) + Chr(33) & Chr(2))
         COM = IIf(Trim(conset.add1) <> "", conset.add1 & ", ", "") & IIf(Trim(conset.add2) <> "", conset.add2 & ",", "")
@@ -21,7 +22,7 @@ Partial Public Class FrmSparesSales
         Dim RST As SqlDataReader = conset.SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), conset.MainCon)
         If RST.Read Then
             PrintLine(1, Rule)
-            For Each COM In {RST("cuscode") & "", RST("cusname") & "", RST("doorno") & " " & RST("add1") & "", RST("add2") & "", RST("add3") & "", RST("area") & "", RST("city") & "" & RST("pincode") & "", RST("phone") & "" & RST("cell") & ""}
+            For Each COM In {RST("cuscode") & "", RST("cusname") & "", RST("doorno") & " " & RST("add1") & "", RST("add2") & "", RST("add3") & "", RST("area") & "", RST("city") & "" & RST("pincode") & "", RST("phone") & IIf(Trim(RST("phone") & "") <> "" And Trim(RST("cell") & "") <> "", ", ", "") & RST("cell") & ""}
                 If Trim(COM) <> "" Then PrintLine(1, LSet(Trim(COM), 65))
             Next
         End If
@@ -64,10 +65,12 @@ Partial Public Class FrmSparesSales
         End If
         PrintLine(1, " ") : PrintLine(1, " ") : PrintLine(1, " ") : PrintLine(1, ".")
         PrintLine(1, Chr(27) & "i")
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         If Dir$(SKCurDir & "\OutStandPrint.Bat") = "" Then
             FileOpen(1, SKCurDir & "\OutStandPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\OutStandPrint.txt>Prn")
+            PrintLine(1, "type " & Chr(34) & SKCurDir & "\OutStandPrint.txt" & Chr(34) & ">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
