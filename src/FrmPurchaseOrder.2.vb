@@ -35,9 +35,9 @@ Partial Public Class FrmPurchaseOrder
 
         ' The date goes through a string, so the time of day is dropped.
         DtpPODate.Value = Now.ToString("dd/MMM/yyyy")
-        ' Only the branch linked to this machine's active cash counter (matched by Node_Id) is
+        ' Only the branches linked to this machine's active cash counters (matched by Node_Id) are
         ' offered.
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
         CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Trim(Node_Id) & "'", MainCon, "")
         ' An empty cash counter or branch list exits before CmdAdd and the timer run, so the grid
         ' is never set up.
@@ -129,7 +129,7 @@ Partial Public Class FrmPurchaseOrder
         TxtTotal.Text = ""
 
 
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Trim(Node_Id) & "' and isnull(active,'')<>'N')", MainCon, "")
         CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Trim(Node_Id) & "'", MainCon, "")
         If CboCashCounter.Items.Count > 0 Then
             CboCashCounter.Text = CboCashCounter.Items.Item(0)
