@@ -91,9 +91,9 @@ Partial Public Class FrmPurchaseOrder
         If e.KeyCode = Keys.Enter Then
             CboTaxType.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
-            ' F1 limits the list to the active branch tied to this node's active cash counter. F3
+            ' F1 limits the list to the active branches tied to this node's active cash counters. F3
             ' below lists every branch with no active filter.
-            CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(conset.Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", conset.MainCon, "")
+            CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(Active,'')<>'N' and branchcode in (select branchcode from cashcounter where node_id='" & Replace(Trim(conset.Node_Id), "'", "''") & "' and isnull(active,'')<>'N')", conset.MainCon, "")
         ElseIf e.KeyCode = Keys.F3 Then
             CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch ", conset.MainCon, "")
         End If
