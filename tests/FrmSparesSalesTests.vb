@@ -219,4 +219,13 @@ Public Class FrmSparesSalesTests
         Assert.Empty(Saved())
         Assert.Equal("100|7", String.Join("|", Rows("select RefNo,OtherIssueNo from BControl", TranDb).Rows(0).ItemArray.Select(Function(V) CInt(V))))
     End Sub
+
+    <Fact>
+    Public Sub ANodeWithSeveralCashCountersOffersTheBranchOfEach()
+        Exec("insert into Branch (BranchCode,Branch,Active) values (4,'EAST','Y')")
+        Exec("insert into CashCounter (CashCounter,CashCounterCode,Node_Id,BranchCode,Active) values ('C2','6','0001',4,'Y')")
+        Frm.CmdAdd.PerformClick()
+        Assert.Equal({"2", "4"}, Frm.CboBranch.Items.Cast(Of String).Select(Function(B) B.Split("`"c)(1)).OrderBy(Function(C) C))
+    End Sub
+
 End Class
