@@ -228,4 +228,17 @@ Public Class FrmSparesSalesTests
         Assert.Equal({"2", "4"}, Frm.CboBranch.Items.Cast(Of String).Select(Function(B) B.Split("`"c)(1)).OrderBy(Function(C) C))
     End Sub
 
+    <Fact>
+    Public Sub EnterOnAnOutstandingBillOffersItsBalance()
+        For Each R In {"1000,'I'", "400,'R'"}
+            Exec("insert into OutStanding (CusCode,Amount,RecIss,BillNo,RDate,RecIssNo,De) values (5," & R & ",'SA12-252','" & Today.ToString("dd/MMM/yyyy") & "',12,'N')", TranDb)
+        Next
+        Frm.CmdAdd.PerformClick()
+        Frm.CmbParty.Text = Frm.CmbParty.Items(Frm.CmbParty.FindString("RAVI"))
+        Press(Frm.CmbParty, Keys.Enter)
+        Frm.TxtTotal.Text = "1000.00"
+        Frm.Msf.Row = 1
+        Press(Frm.Msf, Keys.Enter)
+        Assert.Equal("-600.00|600.00", Frm.Msf(1, 5) & "|" & Frm.Msf(1, 6))
+    End Sub
 End Class
