@@ -59,6 +59,14 @@ Public Class FrmPurchaseOrderTests
     End Sub
 
     <Fact>
+    Public Sub ANodeWithSeveralCashCountersOffersTheBranchOfEach()
+        Exec("insert into Branch (BranchCode,Branch,Active) values (4,'EAST','Y')")
+        Exec("insert into CashCounter (CashCounter,CashCounterCode,Node_Id,BranchCode,Active) values ('C2','6','0001',4,'Y')")
+        Frm.CmdAdd.PerformClick()
+        Assert.Equal({"2", "4"}, Frm.CboBranch.Items.Cast(Of String).Select(Function(B) B.Split("`"c)(1)).OrderBy(Function(C) C))
+    End Sub
+
+    <Fact>
     Public Sub SavingWritesTheLinesAndTheNumbers()
         Frm.CmbParty.Text = "RAVI GASES`5" : Frm.CboTermsOfPayment.Text = "30 DAYS" : Frm.CboSupplierRefNo.Text = "Q-7"
         Item(1, "VALVE", "3", "12.34", "12")
