@@ -89,15 +89,19 @@ Partial Public Class FrmGasDC
             oSFD.Filter = "(*.xls)|*.xls"
             If oSFD.ShowDialog = DialogResult.OK Then
                 FilePath = oSFD.FileName
-                oSFD.Dispose()
             End If
+            oSFD.Dispose()
             ' A cancelled dialog leaves FilePath empty.
             If Trim(FilePath) = "" Then MsgBox("InValid File") : Exit Sub
             ' The file is written before Excel is started, so the export exists even if Excel
             ' cannot be opened.
             MsfView.SaveExcel(FilePath, "DCREPORT", FileFlags.IncludeFixedCells)
             Dim oApp As Object
-            oApp = CreateObject("Excel.Application")
+            Try
+                oApp = CreateObject("Excel.Application")
+            Catch
+                oApp = Nothing
+            End Try
             If oApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
