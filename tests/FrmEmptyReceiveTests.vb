@@ -65,6 +65,34 @@ Public Class FrmEmptyReceiveTests
     End Sub
 
     <Fact>
+    Public Sub AScannedCylinderIsSavedBesideTheCountedEmpties()
+        Exec("delete from TagType; insert into TagType (TagTypeCode,Type,Active) values (4,'OXYGEN','Y')")
+        Exec("delete from SubProduct; insert into SubProduct (SubCode,SubProName,ProCode,TagType,Active,Taged) values (11,'OX-1',7,4,'Y','N')")
+        Dim F = Open()
+        F.CmbParty.Text = "ACME GASES`5"
+        AddEmpties(F, "4")
+        F.TxtSLNo.Text = "OX-1"
+        Press(F.TxtSLNo, Keys.Enter)
+        Using New Dialogs("Yes")
+            Press(F.CboProduct, Keys.Escape)
+        End Using
+        Dim R = Rows("select SerialNo,SubCode from GasEmptyDC order by SubCode", TranDb)
+        Assert.Equal({"|0", "OX-1|11"}, R.Rows.Cast(Of DataRow).Select(Function(W) W(0) & "|" & Val(W(1))))
+    End Sub
+
+    <Fact>
+    Public Sub EmptiesOfATypeTypedWithoutItsCodeAreRefused()
+        Dim F = Open()
+        F.CboProduct.Text = "OXYGEN"
+        F.TxtEmptyCylinder.Text = "4"
+        Using Box As New Dialogs()
+            Press(F.TxtEmptyCylinder, Keys.Enter)
+            Assert.Equal({"Invalid TYPE"}, Box.Messages)
+        End Using
+        Assert.Equal(1, F.Msf.Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub ViewListsTheReceiptsTheFiltersKeepWithTotals()
         AddReceipt(5, "E1", "TN01", 2)
         AddReceipt(5, "E2", "TN09", 3)
