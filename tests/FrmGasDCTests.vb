@@ -90,6 +90,35 @@ Public Class FrmGasDCTests
         Assert.Equal(1, Frm.Msf.Rows.Count)
     End Sub
 
+    <Fact>
+    Public Sub APartyTypedWithLeadingSpacesIsTakenAndSaved()
+        Frm.CmdAdd.PerformClick()
+        Frm.DtpDcDate.Value = Today : Frm.CmbParty.Text = "  RAVI GASES`5"
+        Using Box As New Dialogs("Yes", "OK")
+            Press(Frm.CmbParty, Keys.Enter)
+            Scan("OX-1")
+            Press(Frm.TxtRefNo, Keys.Enter)
+            Assert.Equal("Do You Want Save|DC IssueNo : 42", String.Join("|", Box.Messages))
+        End Using
+        Assert.Equal("OX-1|5", Line(Rows("select SerialNo,CusCode from GasDC", TranDb).Rows(0)))
+    End Sub
+
+    <Fact>
+    Public Sub ANewCylinderIsAddedAndATagTypeWithoutItsCodeIsRefused()
+        Frm.CmdAdd.PerformClick()
+        Using New Dialogs("Yes")
+            Scan("NEW-9")
+        End Using
+        Frm.CboProduct.Text = "D TYPE`1" : Frm.CboTagType.Text = "OXYGEN"
+        Using Box As New Dialogs()
+            Press(Frm.CboTagType, Keys.Enter)
+            Assert.Equal({"Invalid TYPE"}, Box.Messages)
+        End Using
+        Frm.CboTagType.Text = "OXYGEN`4"
+        Press(Frm.CboTagType, Keys.Enter)
+        Assert.Equal("NEW-9|D TYPE|OXYGEN", String.Join("|", Enumerable.Range(1, 3).Select(Function(c) Frm.Msf(1, c))))
+    End Sub
+
     ''' <summary>The messages a save gives for the entry as set (the DC of OX-1 for RAVI GASES, today, unless changed).</summary>
     Private Function SaveMessages(ByVal Change As Action) As String
         Frm.CmdAdd.PerformClick()
