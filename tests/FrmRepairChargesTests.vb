@@ -91,6 +91,20 @@ Public Class FrmRepairChargesTests
         Assert.Equal("17 17 CR 1180.00 I RR11-251", String.Join(" ", Val(Owing(0)), Val(Owing(1)), Owing(2), Format(Owing(3), "0.00"), Owing(4), Owing(5)))
     End Sub
 
+    <Fact>
+    Public Sub PickingAPartlyPaidBillOffersItsBalanceAsCredit()
+        For Each V In {"'I',1000", "'R',300"}
+            Exec("insert into OutStanding (CusCode,RecIss,Amount,BillNo,RDate,RecIssNo,De) values (17," & V & ",'RR5-251','" & Day & "',5,'N')", TestEnv.TranDb)
+        Next
+        Dim F = Screen()
+        F.CmbParty.SelectedIndex = F.CmbParty.FindString("RAVI")
+        Assert.Equal("1000.00 300.00 -700.00", F.Msf(1, 3) & " " & F.Msf(1, 4) & " " & F.Msf(1, 5))
+        F.TxtTotal.Text = "1000.00"
+        F.Msf.Row = 1
+        Press(F.Msf, Keys.Enter)
+        Assert.Equal("700.00", F.Msf(1, 6))
+    End Sub
+
     ''' <summary>Enter on the remarks makes the charge line; entered again it replaces it; Delete removes it.</summary>
     <Fact>
     Public Sub ChargeLineIsAddedEditedAndDeleted()
