@@ -725,7 +725,7 @@ Partial Public Class FrmRepairCharges
         If i > 47 Then
             PresentLine = 0
             e.HasMorePages = True
-            SKPrint.DefaultPageSettings.Landscape = True
+            SKPrint.DefaultPageSettings.Landscape = False
             Exit Sub
         End If
 
