@@ -116,6 +116,22 @@ Public Class FrmBulk1InvoiceTests
     End Sub
 
     <Fact>
+    Public Sub ViewTotalsTheBillsEachLessItsDiscountAndTheTotalRowIsNotDeleted()
+        For Each Bill In {"101,'D7',500,20,0.5,1", "102,'D9',300,10,0.25,2"}
+            Exec("insert into GasSales (CusCode,DCNo,Total,Discount,RoundOff,RecIssNo,RefNo,YearControl,Branch,BillNo,RDate,EntryPoint) values (" & Bill & ",1,'" & YearControl & "',1,'B','" & Day & "','BULK1 INVOICE ENTRY')", TranDb)
+        Next
+        Using Box As New Dialogs("No")
+            Dim F = Open()
+            F.DtpFrDate.Value = Today : F.DtpToDate.Value = Today
+            F.CmdView.PerformClick()
+            Assert.Equal("KANI WORKS 290.25|RAVI HOSPITAL 480.50|TOTAL 770.75", Listed(F))
+            F.DataProduct.CurrentCell = F.DataProduct(0, 2)
+            Press(F.DataProduct, Keys.Delete)
+            Assert.Empty(Box.Messages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PrintWritesTheBillAfterSaving()
         Using Box As New Dialogs("Yes", "OK", "Yes", "No", "No", "No")
             SaveABill(Open())

@@ -88,6 +88,38 @@ Public Class FrmBulkInvoiceTests
     End Sub
 
     <Fact>
+    Public Sub ViewTotalsTheInvoicesEachLessItsDiscountAndTheTotalRowIsNotDeleted()
+        SavedInvoice()
+        Exec("update GasSales set Discount=6,RoundOff=0.2 where RecIssNo=2", TestEnv.TranDb)
+        Dim F = Screen()
+        F.CmbEParty.Text = ""
+        F.TxtVDCNo.Text = ""
+        F.CmdView.PerformClick()
+        Assert.Equal({"ANU WELDING 230.20", "RAVI GASES 350.00", "TOTAL 580.20"}, F.DataProduct.Rows.Cast(Of DataGridViewRow).Where(Function(R) Not R.IsNewRow).Select(Function(R) R.Cells("CusName").Value & " " & Format(R.Cells("Total").Value, "0.00")).ToArray())
+        Using Box As New Dialogs("No")
+            F.DataProduct.CurrentCell = F.DataProduct(0, 2)
+            Press(F.DataProduct, Keys.Delete)
+            Assert.Empty(Box.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TakesAPartyTypedAfterSpaces()
+        Dim F = Screen()
+        Using Box As New Dialogs("Yes", "OK", "No")
+            F.CmbParty.Text = "  RAVI GASES`17"
+            Press(F.CmbParty, Keys.Enter)
+            Press(F.TxtDcNo, Keys.Enter)
+            Assert.Empty(Box.Messages)
+            Press(F.DataSearch, Keys.Space)
+            Press(F.DataSearch, Keys.Enter)
+            Press(F.TxtRefNo, Keys.Enter)
+            Assert.Equal({"Do You Want Save", "Sales No : 1", "Do You Want Print"}, Box.Messages)
+        End Using
+        Assert.Equal(17, CInt(Rows("select CusCode from GasSales where RecIssNo=1", TestEnv.TranDb).Rows(0)(0)))
+    End Sub
+
+    <Fact>
     Public Sub PrintsTheBillChosenInTheView()
         SavedInvoice()
         Dim F = Screen()
