@@ -71,9 +71,9 @@ Partial Public Class FrmBulk1Invoice
             ' Party text has the form "Name`Code". Val reads the number after the backtick, and a
             ' result of 0 is rejected. Without a backtick, InStr gives 0 and the whole text is
             ' parsed instead.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
             ' Only the numeric code from Val is placed into the SQL text.
-            MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            MainForm.StrSql = New SqlClient.SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
             ' The connection is shared, and SqlConnection.Open throws if it is already open, so it
             ' is closed first.
             If Not MainForm.StrSql.Connection.State = ConnectionState.Closed Then MainForm.StrSql.Connection.Close()

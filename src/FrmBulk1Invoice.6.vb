@@ -9,10 +9,10 @@ Partial Public Class FrmBulk1Invoice
             ' The party text is "Name`Code"; only the part after the backtick is read as the code.
             ' Without a backtick the whole text goes to Val, and a zero result skips the vendor
             ' check and just moves on.
-            If Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1))) = 0 Then
             Else
                 ' This query runs on MainCon, while the F1 list is read through TranCon.
-                MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))), MainCon)
+                MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1))), MainCon)
                 ' State is nonzero when the shared connection is open, so it is closed and
                 ' reopened before each use.
                 If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()

@@ -68,8 +68,8 @@ Public Class FrmBulkDC
             ' Party text has the form "Name`Code" and the code is read after the backtick, so "ABC
             ' GASES`125" gives 125. Text without a backtick is read from its start, and a name
             ' beginning with a letter gives 0 and is rejected.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
-            MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "", conset.MainCon)
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
+            MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & "", conset.MainCon)
 
             If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open() : MainForm.StrSql.ExecuteNonQuery() : MainForm.RSS = MainForm.StrSql.ExecuteReader
@@ -240,7 +240,7 @@ Public Class FrmBulkDC
         Dim i As Integer, ii As Integer, RecIssNo As Long, RefNo As Double, RSS1 As SqlClient.SqlDataReader, Lok As String
         Dim StrSql1 As SqlCommand, YearControl As String, R As String, Lok1 As Integer, L As Integer
         Dim MyRecordSet As New ADODB.Recordset
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
         If DtpDcDate.Value > MainForm.DtpServerDate.Value Then MsgBox("Not Accept Future Date ") : DtpDcDate.Focus() : Exit Sub
         ' One row means only the header is present, that is, no items.
         If Msf.Rows.Count = 1 Then MsgBox("Invalid DC Items") : Exit Sub
@@ -312,7 +312,7 @@ L0:
                 For i = 1 To .Rows.Count - 1
                     ' Rows whose hidden SubCode is 0 are skipped.
                     If Val(Trim(.Item(i, 4) & "")) > 0 Then
-                        StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                        StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                         StrColumn += "RDate," : StrInsert += ",'" & Format(DtpDcDate.Value, "dd/MMM/yyyy") & "',"
                         StrColumn += "DCNO," : StrInsert += "'" & Replace(Trim(TxtDcNo.Text), "'", "''") & "',"
                         ' BillNo is "DC" + cash counter code + RecIssNo + "-" + YearControl +
@@ -463,8 +463,8 @@ L1:
         If e.KeyCode = Keys.Return Then
             ' A party code of 0 (empty or unparsable text) moves on without validating, which
             ' leaves the view unfiltered by party.
-            If Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))) = 0 Then TxtVSLNo.Focus() : Exit Sub
-            MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))) & "", conset.MainCon)
+            If Val(Trim(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1))) = 0 Then TxtVSLNo.Focus() : Exit Sub
+            MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1))) & "", conset.MainCon)
 
             If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open() : MainForm.StrSql.ExecuteNonQuery() : MainForm.RSS = MainForm.StrSql.ExecuteReader

@@ -8,9 +8,9 @@ Partial Public Class FrmBulkInvoice
             ' The customer code is whatever follows the backtick in "Name`Code". With no backtick,
             ' InStr gives 0 and the whole text is read. Val returns 0 for text that does not start
             ' with a number, so a code of 0 skips the lookup and focus still moves on.
-            If Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1))) = 0 Then
             Else
-                MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbEParty.Text, InStr(Trim(CmbEParty.Text), "`") + 1))) & "", MainCon)
+                MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbEParty.Text), InStr(Trim(CmbEParty.Text), "`") + 1))) & "", MainCon)
                 ' A nonzero State means the shared connection is already open. Closing it first
                 ' stops Open from throwing.
                 If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()

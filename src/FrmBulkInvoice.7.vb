@@ -77,7 +77,7 @@ RecordSelected:
                         strsql = "Select * from CylinderRateMaster s  where isnull(S.de,'')<>'Y' and isnull(Active,'')<>'N' "
                         ' The customer code is the number after the backtick in the party text.
                         ' Val gives 0 when that text is not numeric.
-                        strsql = strsql & " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ""
+                        strsql = strsql & " and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ""
                         strsql = strsql & " and TagType=" & Val(Trim(DataSearch.Item("TagType", J).Value & "")) & ""
                         strsql = strsql & " and ProCode=" & Val(Trim(DataSearch.Item("ProCode", J).Value & "")) & ""
                         ' The delivery date is sent as a dd/MMM/yyyy string literal.

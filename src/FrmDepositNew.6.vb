@@ -7,10 +7,10 @@ Partial Public Class FrmDepositNew
         Dim LStad As ListView
         ' The customer code follows the first backtick in the combo text. A blank or non-numeric
         ' code gives 0, and the lookup is skipped.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then Exit Sub
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then Exit Sub
         ' AcGroup takes the first matching sub-group from the transaction database's account
         ' master. A customer with no entry there gets NULL, which shows as an empty line.
-        Mainform.Strsql = New SqlCommand("select (Select top 1 AcSubGroup from " & TRANDB & ".Dbo.AcheadMaster with (nolock)  where cuscode=D.Cuscode) AcGroup,* from Customer d  with (nolock) where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+        Mainform.Strsql = New SqlCommand("select (Select top 1 AcSubGroup from " & TRANDB & ".Dbo.AcheadMaster with (nolock)  where cuscode=D.Cuscode) AcGroup,* from Customer d  with (nolock) where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
         ' Closes any connection left open by an earlier command before reopening it for this
         ' reader.
         If Mainform.Strsql.Connection.State <> ConnectionState.Closed Then Mainform.Strsql.Connection.Close()

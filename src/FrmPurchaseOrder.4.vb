@@ -27,7 +27,7 @@ Partial Public Class FrmPurchaseOrder
 
         ' The party code is the text after the backtick. "ABC`42" gives 42. Without a backtick
         ' InStr returns 0, the whole name is read, and Val of a name starting with a letter is 0.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
@@ -219,7 +219,7 @@ BillNoExist:
                     If Val(Trim(.Item(I, 12) & "")) <> 0.0 Then
 
                         StrColumn = "CusCode,"
-                        StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ""
+                        StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ""
 
                         StrColumn = StrColumn & "RDate,"
                         StrInsert = StrInsert & ",'" & Format(DtpPODate.Value, "dd/MMM/yyyy") & "',"

@@ -5,7 +5,7 @@ Partial Public Class FrmRentalCharges
         If e.KeyCode = Keys.Enter Then
             ' The customer code is the number after the backtick in the combo text, so "Name`12"
             ' gives 12. Zero or non-numeric text is rejected.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 CmbParty.Focus()
             Else
@@ -19,7 +19,7 @@ Partial Public Class FrmRentalCharges
                 ' Only bills whose receipts minus other entries net to nonzero are loaded. Deleted
                 ' rows and blank bill numbers are excluded. Ordering by BillNo then RDate keeps
                 ' each bill's rows together, which the grouping below depends on.
-                SOcode = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillNo,RDate"
+                SOcode = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillNo,RDate"
                 Rs = SKDATA(SOcode, TranCon)
                 Dim OldBillNo As String
                 Dim rpdt As Date
@@ -78,7 +78,7 @@ Partial Public Class FrmRentalCharges
                 With LstName
                     .Items.Clear()
                     .Clear()
-                    Rs = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+                    Rs = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
 
                     ' R counts matching customer rows. Zero means the code was not found.
                     R = 0

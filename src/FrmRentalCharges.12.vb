@@ -9,14 +9,14 @@ Partial Public Class FrmRentalCharges
         Dim rsDemo As SqlDataReader
         ' The customer code is the number after the first backtick in the combo text. When that
         ' number reads as zero, nothing is loaded.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
             MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
         End If
         TxtTotCr.Text = "" : TxtTotDr.Text = "" : TxtTotBal.Text = ""
         ' Returns every row of each bill whose receipts minus other entries are not zero, skipping
         ' rows marked de = 'Y' and blank bill numbers. The BillNo, RDate order keeps each bill's
         ' rows together, and the grouping loop below depends on that.
-        rsDemo = SKDATA("Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillNo,RDate", TranCon)
+        rsDemo = SKDATA("Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillNo,RDate", TranCon)
         With Msf
             .Clear()
             .Rows.Count = 1
@@ -60,7 +60,7 @@ Partial Public Class FrmRentalCharges
         Me.LstName.Items.Clear()
         Me.LstName.Clear()
         ' Customer details are read over MainCon, while the outstanding rows above use TranCon.
-        rsDemo = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+        rsDemo = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
         Dim Str As String
         R = 0
         Do While rsDemo.Read

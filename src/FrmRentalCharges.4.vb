@@ -10,7 +10,7 @@ Partial Public Class FrmRentalCharges
     Private Sub SAVE()
         Dim rs As New ADODB.Recordset
         Dim Schk As Double
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
@@ -168,7 +168,7 @@ NEXTRECORD:
                 StrColumn = StrColumn & "flag,"
                 StrInsert = StrInsert & "@Flag,"
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & VouNo & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -287,7 +287,7 @@ NEXTRECORD:
                 StrInsert = StrInsert & "'RR',"
             End If
             StrColumn = StrColumn & "TCusCode,"
-            StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+            StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
             StrColumn = StrColumn & "RefNo,"
             StrInsert = StrInsert & VouNo & ","
             StrColumn = StrColumn & "RecIssNo,"
@@ -411,7 +411,7 @@ NEXTRECORD:
                 StrInsert = StrInsert & "'" & CategoryCode & "',"
 
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & VouNo & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -534,7 +534,7 @@ NEXTRECORD:
                 StrInsert = StrInsert & "'" & CategoryCode & "',"
 
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & VouNo & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -588,12 +588,12 @@ NEXTRECORD:
             LSTGRID = Nothing
             If Trim(CboColl.Text) = "CREDIT BALANCE" Then
                 StrColumn = "CusCode,"
-                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "AgainstCusCode,"
                 If CHKCUSTOMER.Checked = True Then
                     StrInsert = StrInsert & Schk & ","
                 Else
-                    StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 End If
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & "'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"

@@ -38,7 +38,7 @@ Partial Public Class FrmRentalCharges
         Dim RsList As SqlDataReader
         ' The customer code is whatever follows the first backtick in the combo text. Val reads
         ' its leading digits and gives 0 when there are none.
-        RsList = conset.SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), conset.MainCon)
+        RsList = conset.SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), conset.MainCon)
         Try
         If RsList.Read Then
             S1 = "------------------------------------------------------------------"

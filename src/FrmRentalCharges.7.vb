@@ -134,7 +134,7 @@ Partial Public Class FrmRentalCharges
                     ' Val keeps only the leading number of the text after the backtick, so the
                     ' customer code goes into the SQL as a number. Text with no code gives 0,
                     ' which matches no customer, and the address panel stays empty.
-                    VMREAD = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
+                    VMREAD = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
                     R = 0
                     While VMREAD.Read
                         ' Clear wipes both columns and items on every row read, so if several

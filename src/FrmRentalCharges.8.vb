@@ -12,7 +12,7 @@ Partial Public Class FrmRentalCharges
         ControlItems.Clear()
         ' The customer code is the number after the backtick in the combo text. With no backtick,
         ' InStr gives 0 and the whole text goes to Val. Text with no leading digits gives code 0.
-        ExistDr = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
+        ExistDr = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
         ' R counts the customer rows read.
         R = 0
         While ExistDr.Read

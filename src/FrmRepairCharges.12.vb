@@ -5,7 +5,7 @@ Partial Public Class FrmRepairCharges
         If e.KeyCode = Keys.Enter Then
             ' The customer code is the number after the backtick in the combo text. If it is
             ' missing or not numeric, Val returns 0, which is rejected.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
 
             ' Cleared first because the loop adds to whatever these boxes already hold.
             TxtTotCr.Text = "" : TxtTotDr.Text = "" : TxtTotBal.Text = ""
@@ -16,7 +16,7 @@ Partial Public Class FrmRepairCharges
             ' Keeps only bills whose receipts minus other entries do not net to zero. Rows marked
             ' deleted and blank bill numbers are left out. Sorting by BillNo then RDate keeps each
             ' bill's rows together, with the earliest first.
-            SqlCommand = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillNo,RDate"
+            SqlCommand = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillNo,RDate"
             RS = SKDATA(SqlCommand, TranCon)
 
             With Msf
@@ -71,7 +71,7 @@ Partial Public Class FrmRepairCharges
             RS.Close()
             LstName.Items.Clear() : LstName.Clear()
 
-            RS = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            RS = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
             ' R counts the customer rows found, so zero means the code matched no customer.
             R = 0
             While RS.Read

@@ -4,7 +4,7 @@ Partial Public Class FrmRepairCharges
         Dim TCOUNT As Integer
         Dim RSTEMP As ADODB.Recordset
         RSTEMP = New ADODB.Recordset
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
@@ -147,7 +147,7 @@ Partial Public Class FrmRepairCharges
                 StrColumn = StrColumn & "flag,"
                 StrInsert = StrInsert & "'" & Trim(LSTITM.Items(d).SubItems(3).Text).Replace("'", "''") & "',"
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & REFNO & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -249,7 +249,7 @@ Partial Public Class FrmRepairCharges
             StrColumn = StrColumn & "CategoryCode,"
             StrInsert = StrInsert & "'" & CategoryCode & "',"
             StrColumn = StrColumn & "TCusCode,"
-            StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+            StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
             StrColumn = StrColumn & "RefNo,"
             StrInsert = StrInsert & REFNO & ","
             StrColumn = StrColumn & "RecIssNo,"
@@ -345,7 +345,7 @@ Partial Public Class FrmRepairCharges
                 StrColumn = StrColumn & "CategoryCode,"
                 StrInsert = StrInsert & "'" & CategoryCode & "',"
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & REFNO & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -440,7 +440,7 @@ Partial Public Class FrmRepairCharges
                 StrColumn = StrColumn & "CategoryCode,"
                 StrInsert = StrInsert & "'" & CategoryCode & "',"
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & REFNO & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -483,12 +483,12 @@ Partial Public Class FrmRepairCharges
             LSTITM = Nothing
             If Trim(CboColl.Text) = "CREDIT BALANCE" Then
                 StrColumn = "CusCode,"
-                StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "AgainstCusCode,"
                 If CHKCUSTOMER.Checked = True Then
                     StrInsert = StrInsert & param & ","
                 Else
-                    StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 End If
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & "'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"

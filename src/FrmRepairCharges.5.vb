@@ -31,7 +31,7 @@ Partial Public Class FrmRepairCharges
         PrintLine(1, CLN(0) & Space(1) & CLN(1))
         ' The customer code is the text after the first backtick in the combo text, read with Val.
         ' Text with no number gives 0, which is then used as the CusCode.
-        RST = conset.SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), conset.MainCon)
+        RST = conset.SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), conset.MainCon)
         ' With no matching customer the address block is skipped, but the header and grid lines
         ' still print.
         If RST.Read Then

@@ -109,7 +109,7 @@ Partial Public Class FrmRepairCharges
                     ' The party code is the text after the backtick. Without a backtick InStr
                     ' returns 0, so Val reads the whole text, and nothing here checks the result
                     ' for zero.
-                    .Items.Item(.Items.Count - 1).SubItems.Add(0).Text = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                    .Items.Item(.Items.Count - 1).SubItems.Add(0).Text = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                     .Items.Item(.Items.Count - 1).SubItems.Add(1).Text = Val(TxtAmount.Text)
                     .Items.Item(.Items.Count - 1).SubItems.Add(2).Text = "CR"
                     .Items.Item(.Items.Count - 1).SubItems.Add(3).Text = "I"

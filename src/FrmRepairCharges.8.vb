@@ -17,7 +17,7 @@ Partial Public Class FrmRepairCharges
             ' example, "ABC`125" has the backtick at 4, so Mid starts at 5, giving "125" and Val
             ' 125. Without a backtick, InStr gives 0, Mid keeps the whole text and Val reads only
             ' a leading number, so a plain name becomes 0.
-            SK = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
+            SK = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
 
             R = 0
             While SK.Read
@@ -219,7 +219,7 @@ Partial Public Class FrmRepairCharges
 
         Dim SK As SqlDataReader
 
-        SK = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
+        SK = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
 
         R = 0
         While SK.Read

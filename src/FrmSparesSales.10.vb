@@ -6,7 +6,7 @@ Partial Public Class FrmSparesSales
         If e.KeyCode = Keys.Enter Then
             ' The customer code is read as the number after the backtick in the combo text. Text
             ' without a backtick or with a zero code is rejected before any query runs.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 CmbParty.Focus()
                 Exit Sub
@@ -19,8 +19,8 @@ Partial Public Class FrmSparesSales
             ' Only bills whose receipts and issues do not net to zero are listed. Rows flagged de
             ' = 'Y' and rows with a blank bill number are left out. The ordering by BillNo, then
             ' RDate, is required by the loop below.
-            SqlQry = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y' " & _
-                     " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillNo,RDate"
+            SqlQry = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y' " & _
+                     " and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillNo,RDate"
             MyTable = RENRIVIK.SKDATA(SqlQry, TranCon)
             With Msf
                 .Clear()
@@ -74,7 +74,7 @@ Partial Public Class FrmSparesSales
             Dim MyList As ListView = LstName
             MyList.Items.Clear()
             MyList.Clear()
-            MyTable = RENRIVIK.SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            MyTable = RENRIVIK.SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
             R = 0
             While MyTable.Read()
                 ' The list is rebuilt for each matching customer row, so only the last one remains

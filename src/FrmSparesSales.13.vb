@@ -115,7 +115,7 @@ Partial Public Class FrmSparesSales
                     ' The party code is the number after the backtick, so "NAME`1025" gives 1025.
                     ' With no backtick the whole text goes to Val, which gives 0 unless it starts
                     ' with digits.
-                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                    .Items(.Items.Count - 1).SubItems.Add(0).Text = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                     .Items(.Items.Count - 1).SubItems.Add(1).Text = Val(TxtAmount.Text)
                     .Items(.Items.Count - 1).SubItems.Add(2).Text = "CR"
                     .Items(.Items.Count - 1).SubItems.Add(3).Text = "I"

@@ -11,7 +11,7 @@ Partial Public Class FrmSparesSales
         Dim CUSTCODE As Double, RS As ADODB.Recordset, I As Integer, J As Integer, KK As Long, RefNo As Double, YearNo As String
         Dim SDR As SqlDataReader, STR As String, STRSQL As SqlCommand, TryCount As Integer
         RS = New ADODB.Recordset
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
         If DtpTranDate.Value > MainForm.DtpServerDate.Value Then MsgBox("Not Accept Future Date ") : Exit Sub
         If cboPayRec.Text <> "PAYMENT" And cboPayRec.Text <> "RECEIPT" Then MsgBox("Invalid Payment Receipt Type") : Exit Sub
         If Val(Mid(cboProject.Text, InStr(cboProject.Text, "`") + 1)) = 0 Then MsgBox("Project Name Empty") : Exit Sub
@@ -121,7 +121,7 @@ TRY1:
                     StrColumn = StrColumn & "flag,"
                     StrInsert = StrInsert & "'" & Replace(Trim(.Items(J).SubItems(3).Text), "'", "''") & "',"
                     StrColumn = StrColumn & "TCusCode,"
-                    StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                     StrColumn = StrColumn & "RefNo,"
                     StrInsert = StrInsert & "" & RefNo & ","
                     StrColumn = StrColumn & "RecIssNo,"
@@ -228,7 +228,7 @@ TRY1:
                     StrInsert = StrInsert & "'SPR',"
                 End If
                 StrColumn = StrColumn & "TCusCode,"
-                StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = StrInsert & "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "RefNo,"
                 StrInsert = StrInsert & "" & RefNo & ","
                 StrColumn = StrColumn & "RecIssNo,"
@@ -339,7 +339,7 @@ TRY1:
                     StrColumn = StrColumn & "CategoryCode,"
                     StrInsert = StrInsert & "'" & CategoryCode & "',"
                     StrColumn = StrColumn & "TCusCode,"
-                    StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                     StrColumn = StrColumn & "RefNo,"
                     StrInsert = StrInsert & "" & RefNo & ","
                     StrColumn = StrColumn & "RecIssNo,"
@@ -447,7 +447,7 @@ TRY1:
                     StrColumn = StrColumn & "CategoryCode,"
                     StrInsert = StrInsert & "'" & CategoryCode & "',"
                     StrColumn = StrColumn & "TCusCode,"
-                    StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                     StrColumn = StrColumn & "RefNo,"
                     StrInsert = StrInsert & "" & RefNo & ","
                     StrColumn = StrColumn & "RecIssNo,"
@@ -500,11 +500,11 @@ TRY1:
             End With
             If Trim(CboColl.Text) = "CREDIT BALANCE" Then
                 StrColumn = "CusCode,"
-                StrInsert = "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                StrInsert = "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 StrColumn = StrColumn & "AgainstCusCode,"
                 If CHKCUSTOMER.Checked = True Then
                     StrInsert = StrInsert & "" & CUSTCODE & ","
-                Else : StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                Else : StrInsert = StrInsert & "" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                 End If
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & "'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"

@@ -112,7 +112,7 @@ Partial Public Class FrmSparesSales
                 .Items.Clear() : .Clear()
                 ' The customer code is the number after the backtick, so "Name`42" looks up
                 ' cuscode 42.
-                Rs = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
+                Rs = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))) & "", MainCon)
                 R = 0
                 Do While Rs.Read
                     ' The single column header becomes the customer name. The lines below add each

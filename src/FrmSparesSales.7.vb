@@ -12,7 +12,7 @@ Partial Public Class FrmSparesSales
         Lst.Clear()
         ' The customer code is the number after the first backtick in the combo text. Val reads
         ' only its leading digits.
-        G = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
+        G = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
         R = 0
         Do While G.Read() = True
             ' Each record read clears the list again, so only the last matching customer stays

@@ -19,7 +19,7 @@ Partial Public Class FrmSparesSales
         COM = IIf(Trim(conset.area) <> "", conset.area & ", ", "") & conset.city
         PrintLine(1, LSet(COM, 40) & Space(1) & LSet("Date  : " & Now.ToString("dd/MMM/yyyy"), 25))
         PrintLine(1, LSet("PHONE: " & conset.phone, 40) & Space(1) & LSet("Time  : " & Trim(Now.Hour & ":" & Now.Minute & ":" & Now.Second), 25))
-        Dim RST As SqlDataReader = conset.SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), conset.MainCon)
+        Dim RST As SqlDataReader = conset.SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), conset.MainCon)
         If RST.Read Then
             PrintLine(1, Rule)
             For Each COM In {RST("cuscode") & "", RST("cusname") & "", RST("doorno") & " " & RST("add1") & "", RST("add2") & "", RST("add3") & "", RST("area") & "", RST("city") & "" & RST("pincode") & "", RST("phone") & IIf(Trim(RST("phone") & "") <> "" And Trim(RST("cell") & "") <> "", ", ", "") & RST("cell") & ""}

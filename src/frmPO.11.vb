@@ -16,11 +16,11 @@ Partial Public Class FrmPO
             ' The customer code is read from the text after the backtick in the combo entry, so
             ' "Name ` 1203" gives 1203. With no backtick InStr returns 0 and the whole text is
             ' read, which Val turns into 0 when it does not start with a number.
-            If Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))) = 0 Then
                 ' A code of 0 means no usable customer was picked.
                 TxtVCusCode.Text = 0
             Else
-                TxtVCusCode.Text = Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1)))
+                TxtVCusCode.Text = Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1)))
             End If
             LstAddress.Visible = False
             CboVType.Focus()
@@ -40,14 +40,14 @@ Partial Public Class FrmPO
         Dim S1 As String = ""
         ' Without a usable code the address lookup is skipped and focus stays on the combo so the
         ' user can pick again.
-        If Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))) = 0 Then
             TxtVCusCode.Text = 0
             CmbParty1.Focus()
             Exit Sub
         Else
-            TxtVCusCode.Text = Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1)))
+            TxtVCusCode.Text = Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1)))
         End If
-        MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
+        MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
         ' The connection is closed if it is in any state but Closed (0), because ADO.NET throws
         ' when Open is called on a connection that is already open.
         If MainForm.StrSql.Connection.State <> 0 Then

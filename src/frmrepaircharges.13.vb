@@ -8,7 +8,7 @@ Partial Public Class FrmRepairCharges
         Dim SS As String
         ' The party code is the number after the backtick in the combo text. A zero or non-numeric
         ' code stops the load before the grid or totals are cleared.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
             MsgBox("Party Name Invalid")
             CmbParty.Focus()
             Exit Sub
@@ -20,7 +20,7 @@ Partial Public Class FrmRepairCharges
         ' Selects every live row of each bill whose receipts minus issues do not net to zero,
         ' skipping rows marked de='Y' and rows with no bill number. Ordering by BillNo then RDate
         ' keeps each bill's rows together, which the grouping loop below depends on.
-        RSSTR = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillNo,RDate"
+        RSSTR = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' Order by  BillNo,RDate"
 
         RS = SKDATA(RSSTR, TranCon)
 
@@ -79,7 +79,7 @@ Partial Public Class FrmRepairCharges
             .Clear()
         End With
         ' The customer is read from MainCon, while the outstanding rows come from TranCon.
-        RS = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+        RS = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
         R = 0
         While RS.Read
             With LstName
