@@ -2,11 +2,10 @@ Partial Public Class FrmProformaInvoice
     Inherits System.Windows.Forms.Form
 
     Private Sub TxtWords_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TxtWords.KeyPress
-        ' Typed characters are replaced before the box inserts them. The Asc and Chr round trip
-        ' goes through the system ANSI code page, and UCase changes only lowercase letters, so
-        ' control keys such as Backspace (8) and Enter (13) pass through unchanged. Text pasted or
-        ' set from code does not pass through KeyPress and keeps its case.
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        ' Typed characters are replaced before the box inserts them. UCase changes only lowercase
+        ' letters, so control keys such as Backspace (8) and Enter (13) pass through unchanged.
+        ' Text pasted or set from code does not pass through KeyPress and keeps its case.
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
     Private Sub TxtWords_Leave(sender As Object, e As System.EventArgs) Handles TxtWords.Leave
         ' The 0 here pairs with the 1 passed on Enter in the other fields. Only Leave is wired for
@@ -33,7 +32,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtExciseDuty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtExciseDuty.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtExciseDuty_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtExciseDuty.Leave
@@ -53,7 +52,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtInsurance_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtInsurance.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtInsurance_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtInsurance.Leave
@@ -73,7 +72,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtOthers_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtOthers.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtOthers_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOthers.Leave
@@ -97,7 +96,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtPacingInstructions_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtPacingInstructions.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtPacingInstructions_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPacingInstructions.Leave
@@ -121,7 +120,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtFrieght_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtFrieght.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtFrieght_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtFrieght.Leave
@@ -141,7 +140,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtAdvanceDetail_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtAdvanceDetail.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtAdvanceDetail_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtAdvanceDetail.Leave
@@ -170,7 +169,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtShipName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtShipName.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtShipName_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtShipName.Leave
@@ -190,7 +189,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtShipAdd1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtShipAdd1.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtShipAdd1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtShipAdd1.Leave
@@ -206,7 +205,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtShipAdd2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtShipAdd2.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtShipAdd2_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtShipAdd2.Leave
@@ -222,7 +221,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtShipAdd3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtShipAdd3.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtShipAdd3_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtShipAdd3.Leave
@@ -238,7 +237,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtShipAdd4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtShipAdd4.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtShipAdd4_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtShipAdd4.Leave
@@ -256,7 +255,7 @@ Partial Public Class FrmProformaInvoice
     End Sub
 
     Private Sub TxtShipAdd5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtShipAdd5.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtShipAdd5_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtShipAdd5.Leave
