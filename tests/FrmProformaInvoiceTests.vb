@@ -164,4 +164,71 @@ Public Class FrmProformaInvoiceTests
         Assert.Equal(0, Rows("select * from ProformaInvoice", TestEnv.TranDb).Rows.Count)
         Assert.Equal(0, Rows("select POEnqNo from BControl", TestEnv.TranDb).Rows(0)(0))
     End Sub
+
+    ''' <summary>F1 in the branch box, with the one branch of this machine's counter, takes that branch and moves on to the party.</summary>
+    <Fact>
+    Public Sub F1InTheBranchBoxTakesTheOnlyBranch()
+        Dim F = Screen()
+        F.CboBranch.Focus()
+        Press(F.CboBranch, Keys.F1)
+        Assert.EndsWith("`1", F.CboBranch.Text)
+        Assert.Same(F.TxtName, F.ActiveControl)
+    End Sub
+
+    ''' <summary>A line whose tax rate is cleared loses its tax; one whose quantity is set to 0 loses its amount and is dropped.</summary>
+    <Fact>
+    Public Sub AChangedLineIsWorkedOutAfresh()
+        Dim F = Screen()
+        OneItem(F)
+        F.Msf(1, 5) = ""
+        Press(F.Msf, Keys.Escape)
+        Assert.Equal({"300.00", "0.00"}, {F.TxtTotal.Text, F.TxtTotTax.Text})
+        F.Msf(1, 2) = "0"
+        Press(F.Msf, Keys.Escape)
+        Assert.Equal({"0.00", "1"}, {F.TxtTotal.Text, F.Msf.Rows.Count.ToString()})
+    End Sub
+
+    ''' <summary>The amount range picks bills by their own totals, and the total row adds up the bills listed.</summary>
+    <Fact>
+    Public Sub AmountRangeTotalsTheListedBills()
+        SavedInvoices()
+        Dim F = Screen()
+        F.TxtSearchBillNo.Text = "" : F.TxtFrAmt.Text = "50" : F.TxtToAmt.Text = "400"
+        F.CmdView.PerformClick()
+        Assert.Equal({"RAVI GASES 1 354.00", " 2 100.00", "Total  454.00"}, Listed(F))
+        F.TxtFrAmt.Text = "200"
+        F.CmdView.PerformClick()
+        Assert.Equal({"RAVI GASES 1 354.00", "Total  354.00"}, Listed(F))
+        F.TxtFrAmt.Text = ""
+    End Sub
+
+    ''' <summary>A card refund (a negative amount pasted in) is taken off the card payment, as a bank refund is.</summary>
+    <Fact>
+    Public Sub ACardRefundIsTakenOffTheCardPayment()
+        Exec("insert into ParamControl (ParamCode,ParamLong) values ('CREDITCARDCHARGESACCODE',604)")
+        Dim F = Screen()
+        F.CboCreditCard.Items.Add("VISA`700") : F.CboCreditCard.SelectedIndex = 0
+        F.TxtCreditCardAmt.Text = "1000" : Press(F.TxtCreditCardAmt, Keys.Enter)
+        F.TxtCreditCardAmt.Text = "-400" : Press(F.TxtCreditCardAmt, Keys.Enter)
+        Assert.Equal("600.00", F.TxtCreditCard.Text)
+    End Sub
+
+    ''' <summary>Round off settles the bill both when worked out in the round-off box and when left by a discount.</summary>
+    <Fact>
+    Public Sub RoundOffSettlesFromTheRoundOffBoxAndFromADiscount()
+        Dim F = Screen()
+        Press(F.TxtDCNo, Keys.Enter)
+        F.Msf(1, 1) = "OXYGEN GAS" : F.Msf(1, 2) = "3" : F.Msf(1, 4) = "100.1"
+        Press(F.Msf, Keys.Escape)
+        Press(F.TxtRoundOff, Keys.Enter)
+        Assert.Equal({"300.00", "-0.3"}, {F.TxtCash.Text, F.TxtRoundOff.Text})
+        Assert.Equal({"603 300 C I", "601 0.3 RO I"}, Entries(F))
+        F.TxtDiscount.Text = "10" : Press(F.TxtDiscount, Keys.Enter)
+        F.TxtCash.Text = F.TxtBalance.Text : Press(F.TxtCash, Keys.Enter)
+        Assert.Equal({"603 290 C I", "602 10 LS I", "601 0.3 RO I"}, Entries(F))
+    End Sub
+
+    Private Shared Function Entries(ByVal F As FrmProformaInvoice) As String()
+        Return F.LstCollection.Items.Cast(Of ListViewItem).Select(Function(I) String.Join(" ", {1, 2, 3, 4}.Select(Function(C) I.SubItems(C).Text))).ToArray()
+    End Function
 End Class
