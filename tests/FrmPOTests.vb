@@ -205,4 +205,21 @@ Public Class FrmPOTests
         Assert.Equal(5, CInt(Rows("select CusCode from POInvoice", TranDb).Rows.Cast(Of DataRow).Single()(0)))
         Assert.Equal(2, Rows("select * from Customer").Rows.Count)
     End Sub
+
+    ''' <summary>Round off settles the bill both when worked out in the round-off box and when left by a discount.</summary>
+    <Fact>
+    Public Sub RoundOffSettlesFromTheRoundOffBoxAndFromADiscount()
+        Item("VALVE", "3", "100.1", "")
+        Press(Frm.Msf, Keys.Escape)
+        Press(Frm.TxtRoundOff, Keys.Enter)
+        Assert.Equal({"300.00", "-0.3"}, {Frm.TxtCash.Text, Frm.TxtRoundOff.Text})
+        Assert.Equal({"101 300 C I", "103 0.3 RO I"}, Entries())
+        Frm.TxtDiscount.Text = "10" : Press(Frm.TxtDiscount, Keys.Enter)
+        Frm.TxtCash.Text = Frm.TxtBalance.Text : Press(Frm.TxtCash, Keys.Enter)
+        Assert.Equal({"101 290 C I", "102 10 LS I", "103 0.3 RO I"}, Entries())
+    End Sub
+
+    Private Function Entries() As String()
+        Return Frm.LstCollection.Items.Cast(Of ListViewItem).Select(Function(I) String.Join(" ", {1, 2, 3, 4}.Select(Function(C) I.SubItems(C).Text))).ToArray()
+    End Function
 End Class
