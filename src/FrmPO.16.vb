@@ -5,10 +5,9 @@ Partial Public Class FrmPO
 
     Private Sub TxtWords_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtWords.KeyPress
         ' Replacing KeyChar in KeyPress changes the character the box inserts, so typed letters
-        ' arrive already upper case. Asc and Chr go through the current ANSI code page, so a
-        ' character outside it may not come back unchanged. Control characters such as Backspace
-        ' and Enter pass through, because UCase leaves them alone.
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        ' arrive already upper case. Control characters such as Backspace and Enter pass
+        ' through, because UCase leaves them alone.
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtWords_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtWords.Leave
@@ -39,7 +38,7 @@ Partial Public Class FrmPO
     Private Sub TxtExciseDuty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtExciseDuty.KeyPress
         ' This is the same conversion as TxtWords. Every charge and instruction box repeats it in
         ' its own KeyPress handler, so a change to the casing rule must be made in each one.
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtExciseDuty_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtExciseDuty.Leave
@@ -63,7 +62,7 @@ Partial Public Class FrmPO
     End Sub
 
     Private Sub TxtInsurance_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtInsurance.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtInsurance_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtInsurance.Leave
@@ -84,7 +83,7 @@ Partial Public Class FrmPO
     End Sub
 
     Private Sub TxtOthers_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtOthers.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtOthers_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOthers.Leave
@@ -105,7 +104,7 @@ Partial Public Class FrmPO
     End Sub
 
     Private Sub TxtPacingInstructions_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtPacingInstructions.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtPacingInstructions_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPacingInstructions.Leave
@@ -127,7 +126,7 @@ Partial Public Class FrmPO
     End Sub
 
     Private Sub TxtFrieght_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtFrieght.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtFrieght_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtFrieght.Leave
@@ -149,7 +148,7 @@ Partial Public Class FrmPO
     End Sub
 
     Private Sub TxtAdvanceDetail_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtAdvanceDetail.KeyPress
-        e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
+        e.KeyChar = UCase(e.KeyChar)
     End Sub
 
     Private Sub TxtAdvanceDetail_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtAdvanceDetail.Leave
