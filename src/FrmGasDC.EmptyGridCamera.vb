@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports C1.Win.C1FlexGrid
-Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
 Partial Public Class FrmGasDC
     Inherits System.Windows.Forms.Form
