@@ -977,10 +977,4 @@ Partial Public Class FrmGas1Invoice
         End Try
     End Sub
 
-    Private Shared Sub DisposeAll(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
-    End Sub
-
 End Class

@@ -1004,10 +1004,4 @@ Partial Public Class FrmPO
 
     End Sub
 
-    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
-    End Sub
-
 End Class

@@ -669,7 +669,7 @@ Partial Public Class FrmProformaInvoice
                 ' block and column rules are not added.
                 If conset.SKCREATE(StructData, TranCon) = False Then
                     MsgBox("Create Error Kindly ReTry")
-                    SKDisposeAll(MysPen, myBrush, MyfontName12, MyfontNameN, TxtFont8, TxtFont8B, TxtFont9, TxtFont9B, PrnFont9, PrnFont9B, SingleFont, SingleFontUN, Font10, Font10B, SingleFont12, SingleFont12N, PrnFont14, PrnFont14B, TxtFont14B)
+                    DisposeAll(MysPen, myBrush, MyfontName12, MyfontNameN, TxtFont8, TxtFont8B, TxtFont9, TxtFont9B, PrnFont9, PrnFont9B, SingleFont, SingleFontUN, Font10, Font10B, SingleFont12, SingleFont12N, PrnFont14, PrnFont14B, TxtFont14B)
                     Exit Sub
                 End If
                 StructData = "Select * from SKColsPrint" & Trim(conset.Node_Id) & "  Order by RDate,sno,Details"
@@ -829,14 +829,8 @@ Partial Public Class FrmProformaInvoice
             StructData = "Authorised Signature"
             e.Graphics.DrawString(StructData, TxtFont10.Font, Brushes.Black, 600, LiStartPoint * 20 + 50)
         End If
-        SKDisposeAll(MysPen, myBrush, MyfontName12, MyfontNameN, TxtFont8, TxtFont8B, TxtFont9, TxtFont9B, PrnFont9, PrnFont9B, SingleFont, SingleFontUN, Font10, Font10B, SingleFont12, SingleFont12N, PrnFont14, PrnFont14B, TxtFont14B)
+        DisposeAll(MysPen, myBrush, MyfontName12, MyfontNameN, TxtFont8, TxtFont8B, TxtFont9, TxtFont9B, PrnFont9, PrnFont9B, SingleFont, SingleFontUN, Font10, Font10B, SingleFont12, SingleFont12N, PrnFont14, PrnFont14B, TxtFont14B)
         SKPrint.Dispose()
 
-    End Sub
-
-    Private Sub SKDisposeAll(ByVal ParamArray Items() As IDisposable)
-        For Each Item As IDisposable In Items
-            If Item IsNot Nothing Then Item.Dispose()
-        Next
     End Sub
 End Class

@@ -945,11 +945,5 @@ Partial Public Class FrmRentalCharges
         End Try
     End Sub
 
-    Private Shared Sub DisposeAll(ParamArray items() As IDisposable)
-        For Each d As IDisposable In items
-            If d IsNot Nothing Then d.Dispose()
-        Next
-    End Sub
-
 
 End Class

@@ -763,10 +763,4 @@ Partial Public Class FrmSparesSales
                        newFont5, newFont6, newFont7, newFont10, newFont11)
         End Try
     End Sub
-
-    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
-    End Sub
 End Class

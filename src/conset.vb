@@ -97,6 +97,13 @@ Public Module conset
         Rd.Close()
     End Sub
 
+    ''' <summary>Disposes what a printed page made (its fonts, pens, brushes and formats); one not made is Nothing.</summary>
+    Public Sub DisposeAll(ByVal ParamArray Items() As IDisposable)
+        For Each Item As IDisposable In Items
+            If Item IsNot Nothing Then Item.Dispose()
+        Next
+    End Sub
+
     ''' <summary>A connection to another database on the same server.</summary>
     Public Function SKConnection(ByVal DataBase As String) As SqlConnection
         Dim Builder As New SqlConnectionStringBuilder(MainStr)
