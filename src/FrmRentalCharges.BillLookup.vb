@@ -14,14 +14,15 @@ Partial Public Class FrmRentalCharges
     ''' </summary>
     Private Sub CboTranNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboTranNo.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' Cleared first so a blank or NONE entry leaves no totals from the previous bill.
+            ' Cleared first so a blank or NONE entry, or one without the backtick, leaves no
+            ' totals from the previous bill.
             TxtTotCr.Text = ""
             TxtTotDr.Text = ""
             TxtTotBal.Text = ""
             TxtCr.Text = ""
             TxtDr.Text = ""
             TxtBal.Text = ""
-            If Trim(CboTranNo.Text) <> "" And Trim(CboTranNo.Text) <> "NONE" Then
+            If Trim(CboTranNo.Text) <> "" And Trim(CboTranNo.Text) <> "NONE" And InStr(CboTranNo.Text, "`") > 0 Then
                 Dim ConTmp As New SqlConnection
                 If ConTmp.State Then ConTmp.Close()
                 ConTmp.ConnectionString = MainStr

@@ -6,9 +6,9 @@ Partial Public Class FrmSparesSales
         If e.KeyCode = 13 Then
             TxtTotCr.Text = "" : TxtTotDr.Text = "" : TxtTotBal.Text = ""
             TxtCr.Text = "" : TxtDr.Text = "" : TxtBal.Text = ""
-            ' Enter with a blank entry or "NONE" clears the totals only. The grids and the
-            ' customer panel keep showing the previous bill.
-            If Trim(CboTranNo.Text) <> "" And Trim(CboTranNo.Text) <> "NONE" Then
+            ' Enter with a blank entry, "NONE" or one without the backtick clears the totals only.
+            ' The grids and the customer panel keep showing the previous bill.
+            If Trim(CboTranNo.Text) <> "" And Trim(CboTranNo.Text) <> "NONE" And InStr(CboTranNo.Text, "`") > 0 Then
                 Dim dr As SqlDataReader
                 Dim conn As New SqlConnection
                 Dim ds, dsAll, dsBal As DataSet
