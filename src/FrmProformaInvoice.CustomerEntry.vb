@@ -442,10 +442,10 @@ Partial Public Class FrmProformaInvoice
                 TxtCellNo.Text = rs("cell") & ""
                 TxtPanNo.Text = rs("PanNo") & ""
                 TxtGstNo.Text = rs("GstNos") & ""
-                ' The code box is cleared, so a customer picked from the grid leaves CusCode at 0
-                ' when Enter is pressed in the PAN box. TxtName is left unchanged, because writing
+                ' The code box takes the row's code, so the customer picked from the grid is the
+                ' CusCode that Enter in the PAN box takes. TxtName is left unchanged, because writing
                 ' it would rerun the search.
-                TxtCusCode.Text = ""
+                TxtCusCode.Text = Val(rs("cuscode"))
             End If
             rs.Close()
         End If

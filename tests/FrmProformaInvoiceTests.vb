@@ -72,6 +72,22 @@ Public Class FrmProformaInvoiceTests
     End Sub
 
     <Fact>
+    Public Sub APartyMovedToInTheSearchGridIsTheOneTheBillIsSavedFor()
+        Exec("insert into Customer (CusCode,CusName,De) values (18,'RAJA TRADERS','N')")
+        Dim F = Screen()
+        F.TxtName.Text = "RA"
+        F.cusflx.Row = 2
+        Assert.Equal("17 2 MILL ROAD", F.TxtCusCode.Text & " " & F.TxtAddress1.Text)
+        Press(F.TxtPanNo, Keys.Enter)
+        OneItem(F)
+        Press(F.TxtRoundOff, Keys.Enter)
+        Using Box As New Dialogs("Yes", "OK", "No")
+            F.CmdSave.PerformClick()
+        End Using
+        Assert.Equal(17D, CDec(Rows("select CusCode from ProformaInvoice", TestEnv.TranDb).Rows(0)(0)))
+    End Sub
+
+    <Fact>
     Public Sub ViewListsTheBillsByItsFilters()
         SavedInvoices()
         Dim F = Screen()
