@@ -40,8 +40,8 @@ Partial Public Class FrmDepositNew
             lockk = MsgBox("Do You Want Edit", vbYesNo + vbQuestion + vbCritical, "S.SOLSATRO")
         End If
         If lockk = vbYes Then
-            ' From here on, any runtime error jumps to L1, which offers a rollback and a retry
-            ' from L4.
+            ' From here until both commits, any runtime error jumps to L1, which offers a rollback
+            ' and a retry from L4.
             On Error GoTo L1
             Dim CMDCON1 As New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
 ' Retries resume here. ST goes back to 0 so that a failure before the transactions start rolls
@@ -248,6 +248,7 @@ L1:
                 ' show saved numbers.
                 TRANS.Commit()
                 ADOMainCon.CommitTrans()
+                On Error GoTo 0
                 ' File number 1 is opened for output, so each save overwrites the note from the
                 ' last one.
                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
