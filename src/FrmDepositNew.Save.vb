@@ -84,7 +84,7 @@ L4:
             CMDCON1 = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
             CMDCON1.Connection.Open()
             CMDCON1.ExecuteNonQuery()
-            MainForm.RSS = CMDCON1.ExecuteReader
+            MainForm.RSS = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock)", TranCon, TRANS).ExecuteReader
             ' These defaults apply when the control row or a counter is null, so numbering starts
             ' at 1 and RefNo starts at 0.
             MRefno = 1
