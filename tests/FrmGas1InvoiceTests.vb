@@ -93,6 +93,23 @@ Public Class FrmGas1InvoiceTests
         Assert.Equal("1 N|1 N", Text("select RefNo,Lok from BControl", TranDb) & "|" & Text("select SalesNos,Lok from BranchBControl", TranDb))
     End Sub
 
+    ' BControl's year control a letter, as the bill numbers and the ledger lines hold it as text: the ledger is written.
+    <Fact>
+    Public Sub SaveWritesTheLedgerUnderALetterYearControl()
+        Exec("update BControl set YearControl='A'", TranDb)
+        Using Box As New Dialogs("Yes", "OK", "No")
+            Press(F.CmbParty, Keys.F1)
+            Press(F.CmbParty, Keys.Enter)
+            Press(F.TxtDcNo, Keys.Enter)
+            F.DataSearch.CurrentCell = F.DataSearch(0, 0)
+            Press(F.DataSearch, Keys.Space)
+            Press(F.DataSearch, Keys.Enter)
+            Press(F.TxtTotal, Keys.Enter)
+            Assert.Equal({"Do You Want Save", "Sales No : 1", "Do You Want Print"}, Box.Messages)
+        End Using
+        Assert.Equal("501 S A 500|503 T A 45|504 T A 45|603 C A 590", Text("select CusCode,Flag,YearControl,Amount from Collection order by CusCode", TranDb))
+    End Sub
+
     <Fact>
     Public Sub ViewListsThePartysInvoicesOfThePeriodWithATotal()
         Invoice(101, 1, 0, 590)
