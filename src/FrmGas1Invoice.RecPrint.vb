@@ -322,7 +322,6 @@ Partial Public Class FrmGas1Invoice
                 s1 = "CASH BILL"
             End If
 
-            s1 = "CREDIT BILL"
             StrHead = s1
 
             CusName = "" : CDoorno = "" : CAdd1 = "" : CAdd2 = "" : CArea = "" : CCity = "" : CPincode = "" : CPhone = "" : CCell = "" : CTinNo = ""

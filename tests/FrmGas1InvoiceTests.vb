@@ -181,6 +181,21 @@ Public Class FrmGas1InvoiceTests
         Assert.Contains("TOTAL : Rs." & RSet("590.00", 12), Bill)
     End Sub
 
+    ' The text bill is headed CASH BILL with no credit (CR) ledger line, CREDIT BILL with one.
+    <Fact>
+    Public Sub PrintHeadsTheBillCashOrCredit()
+        Invoice(101, 1, 0, 590)
+        F.CmdView.PerformClick()
+        F.MsfView.Row = 1
+        For Each Head In {"CASH BILL", "CREDIT BILL"}
+            Using Box As New Dialogs("No", "No", "No")
+                Press(F.MsfView, Keys.D)
+            End Using
+            Assert.Contains(Head, File.ReadAllText(Path.Combine(conset.SKCurDir, "SupSales.txt")))
+            Exec("insert into Collection (CusCode,Flag,Amount,RefNo,RecIssNo,YearControl,RDate) values (101,'CR',590,11,1,'25','" & Day(0) & "')", TranDb)
+        Next
+    End Sub
+
     <Fact>
     Public Sub ExportSavesTheViewAndOpensItInExcel()
         Invoice(101, 1, 0, 590)
