@@ -130,6 +130,16 @@ Public Class FrmGasInvoiceTests
         Assert.Equal("CR", Rows("select BillType from GasSales", TranDb).Rows(0)(0))
     End Sub
 
+    ' BControl's year control a letter, as the bill numbers and the ledger lines hold it as text: the ledger is written.
+    <Fact>
+    Public Sub SavesTheLedgerUnderALetterYearControl()
+        Data()
+        Exec("update BControl set YearControl='A'", TranDb)
+        Saved()
+        Assert.Equal("SA11-A1", Rows("select BillNo from GasSales", TranDb).Rows(0)(0))
+        Assert.Equal("11:S::500.00|13:T:CGST:45.00|14:T:SGST:45.00|23:C::590.00", Ledger())
+    End Sub
+
     ' Yes to "Do You Want Print" after the save, then the text bill: its batch file's "type ...>Prn"
     ' sends SupSales.txt to the printer (CUPS' PDF printer, a PDF in ~/PDF a moment later) and the
     ' screen is cleared for the next invoice.
