@@ -211,7 +211,6 @@ Partial Public Class FrmGasInvoice
             Rs1 = SKDATA("Select * from Collection S where refno=" & Val(PreInvNo) & " and RecIssNo=" & Val(PreRecIssNo) & " and yearcontrol='" & Trim(strYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & PreInvDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='CR'", TranCon)
             If Rs1.Read = True Then SqlStr = "CREDIT BILL" Else Rs1.Close() : SqlStr = "CASH BILL"
             Rs1.Close()
-            SqlStr = "CREDIT BILL"
             StrHead = SqlStr
             CusName = "" : CDoorno = "" : CAdd1 = "" : CAdd2 = "" : CArea = "" : CCity = "" : CPincode = "" : CPhone = "" : CCell = "" : CTinNo = "" : CBillDate = "" : CBillNo = ""
             ' The customer is taken from the first GasSales row that matches the invoice keys. The

@@ -298,6 +298,22 @@ Public Class FrmGasInvoiceTests
         Next
     End Sub
 
+    ' The text bill is headed CASH BILL with no credit (CR) ledger line, CREDIT BILL with one.
+    <Fact>
+    Public Sub PrintHeadsTheBillCashOrCredit()
+        Data()
+        Dim F = Saved()
+        F.CmdView.PerformClick()
+        F.MsfView.Row = 1
+        For Each Head In {"CASH BILL", "CREDIT BILL"}
+            Using Box As New Dialogs("No", "No", "No")
+                Press(F.MsfView, Keys.D)
+            End Using
+            Assert.Contains(Head, File.ReadAllText(Path.Combine(SKCurDir, "SupSales.txt")))
+            Exec("update Collection set Flag='CR' where Flag='C'", TranDb)
+        Next
+    End Sub
+
     ' The copies are declined: the printed page is PrintsTheLaserBillAfterSaving's.
     <Fact>
     Public Sub PrintsTheLaserBillsLinesAndSerials()
