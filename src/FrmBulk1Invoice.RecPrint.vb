@@ -268,7 +268,6 @@ Partial Public Class FrmBulk1Invoice
             SKTitle = "CASH BILL"
         End If
 
-        SKTitle = "CREDIT BILL"
         StrHead = SKTitle
         CusName = ""
         CDoorno = ""

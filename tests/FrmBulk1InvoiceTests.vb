@@ -144,6 +144,24 @@ Public Class FrmBulk1InvoiceTests
         Assert.Contains("TOTAL : Rs.      885.00", Bill)
     End Sub
 
+    ''' <summary>The text bill is headed CASH BILL with no credit (CR) ledger line, CREDIT BILL with one (reprinted from the view).</summary>
+    <Fact>
+    Public Sub PrintHeadsTheBillCashOrCredit()
+        Dim F = Open()
+        Using Box As New Dialogs("Yes", "OK", "Yes", "No", "No", "No")
+            SaveABill(F)
+        End Using
+        Assert.Contains("CASH BILL", IO.File.ReadAllText(IO.Path.Combine(RENRIVIK.conset.SKCurDir, "SupSales.txt")))
+        Exec("update Collection set Flag='CR' where Flag='C'", TranDb)
+        Using Box As New Dialogs("No", "No", "No")
+            F.DtpFrDate.Value = Today : F.DtpToDate.Value = Today
+            F.CmdView.PerformClick()
+            F.DataProduct.CurrentCell = F.DataProduct(0, 0)
+            Press(F.DataProduct, Keys.D)
+        End Using
+        Assert.Contains("CREDIT BILL", IO.File.ReadAllText(IO.Path.Combine(RENRIVIK.conset.SKCurDir, "SupSales.txt")))
+    End Sub
+
     ''' <summary>Exit minimizes the screen, which stays open (Xvfb has no window manager to show the minimized state).</summary>
     <Fact>
     Public Sub ExitLeavesTheScreenOpenBehindTheMainWindow()
