@@ -96,7 +96,7 @@ Partial Public Class FrmBulk1Invoice
             RefCom = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
             RefCom.Connection.Open()
             RefCom.ExecuteNonQuery()
-            MainForm.RSS = RefCom.ExecuteReader
+            MainForm.RSS = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl with (updlock)", conset.TranCon, TRANS).ExecuteReader
             BNO = 1
             RefNo = 0
             Str = ""
