@@ -116,7 +116,7 @@ On Error GoTo ErrHand
             SCmd = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
             SCmd.Connection.Open()
             SCmd.ExecuteNonQuery()
-            MainForm.RSS = SCmd.ExecuteReader
+            MainForm.RSS = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl with (updlock)", conset.TranCon, TRANS).ExecuteReader
             RecIssNo = 1 : PSI = 0 : YSCS = ""
             If MainForm.rss.Read Then
                 If Not MainForm.rss.item("SalesNo") Is DBNull.Value Then
