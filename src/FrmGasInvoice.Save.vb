@@ -107,7 +107,7 @@ Partial Public Class FrmGasInvoice
             StrSqlRef = New SqlClient.SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
             StrSqlRef.Connection.Open()
             StrSqlRef.ExecuteNonQuery()
-            MainForm.RSS = StrSqlRef.ExecuteReader
+            MainForm.RSS = New SqlClient.SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl with (updlock)", conset.TranCon, TRANS).ExecuteReader
             NRECISSNO = 1
             NREFNO = 0
             YEARCONTROL = ""
