@@ -157,14 +157,18 @@ Partial Public Class FrmRepairCharges
                 Sql = "Update Collection  set Transfered='',DelReason='" & Replace(Trim(Reason), "'", "''") & "',de='Y',DeStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and YearControl='" & Trim(CStr(DataView.Item("YearControl", DataView.CurrentRow.Index).Value)) & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and cashcountercode='" & Trim(CStr(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value)) & "' and node_id='" & Trim(CStr(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value)) & "' "
 
                 ' OutStanding is updated only after the Collection update succeeds, and Ok is set
-                ' only when both succeed. If the second update fails, the Collection row keeps its
-                ' delete mark and the user sees "Fail".
-                If SKCREATE(Sql, TranCon) = True Then
+                ' only when both succeed and are committed: both run in one transaction on TranCon
+                ' (fresh from the check above). If the second update fails, the Collection update
+                ' is rolled back and the user sees "Fail".
+                TRANS = TranCon.BeginTransaction
+                If SKCREATE(Sql, TranCon, TRANS) = True Then
                     Sql = "Update OutStanding set Transfered='',DelReason='" & Replace(Trim(Reason), "'", "''") & "',de='Y',DeStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("RecIssNo", DataView.CurrentRow.Index).Value) & " and Branch=" & Val(DataView.Item("Branch", DataView.CurrentRow.Index).Value) & " and YearControl='" & Trim(CStr(DataView.Item("YearControl", DataView.CurrentRow.Index).Value)) & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and cashcountercode='" & Trim(CStr(DataView.Item("CashCounterCode", DataView.CurrentRow.Index).Value)) & "' and node_id='" & Trim(CStr(DataView.Item("Node_Id", DataView.CurrentRow.Index).Value)) & "' "
-                    If SKCREATE(Sql, TranCon) = True Then
+                    If SKCREATE(Sql, TranCon, TRANS) = True Then
+                        TRANS.Commit()
                         Ok = True
                     End If
                 End If
+                If TRANS.Connection IsNot Nothing Then TRANS.Rollback()
                 If Ok = True Then
                     ' The view is run again through its click handler so the list reflects the
                     ' delete.

@@ -134,10 +134,13 @@ Public Module conset
         Return New SqlCommand(Sql, ReadCon).ExecuteReader()
     End Function
 
-    ''' <summary>Runs a statement on its own connection to the same database; False (after telling why) when it fails.</summary>
-    Public Function SKCREATE(ByVal Sql As String, ByVal Con As SqlConnection) As Boolean
+    ''' <summary>
+    ''' Runs a statement on its own connection to the same database, or within Tran on Tran's connection
+    ''' when given; False (after telling why) when it fails.
+    ''' </summary>
+    Public Function SKCREATE(ByVal Sql As String, ByVal Con As SqlConnection, Optional ByVal Tran As SqlTransaction = Nothing) As Boolean
         Try
-            Return Execute(Sql, Con)
+            Return Execute(Sql, Con, Tran)
         Catch ex As Exception
             MsgBox(ex.Message)
             Return False
@@ -153,10 +156,10 @@ Public Module conset
         End Try
     End Function
 
-    Private Function Execute(ByVal Sql As String, ByVal Con As SqlConnection) As Boolean
+    Private Function Execute(ByVal Sql As String, ByVal Con As SqlConnection, Optional ByVal Tran As SqlTransaction = Nothing) As Boolean
         Using Own As New SqlConnection(Con.ConnectionString)
-            Own.Open()
-            Dim Cmd As New SqlCommand(Sql, Own)
+            If Tran Is Nothing Then Own.Open()
+            Dim Cmd As New SqlCommand(Sql, If(Tran Is Nothing, Own, Tran.Connection), Tran)
             Cmd.CommandTimeout = 0
             Cmd.ExecuteNonQuery()
         End Using
