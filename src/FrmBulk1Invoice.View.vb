@@ -137,29 +137,33 @@ Partial Public Class FrmBulk1Invoice
                 ' then OutStanding, then Collection, then SubProduct, then GasSales. Each step
                 ' runs only if the previous one returned True. The SubProduct step finds its
                 ' SubCodes through the GasDC Adjt keys, and the first update leaves those keys in
-                ' place, so the subquery still matches.
+                ' place, so the subquery still matches. All run in one transaction on TranCon,
+                ' reopened first to close any reader left on it, and are kept only when all five
+                ' succeed; else rolled back below.
+                conset.TranCon.Close() : conset.TranCon.Open() : TRANS = conset.TranCon.BeginTransaction
                 ans = conset.SKCREATE("Update GasDC set Transfered='',Adjt='' where Adjtrefno=" & Val(DataProduct.Item("RefNo", DataProduct.CurrentRow.Index).Value) & " and AdjtRecIssNo=" & Val(DataProduct.Item("RecIssNo", DataProduct.CurrentRow.Index).Value) &
                 " and AdjtBranch=" & Val(DataProduct.Item("Branch", DataProduct.CurrentRow.Index).Value) & " and AdjtYearControl='" & Replace(Trim(DataProduct.Item("YearControl", DataProduct.CurrentRow.Index).Value), "'", "''") &
                 "' and AdjtDate='" & Format(DataProduct.Item("RDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") &
-                "' and AdjtBillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and CusCode=" & Val(DataProduct.Item("CusCode", DataProduct.CurrentRow.Index).Value) & " ", conset.TranCon)
+                "' and AdjtBillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and CusCode=" & Val(DataProduct.Item("CusCode", DataProduct.CurrentRow.Index).Value) & " ", conset.TranCon, TRANS)
                 If ans = True Then
                     ' This is a soft delete. The row keeps its data and gets De='Y', the reason,
                     ' the staff code, the date and an unpadded time such as 9:5:7.
                     ans = conset.SKCREATE("Update OutStanding set Transfered='',DelReason='" & Replace(Trim(ch), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") &
-                    "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataProduct.Item("RefNo", DataProduct.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataProduct.Item("RecIssNo", DataProduct.CurrentRow.Index).Value) & " and Branch=" & Val(DataProduct.Item("Branch", DataProduct.CurrentRow.Index).Value) & " and YearControl='" & Replace(Trim(DataProduct.Item("YearControl", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataProduct.Item("RDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "'  ", conset.TranCon)
+                    "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataProduct.Item("RefNo", DataProduct.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataProduct.Item("RecIssNo", DataProduct.CurrentRow.Index).Value) & " and Branch=" & Val(DataProduct.Item("Branch", DataProduct.CurrentRow.Index).Value) & " and YearControl='" & Replace(Trim(DataProduct.Item("YearControl", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataProduct.Item("RDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "'  ", conset.TranCon, TRANS)
                     If ans = True Then
                         If conset.SKCREATE("Update Collection set Transfered='',DelReason='" & Replace(Trim(ch), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") &
-                        "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataProduct.Item("RefNo", DataProduct.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataProduct.Item("RecIssNo", DataProduct.CurrentRow.Index).Value) & " and Branch=" & Val(DataProduct.Item("Branch", DataProduct.CurrentRow.Index).Value) & " and YearControl='" & Replace(Trim(DataProduct.Item("YearControl", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataProduct.Item("RDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "' ", conset.TranCon) Then
+                        "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataProduct.Item("RefNo", DataProduct.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataProduct.Item("RecIssNo", DataProduct.CurrentRow.Index).Value) & " and Branch=" & Val(DataProduct.Item("Branch", DataProduct.CurrentRow.Index).Value) & " and YearControl='" & Replace(Trim(DataProduct.Item("YearControl", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataProduct.Item("RDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "' ", conset.TranCon, TRANS) Then
                             ans = conset.SKCREATE("Update " & conset.MAINDB & ".Dbo.SubProduct set Transfered='',LBillDate=Null where SubCode in(select SubCode from GasDC where Adjtrefno=" & Val(DataProduct.Item("RefNo", DataProduct.CurrentRow.Index).Value) & " and AdjtRecIssNo=" & Val(DataProduct.Item("RecIssNo", DataProduct.CurrentRow.Index).Value) &
                             " and AdjtBranch=" & Val(DataProduct.Item("Branch", DataProduct.CurrentRow.Index).Value) & " and AdjtYearControl='" & Replace(Trim(DataProduct.Item("YearControl", DataProduct.CurrentRow.Index).Value), "'", "''") &
                             "' and AdjtDate='" & Format(DataProduct.Item("RDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") &
-                            "' and AdjtBillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and CusCode=" & Val(DataProduct.Item("CusCode", DataProduct.CurrentRow.Index).Value) & ") ", conset.TranCon)
+                            "' and AdjtBillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and CusCode=" & Val(DataProduct.Item("CusCode", DataProduct.CurrentRow.Index).Value) & ") ", conset.TranCon, TRANS)
                             If ans = True Then
                                 ' GasSales is marked last. The view filters on its De flag, so the
                                 ' bill stays listed until this step succeeds.
                                 ans = conset.SKCREATE("Update GasSales set Transfered='',DelReason='" & Replace(Trim(ch), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") &
-                                "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataProduct.Item("RefNo", DataProduct.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataProduct.Item("RecIssNo", DataProduct.CurrentRow.Index).Value) & " and Branch=" & Val(DataProduct.Item("Branch", DataProduct.CurrentRow.Index).Value) & " and YearControl='" & Replace(Trim(DataProduct.Item("YearControl", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataProduct.Item("RDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and CusCode=" & Val(DataProduct.Item("CusCode", DataProduct.CurrentRow.Index).Value) & " ", conset.TranCon)
+                                "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataProduct.Item("RefNo", DataProduct.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataProduct.Item("RecIssNo", DataProduct.CurrentRow.Index).Value) & " and Branch=" & Val(DataProduct.Item("Branch", DataProduct.CurrentRow.Index).Value) & " and YearControl='" & Replace(Trim(DataProduct.Item("YearControl", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataProduct.Item("RDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and CusCode=" & Val(DataProduct.Item("CusCode", DataProduct.CurrentRow.Index).Value) & " ", conset.TranCon, TRANS)
                                 If ans = True Then
+                                    TRANS.Commit()
                                     MsgBox("Delete Success")
                                     ' Running the view again drops the deleted bill, since its De
                                     ' is now 'Y'.
@@ -179,6 +183,7 @@ Partial Public Class FrmBulk1Invoice
                 Else
                     MsgBox("Fail Kindly ReTry")
                 End If
+                If TRANS.Connection IsNot Nothing Then TRANS.Rollback()
             End If
         ElseIf e.KeyCode = Keys.D Then
             With DataProduct

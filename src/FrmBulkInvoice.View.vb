@@ -120,19 +120,22 @@ Partial Public Class FrmBulkInvoice
                 ' finds these rows through those columns.
                 ST = "Update GasDC set Transfered='',Adjt='' where Adjtrefno=" & Val(DataProduct.Item("RefNo", DataProduct.CurrentRow.Index).Value) & " and AdjtRecIssNo=" & Val(DataProduct.Item("RecIssNo", DataProduct.CurrentRow.Index).Value) & " and AdjtBranch=" & Val(DataProduct.Item("Branch", DataProduct.CurrentRow.Index).Value) & " and AdjtYearControl='" & Replace(Trim(DataProduct.Item("YearControl", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and AdjtDate='" & Format(DataProduct.Item("RDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and AdjtBillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and CusCode=" & Val(Trim(DataProduct.Item("CusCode", DataProduct.CurrentRow.Index).Value)) & " "
                 ' Each update runs only if the one before it succeeded. The chain stops at the
-                ' first failure, and updates already run stay applied.
-                If SKCREATE(ST, TranCon) Then
+                ' first failure. All run in one transaction on TranCon, reopened first to close any
+                ' reader left on it, and are kept only when all succeed; else rolled back below.
+                TranCon.Close() : TranCon.Open() : TRANS = TranCon.BeginTransaction
+                If SKCREATE(ST, TranCon, TRANS) Then
                     ' The time is written without zero padding, so 9:05:03 is stored as 9:5:3.
                     ST = "Update OutStanding set Transfered='',DelReason='" & Replace(Trim(DC), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataProduct.Item("RefNo", DataProduct.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataProduct.Item("RecIssNo", DataProduct.CurrentRow.Index).Value) & " and Branch=" & Val(DataProduct.Item("Branch", DataProduct.CurrentRow.Index).Value) & " and YearControl='" & Replace(Trim(DataProduct.Item("YearControl", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataProduct.Item("RDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "'  "
-                    If SKCREATE(ST, TranCon) Then
+                    If SKCREATE(ST, TranCon, TRANS) Then
                         ST = "Update Collection set Transfered='',DelReason='" & Replace(Trim(DC), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataProduct.Item("RefNo", DataProduct.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataProduct.Item("RecIssNo", DataProduct.CurrentRow.Index).Value) & " and Branch=" & Val(DataProduct.Item("Branch", DataProduct.CurrentRow.Index).Value) & " and YearControl='" & Replace(Trim(DataProduct.Item("YearControl", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataProduct.Item("RDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "' "
-                        If SKCREATE(ST, TranCon) Then
+                        If SKCREATE(ST, TranCon, TRANS) Then
                             ST = "Update " & MAINDB & ".Dbo.SubProduct set Transfered='',LBillDate=Null where SubCode in(select SubCode from GasDC where Adjtrefno=" & Val(DataProduct.Item("RefNo", DataProduct.CurrentRow.Index).Value) & " and AdjtRecIssNo=" & Val(DataProduct.Item("RecIssNo", DataProduct.CurrentRow.Index).Value) & " and AdjtBranch=" & Val(DataProduct.Item("Branch", DataProduct.CurrentRow.Index).Value) & " and AdjtYearControl='" & Replace(Trim(DataProduct.Item("YearControl", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and AdjtDate='" & Format(DataProduct.Item("RDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and AdjtBillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and CusCode=" & Val(Trim(DataProduct.Item("CusCode", DataProduct.CurrentRow.Index).Value)) & ") "
-                            If SKCREATE(ST, TranCon) Then
+                            If SKCREATE(ST, TranCon, TRANS) Then
                                 ' The sale is marked deleted last. Its rows then drop out of the
                                 ' view, because the view skips De = 'Y'.
                                 ST = "Update GasSales set Transfered='',DelReason='" & Replace(Trim(DC), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataProduct.Item("RefNo", DataProduct.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataProduct.Item("RecIssNo", DataProduct.CurrentRow.Index).Value) & " and Branch=" & Val(DataProduct.Item("Branch", DataProduct.CurrentRow.Index).Value) & " and YearControl='" & Replace(Trim(DataProduct.Item("YearControl", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataProduct.Item("RDate", DataProduct.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(DataProduct.Item("BillNo", DataProduct.CurrentRow.Index).Value), "'", "''") & "' and CusCode=" & Val(Trim(DataProduct.Item("CusCode", DataProduct.CurrentRow.Index).Value)) & " "
-                                If SKCREATE(ST, TranCon) Then
+                                If SKCREATE(ST, TranCon, TRANS) Then
+                                    TRANS.Commit()
                                     MsgBox("Delete Success")
                                     ' The view is rebuilt so the deleted invoice and the total row
                                     ' update.
@@ -152,6 +155,7 @@ Partial Public Class FrmBulkInvoice
                 Else
                     MsgBox("Fail Kindly ReTry")
                 End If
+                If TRANS.Connection IsNot Nothing Then TRANS.Rollback()
             End If
         End If
         ' The D key writes the current invoice's reference to a text file, which RecPrint then
