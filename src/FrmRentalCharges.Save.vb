@@ -719,6 +719,7 @@ L1:
             Else
                 TRANS.Commit()
                 ADOMainCon.CommitTrans()
+                On Error GoTo 0
                 If cboPayRec.Text = "PAYMENT" Then
                     MsgBox("PaymentNo : " & SlNo, MsgBoxStyle.Information + vbMsgBoxSetForeground, "S.Solsatro")
                 Else
