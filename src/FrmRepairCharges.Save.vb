@@ -588,6 +588,7 @@ Partial Public Class FrmRepairCharges
             Else
                 TRANS.Commit()
                 ADOMainCon.CommitTrans()
+                On Error GoTo 0
                 If cboPayRec.Text = "PAYMENT" Then
                     MsgBox("PaymentNo : " & bilno, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "J.Doe")
                 Else
