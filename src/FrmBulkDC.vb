@@ -249,8 +249,8 @@ Public Class FrmBulkDC
         If Entmode = 2 Then Lok = MsgBox("Do You Want Edit", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "S.SOLSATRO")
         ' 6 is MsgBoxResult.Yes. If Entmode is neither 1 nor 2, Lok stays "" and nothing is saved.
         If Val(Lok) = 6 Then
-            ' Every runtime error from here jumps to L1. L1 is also reached normally, and an empty
-            ' Err.Description there means success.
+            ' Every runtime error from here until both commits jumps to L1. L1 is also reached
+            ' normally, and an empty Err.Description there means success.
             On Error GoTo L1
             StrSql1 = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
 L0:
@@ -372,6 +372,7 @@ L1:
                 End If
             Else
                 TRANS.Commit() : ADOMainCon.CommitTrans()
+                On Error GoTo 0
                 MsgBox("DC IssueNo : " & RecIssNo, MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "S.Solsatro")
                 ' OpenMode.Output overwrites SupSalPrint.txt in SKCurDir on every save.
                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))

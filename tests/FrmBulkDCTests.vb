@@ -61,6 +61,27 @@ Public Class FrmBulkDCTests
     End Sub
 
     <Fact>
+    Public Sub AnUnwritablePrintNoteAfterTheSaveLeavesTheDCSavedOnce()
+        Dim Note As String = Path.Combine(conset.SKCurDir, "SupSalPrint.txt")
+        If File.Exists(Note) Then File.Delete(Note)
+        Directory.CreateDirectory(Note)
+        Try
+            Dim F = Open()
+            F.TxtDcNo.Text = "D-101" : F.CmbParty.Text = "ABC GASES`5"
+            AddItem(F, "LOX", "5")
+            Using Box As New Dialogs("Yes")
+                Assert.ThrowsAny(Of Exception)(Sub() Press(F.TxtRefNo, Keys.Enter))
+                Assert.Equal("Do You Want Save|DC IssueNo : 42", String.Join("|", Box.Messages))
+            End Using
+        Finally
+            Directory.Delete(Note)
+        End Try
+        Assert.Equal("D-101", Rows("select DCNo from GasDC", TranDb).Rows.Cast(Of DataRow).Single()(0))
+        Dim Bc = Rows("select DCNo,RefNo,Lok from BControl", TranDb).Rows(0)
+        Assert.Equal("42|8|N", Bc(0) & "|" & Val(Bc(1)) & "|" & Bc(2))
+    End Sub
+
+    <Fact>
     Public Sub ViewListsTheDCsTheFiltersLeave()
         For Each V In {"5,'D-1','TN01','R1',10,1", "5,'D-2','TN02','R2',20,2", "6,'D-3','TN01','R1',30,3"}
             Exec("insert into GasDC (CusCode,DCNo,Vehicle,ReferNo,Weight,RecIssNo,RDate,SerialNo,BillNo,RefNo,YearControl,Branch,De) values (" & V & ",'" & Format(Today, "dd/MMM/yyyy") & "','LOX','DC1-A2',1,'A',2,'N')", TranDb)
