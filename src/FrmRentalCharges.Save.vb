@@ -99,7 +99,7 @@ NEXTRECORD:
             StrSql = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
             StrSql.Connection.Open()
             StrSql.ExecuteNonQuery()
-            MainForm.RSS = StrSql.ExecuteReader
+            MainForm.RSS = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock)", TranCon, TRANS).ExecuteReader
             SlNo = 1
             VouNo = 0
             YEAR = ""
