@@ -285,10 +285,10 @@ L0:
             TRANS = TranCon.BeginTransaction() : ADOMainCon.BeginTrans()
             L = 1
             If StrSql1.Connection.State <> ConnectionState.Closed Then StrSql1.Connection.Close()
-            ' Counters are read through MainCon from TRANDB's BControl. This read is outside
-            ' TRANS.
+            ' Counters are read from TRANDB's BControl inside TRANS with an update lock, so a second
+            ' station waits here until this one commits.
             StrSql1 = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl", conset.MainCon)
-            StrSql1.Connection.Open() : StrSql1.ExecuteNonQuery() : MainForm.RSS = StrSql1.ExecuteReader
+            StrSql1.Connection.Open() : StrSql1.ExecuteNonQuery() : MainForm.RSS = New SqlCommand("Select * from " & conset.TRANDB & ".Dbo.BControl with (updlock)", conset.TranCon, TRANS).ExecuteReader
             ' Defaults apply when BControl has no row or the columns are null. DCNO 41 gives
             ' RecIssNo 42; a null RefNo leaves RefNo 0.
             RecIssNo = 1 : RefNo = 0 : YearControl = ""
