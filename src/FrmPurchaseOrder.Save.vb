@@ -127,7 +127,7 @@ StartNo:
             StrSql.Connection.Open()
 
             StrSql.ExecuteNonQuery()
-            MainForm.RSS = StrSql.ExecuteReader()
+            MainForm.RSS = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock)", TranCon, TRANS).ExecuteReader()
 
             ' Defaults for an empty BControl. Otherwise both counters are the stored value plus
             ' one, so a stored RefNo of 41 gives 42.
