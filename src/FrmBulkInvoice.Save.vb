@@ -132,7 +132,7 @@ Partial Public Class FrmBulkInvoice
             StrSqlT = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
             StrSqlT.Connection.Open()
             StrSqlT.ExecuteNonQuery()
-            MainForm.RSS = StrSqlT.ExecuteReader()
+            MainForm.RSS = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (updlock)", TranCon, TRANS).ExecuteReader()
             NewRefNo = 1
             NewBillNo = 0
             RCODE = ""
