@@ -27,12 +27,16 @@ Partial Public Class FrmGasDC
                     ' code, date and time. It is matched on the full key RefNo, RecIssNo, Branch,
                     ' YearControl, RDate, BillNo and CusCode. Val turns an empty cell into 0, and
                     ' single quotes are doubled in text values. detime is not zero-padded, so
-                    ' 9:05:03 is stored as 9:5:3.
-                    If conset.SKCREATE("Update GasDC set Transfered='',DelReason='" & Replace(Trim(delreason), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(.Item(.Row, "RefNo") & "") & " and RecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and Branch=" & Val(.Item(.Row, "Branch") & "") & " and YearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and RDate='" & Microsoft.VisualBasic.Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(.Item(.Row, "BillNo") & ""), "'", "''") & "' and CusCode=" & Val(Trim(.Item(.Row, "CusCode") & "")) & " ", TranCon) = True Then
+                    ' 9:05:03 is stored as 9:5:3. Both updates run in one transaction on TranCon,
+                    ' reopened first to close any reader left on it, and are kept only when both
+                    ' succeed; else rolled back below.
+                    TranCon.Close() : TranCon.Open() : TRANS = TranCon.BeginTransaction
+                    If conset.SKCREATE("Update GasDC set Transfered='',DelReason='" & Replace(Trim(delreason), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(.Item(.Row, "RefNo") & "") & " and RecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and Branch=" & Val(.Item(.Row, "Branch") & "") & " and YearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and RDate='" & Microsoft.VisualBasic.Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(.Item(.Row, "BillNo") & ""), "'", "''") & "' and CusCode=" & Val(Trim(.Item(.Row, "CusCode") & "")) & " ", TranCon, TRANS) = True Then
                         ' Clears the Recd* link fields on rows that point to this record. It runs
                         ' only after the delete flag was set. It matches on the same key but
                         ' without CusCode.
-                        If conset.SKCREATE("Update GasDC set Transfered='',RecdNode_Id=Null,RecdCashCounterCode=Null,RecdUpStaff=Null,RecdBillNo=Null,RecdDcNo=Null,RecdBranch=Null,RecdRefNo=Null,RecdDate=Null,RecdUpDated=Null,RecdUpTime=Null,RecdRecIssNo=Null,RecdYearControl=Null where Recdrefno=" & Val(.Item(.Row, "RefNo") & "") & " and RecdRecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and RecdBranch=" & Val(.Item(.Row, "Branch") & "") & " and RecdYearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and RecdDate='" & Microsoft.VisualBasic.Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and RecdBillNo='" & Replace(Trim(.Item(.Row, "BillNo") & ""), "'", "''") & "' ", TranCon) = True Then
+                        If conset.SKCREATE("Update GasDC set Transfered='',RecdNode_Id=Null,RecdCashCounterCode=Null,RecdUpStaff=Null,RecdBillNo=Null,RecdDcNo=Null,RecdBranch=Null,RecdRefNo=Null,RecdDate=Null,RecdUpDated=Null,RecdUpTime=Null,RecdRecIssNo=Null,RecdYearControl=Null where Recdrefno=" & Val(.Item(.Row, "RefNo") & "") & " and RecdRecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and RecdBranch=" & Val(.Item(.Row, "Branch") & "") & " and RecdYearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and RecdDate='" & Microsoft.VisualBasic.Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and RecdBillNo='" & Replace(Trim(.Item(.Row, "BillNo") & ""), "'", "''") & "' ", TranCon, TRANS) = True Then
+                            TRANS.Commit()
                             MsgBox("Delete Success")
                             CmdView_Click(CmdView, SKClick)
                         Else
@@ -41,6 +45,7 @@ Partial Public Class FrmGasDC
                     Else
                         MsgBox("Fail Kindly ReTry")
                     End If
+                    If TRANS.Connection IsNot Nothing Then TRANS.Rollback()
                 End With
             End If
         ElseIf e.KeyCode = Keys.P AndAlso e.Modifiers = Keys.Alt Then
