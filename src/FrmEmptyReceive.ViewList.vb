@@ -146,12 +146,16 @@ Partial Public Class FrmEmptyReceive
                     ' is found by the hidden key columns RefNo, RecIssNo, Branch, YearControl,
                     ' RDate, BillNo and CusCode. On a total row these are empty, so the match uses
                     ' 0 and empty strings. The time is not zero-padded; for example, 9:05:07 is
-                    ' stored as 9:5:7.
-                    If SKCREATE("Update GASEMPTYDC set Transfered='',DelReason='" & Replace(Trim(Reason), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(.Item(.Row, "RefNo") & "") & " and RecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and Branch=" & Val(.Item(.Row, "Branch") & "") & " and YearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and RDate='" & Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(.Item(.Row, "BillNo") & ""), "'", "''") & "' and CusCode=" & Val(Trim(.Item(.Row, "CusCode") & "")) & " ", TranCon) Then
+                    ' stored as 9:5:7. Both updates run in one transaction on TranCon, reopened first
+                    ' to close any reader left on it, and are kept only when both succeed; else
+                    ' rolled back below.
+                    TranCon.Close() : TranCon.Open() : TRANS = TranCon.BeginTransaction
+                    If SKCREATE("Update GASEMPTYDC set Transfered='',DelReason='" & Replace(Trim(Reason), "'", "''") & "',de='Y',destaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",dedated='" & Now.ToString("dd/MMM/yyyy") & "',detime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(.Item(.Row, "RefNo") & "") & " and RecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and Branch=" & Val(.Item(.Row, "Branch") & "") & " and YearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and RDate='" & Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and BillNo='" & Replace(Trim(.Item(.Row, "BillNo") & ""), "'", "''") & "' and CusCode=" & Val(Trim(.Item(.Row, "CusCode") & "")) & " ", TranCon, TRANS) Then
                         ' This runs only if the first update succeeded. It clears the Recd* link
                         ' fields on rows that point to the deleted receipt as the one they were
                         ' received against.
-                        If SKCREATE("Update GASEMPTYDC set Transfered='',RecdNode_Id=Null,RecdCashCounterCode=Null,RecdUpStaff=Null,RecdBillNo=Null,RecdDcNo=Null,RecdBranch=Null,RecdRefNo=Null,RecdDate=Null,RecdUpDated=Null,RecdUpTime=Null,RecdRecIssNo=Null,RecdYearControl=Null where Recdrefno=" & Val(.Item(.Row, "RefNo") & "") & " and RecdRecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and RecdBranch=" & Val(.Item(.Row, "Branch") & "") & " and RecdYearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and RecdDate='" & Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and RecdBillNo='" & Replace(Trim(.Item(.Row, "BillNo") & ""), "'", "''") & "' ", TranCon) Then
+                        If SKCREATE("Update GASEMPTYDC set Transfered='',RecdNode_Id=Null,RecdCashCounterCode=Null,RecdUpStaff=Null,RecdBillNo=Null,RecdDcNo=Null,RecdBranch=Null,RecdRefNo=Null,RecdDate=Null,RecdUpDated=Null,RecdUpTime=Null,RecdRecIssNo=Null,RecdYearControl=Null where Recdrefno=" & Val(.Item(.Row, "RefNo") & "") & " and RecdRecIssNo=" & Val(.Item(.Row, "RecIssNo") & "") & " and RecdBranch=" & Val(.Item(.Row, "Branch") & "") & " and RecdYearControl='" & Replace(Trim(.Item(.Row, "YearControl") & ""), "'", "''") & "' and RecdDate='" & Format(.Item(.Row, "RDate"), "dd/MMM/yyyy") & "' and RecdBillNo='" & Replace(Trim(.Item(.Row, "BillNo") & ""), "'", "''") & "' ", TranCon, TRANS) Then
+                            TRANS.Commit()
                             MsgBox("Delete Success")
                             CmdView_Click(CmdView, SKClick)
                         Else
@@ -160,6 +164,7 @@ Partial Public Class FrmEmptyReceive
                     Else
                         MsgBox("Fail Kindly ReTry")
                     End If
+                    If TRANS.Connection IsNot Nothing Then TRANS.Rollback()
                 End With
             End If
         ElseIf e.KeyCode = Keys.P Then
