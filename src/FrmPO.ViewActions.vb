@@ -65,12 +65,16 @@ Partial Public Class FrmPO
                 If Len(Trim(Reason)) < 5 Then MsgBox("Invalid Reason") : Exit Sub
                 ' The delete is a soft delete: de='Y', Transfered is cleared, and the reason,
                 ' date, staff code and time are recorded. DeTime is not zero-padded, so 9:05:03 is
-                ' stored as "9:5:3".
-                If SKCREATE("Update POInvoice set Transfered='',DelReason='" & Replace(Trim(Reason), "'", "''") & "',de='Y',dedated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("BillNo", DataView.CurrentRow.Index).Value) & " and YearControl='" & Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value) & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "'", TranCon) Then
+                ' stored as "9:5:3". Both updates run in one transaction on TranCon (fresh from the
+                ' check above), kept only when both succeed.
+                TRANS = TranCon.BeginTransaction
+                If SKCREATE("Update POInvoice set Transfered='',DelReason='" & Replace(Trim(Reason), "'", "''") & "',de='Y',dedated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("BillNo", DataView.CurrentRow.Index).Value) & " and YearControl='" & Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value) & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "'", TranCon, TRANS) Then
                     ' The collection update runs only if the invoice update succeeded, and Grn
-                    ' becomes True only when both succeed.
-                    If SKCREATE("Update collection set Transfered='',DelReason='" & Replace(Trim(Reason), "'", "''") & "',de='Y',dedated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("BillNo", DataView.CurrentRow.Index).Value) & " and YearControl='" & Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value) & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "'", TranCon) = True Then Grn = True
+                    ' becomes True only when both succeed and are committed; otherwise what ran is
+                    ' rolled back.
+                    If SKCREATE("Update collection set Transfered='',DelReason='" & Replace(Trim(Reason), "'", "''") & "',de='Y',dedated='" & Now.ToString("dd/MMM/yyyy") & "',DeStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("BillNo", DataView.CurrentRow.Index).Value) & " and YearControl='" & Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value) & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "'", TranCon, TRANS) = True Then TRANS.Commit() : Grn = True
                 End If
+                If TRANS.Connection IsNot Nothing Then TRANS.Rollback()
                 If Grn = True Then
                     ' On success the grid is reloaded through the view button's handler.
                     CmdView_Click(CmdView, SKClick)
