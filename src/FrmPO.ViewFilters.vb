@@ -288,9 +288,9 @@ Partial Public Class FrmPO
         With Msf
             ' Nothing is computed until the grid has rows beyond the first.
             If .Rows.Count <= 1 Then Exit Sub
-            ' Column 6 = column 2 × column 4, for example 3 × 150 = 450.00. If either of them is
-            ' 0, column 6 keeps its old value.
-            If Val(.Item(.Row, 2)) <> 0 And Val(.Item(.Row, 4)) <> 0 Then
+            ' Column 6 = column 2 × column 4, for example 3 × 150 = 450.00, and 0.00 once either
+            ' of them is changed to 0. Only while both are blank or 0 is column 6 left as it is.
+            If Val(.Item(.Row, 2)) <> 0 Or Val(.Item(.Row, 4)) <> 0 Then
                 .Item(.Row, 6) = Format(Val(.Item(.Row, 2)) * Val(.Item(.Row, 4)), "0.00")
             End If
             If Val(.Item(.Row, 5)) <> 0 And Val(.Item(.Row, 6)) <> 0 Then

@@ -193,6 +193,18 @@ Public Class FrmPOTests
     End Sub
 
     <Fact>
+    Public Sub AZeroQuantityClearsTheLineAmountAndItsTotal()
+        Item("VALVE", "3", "150", "5")
+        Item("REGULATOR", "1", "100", "")
+        Assert.Equal("472.50", Frm.Msf(1, 8))
+        Frm.Msf.Row = 1
+        Frm.Msf(1, 2) = "0"
+        Assert.Equal("0.00|0.00|0.00", Frm.Msf(1, 6) & "|" & Frm.Msf(1, 7) & "|" & Frm.Msf(1, 8))
+        Press(Frm.Msf, Keys.Escape)
+        Assert.Equal("100.00|1", Frm.TxtTotal.Text & "|" & (Frm.Msf.Rows.Count - 1))
+    End Sub
+
+    <Fact>
     Public Sub EscapeInAnAddressBoxKeepsThePickedCustomer()
         Frm.TxtName.Text = "RAVI"
         Frm.cusflx.Row = 1
