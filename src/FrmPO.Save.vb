@@ -74,6 +74,7 @@ SaveTag:
             On Error GoTo TrnAccept
             Dim CmdBControl As SqlCommand
             CmdBControl = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
+            Dim SaveCusCode As Double = CusCode
 ' A retry from the error handler restarts here. It re-validates the account codes and takes fresh
 ' numbers under the lock.
 TrnTag:
@@ -157,7 +158,9 @@ TrnTag:
             TRANS = TranCon.BeginTransaction
             Cnt1 = 1
 
-            If CmdBControl.Connection.State <> 0 Then CmdBControl.Connection.Close()
+            ' On a retry CmdBControl is still on TranCon from the customer writes, so MainCon
+            ' itself is closed for the Open below.
+            If MainCon.State <> 0 Then MainCon.Close()
             ' A new command object is built on every pass, so parameters added on an earlier retry
             ' do not carry over.
             CmdBControl = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
@@ -199,8 +202,8 @@ TrnTag:
                 CusCode = 0
             Else
                 ' The customer code counter and the customer row are written through CmdBControl
-                ' on MainCon. That command has no transaction, so rolling back TRANS does not undo
-                ' them.
+                ' on TranCon in TRANS, so rolling back TRANS undoes them with the order lines.
+                CmdBControl = New SqlCommand("", TranCon, TRANS)
                 If Val(CusCode) = 0 Then
                     CusCode = 1
                     ' The next customer code is the Code table value plus one. An empty or null
@@ -210,7 +213,7 @@ TrnTag:
                         CusCode = IIf(RsTemp("cuscode") & "" = "", 1, RsTemp("cuscode") + 1)
                     End If
                     RsTemp.Close()
-                    CmdBControl.CommandText = "Update Code set CusCode=" & CusCode
+                    CmdBControl.CommandText = "Update " & MAINDB & ".Dbo.Code set CusCode=" & CusCode
                     CmdBControl.ExecuteNonQuery()
                     StrColumn = "cusname,"
                     StrInsert = "@cusname,"
@@ -272,7 +275,7 @@ TrnTag:
                     StrInsert = StrInsert & Val(DefaultBranch) & ","
                     StrColumn = StrColumn & "Cuscode"
                     StrInsert = StrInsert & CusCode
-                    CmdBControl.CommandText = "insert into Customer(" & StrColumn & ") values (" & StrInsert & ")"
+                    CmdBControl.CommandText = "insert into " & MAINDB & ".Dbo.Customer(" & StrColumn & ") values (" & StrInsert & ")"
                     CmdBControl.ExecuteNonQuery()
                 Else
                     ' This updates the row picked by Ecuscode, not CusCode. Name and category are
@@ -325,7 +328,7 @@ TrnTag:
                     StrColumn = StrColumn & "'Y',"
                     StrColumn = StrColumn & "de="
                     StrColumn = StrColumn & "'N'"
-                    CmdBControl.CommandText = "update Customer set " & StrColumn & " where cuscode=" & Ecuscode
+                    CmdBControl.CommandText = "update " & MAINDB & ".Dbo.Customer set " & StrColumn & " where cuscode=" & Ecuscode
                     CmdBControl.ExecuteNonQuery()
                 End If
             End If
@@ -512,13 +515,16 @@ TrnAccept:
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Err.Description = ""
                     ' The order is rolled back only if the transaction was started. Choosing to
-                    ' retry then jumps back to TrnTag.
+                    ' retry then jumps back to TrnTag. A customer code taken in the rolled-back
+                    ' pass is given back, so the retry writes that customer again.
                     If Cnt1 = 1 Then TRANS.Rollback()
+                    CusCode = SaveCusCode
                     Err.Description = ""
                     Resume TrnTag
                 Else
                     Err.Description = ""
                     If Cnt1 = 1 Then TRANS.Rollback()
+                    CusCode = SaveCusCode
                     Exit Sub
                 End If
             End If
