@@ -425,9 +425,9 @@ Partial Public Class FrmPO
         With Msf
             ' Nothing to compute while only the header row exists.
             If Msf.Rows.Count <= 1 Then Exit Sub
-            ' PAMOUNT = qty x rate, e.g. 10 x 250.50 = 2505.00. If qty or rate is 0 or not
-            ' numeric, the old PAMOUNT stays.
-            If Val(.Item(.Row, 2)) <> 0 And Val(.Item(.Row, 4)) <> 0 Then .Item(.Row, 6) = Format(Val(.Item(.Row, 2)) * Val(.Item(.Row, 4)), "0.00")
+            ' PAMOUNT = qty x rate, e.g. 10 x 250.50 = 2505.00, and 0.00 once either is changed to
+            ' 0. Only while both are 0 or not numeric does the old PAMOUNT stay.
+            If Val(.Item(.Row, 2)) <> 0 Or Val(.Item(.Row, 4)) <> 0 Then .Item(.Row, 6) = Format(Val(.Item(.Row, 2)) * Val(.Item(.Row, 4)), "0.00")
             If Val(.Item(.Row, 5)) <> 0 And Val(.Item(.Row, 6)) <> 0 Then
                 ' Tax = PAMOUNT x tax % / 100, e.g. 2505.00 x 18 / 100 = 450.90, so AMOUNT =
                 ' 2955.90.
