@@ -61,6 +61,7 @@ CHECKPROCEED:
             ' From here until the commit, any runtime error jumps to ProcessOver.
             On Error GoTo ProcessOver
             StrSql = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
+            Dim SaveCusCode As Double = CusCode
 LoopStart:
             trancontrol = 0 : RetryCount = 0
             If UCase(Trim(CboType.Text)) <> "CASH" Then
@@ -127,7 +128,9 @@ LoopControl:
             TRANS = conset.TranCon.BeginTransaction
             trancontrol = 1
             ' SqlConnection.Open throws if the connection is already open, so it is closed first.
-            If StrSql.Connection.State <> ConnectionState.Closed Then StrSql.Connection.Close()
+            ' On a retry StrSql is still on TranCon from the customer writes, so MainCon itself is
+            ' closed.
+            If MainCon.State <> ConnectionState.Closed Then MainCon.Close()
             StrSql = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
             StrSql.Connection.Open()
             StrSql.ExecuteNonQuery()
@@ -158,6 +161,9 @@ CheckOk:
             If Trim(TxtName.Text) = "" Then
                 CusCode = 0
             Else
+                ' The Code and Customer writes go through StrSql on TranCon in TRANS, so a
+                ' rollback undoes them with the invoice rows.
+                StrSql = New SqlCommand("", conset.TranCon, TRANS)
                 ' CusCode 0 means a new customer. The next code comes from the Code table: cuscode
                 ' 250 gives 251, and an empty value gives 1. The counter is stored before the
                 ' insert.
@@ -166,9 +172,7 @@ CheckOk:
                     RsCode = conset.SKDATA("select * from Code", MainCon)
                     If RsCode.Read Then CusCode = IIf(RsCode.Item("cuscode") & "" = "", 1, RsCode.Item("cuscode") + 1)
                     RsCode.Close()
-                    ' StrSql never has a Transaction set, so the Code and Customer writes are not
-                    ' part of TRANS.
-                    StrSql.CommandText = "Update Code set CusCode=" & CusCode : StrSql.ExecuteNonQuery()
+                    StrSql.CommandText = "Update " & MAINDB & ".Dbo.Code set CusCode=" & CusCode : StrSql.ExecuteNonQuery()
 
                     StrColumn = "cusname,"
                     StrInsert = "'" & QuoteSql(UCase(Trim(TxtName.Text))) & "',"
@@ -217,7 +221,7 @@ CheckOk:
                     StrInsert = StrInsert & Val(DefaultBranch) & ","
                     StrColumn = StrColumn & "Cuscode"
                     StrInsert = StrInsert & CusCode
-                    StrSql.CommandText = "insert into Customer(" & StrColumn & ") values (" & StrInsert & ")" : StrSql.ExecuteNonQuery()
+                    StrSql.CommandText = "insert into " & MAINDB & ".Dbo.Customer(" & StrColumn & ") values (" & StrInsert & ")" : StrSql.ExecuteNonQuery()
                 Else
                     ' The existing customer is matched on Ecuscode, not CusCode, and its name is
                     ' not changed.
@@ -257,7 +261,7 @@ CheckOk:
                     StrColumn = StrColumn & "'Y',"
                     StrColumn = StrColumn & "de="
                     StrColumn = StrColumn & "'N'"
-                    StrSql.CommandText = "update Customer set " & StrColumn & " where cuscode=" & Ecuscode : StrSql.ExecuteNonQuery()
+                    StrSql.CommandText = "update " & MAINDB & ".Dbo.Customer set " & StrColumn & " where cuscode=" & Ecuscode : StrSql.ExecuteNonQuery()
                 End If
             End If
             ' The bill number is "PI" + cash counter code + NewRec + "-" + YearControl + branch
@@ -437,17 +441,20 @@ ProcessOver:
             If Trim(Err.Description) <> "" Then
                 ' Yes rolls back, if a transaction was begun, and restarts at LoopStart, which
                 ' re-reads the account codes, polls the lock again and takes fresh numbers. No
-                ' rolls back and leaves without writing the print file.
+                ' rolls back and leaves without writing the print file. Either way a customer code
+                ' taken in the rolled-back pass is given back, so a new customer is written again.
                 If MsgBox(Err.Description & "Are You Continue", vbYesNo) = vbYes Then
                     Err.Description = ""
                     If trancontrol = 1 Then
                         TRANS.Rollback()
                     End If
+                    CusCode = SaveCusCode
                     Err.Description = ""
                     Resume LoopStart
                 Else
                     Err.Description = ""
                     If trancontrol = 1 Then TRANS.Rollback()
+                    CusCode = SaveCusCode
                     Exit Sub
                 End If
             Else
