@@ -62,10 +62,7 @@ Public Class FrmBulkDCTests
 
     <Fact>
     Public Sub AnUnwritablePrintNoteAfterTheSaveLeavesTheDCSavedOnce()
-        Dim Note As String = Path.Combine(conset.SKCurDir, "SupSalPrint.txt")
-        If File.Exists(Note) Then File.Delete(Note)
-        Directory.CreateDirectory(Note)
-        Try
+        WithUnwritablePrintNote(Sub()
             Dim F = Open()
             F.TxtDcNo.Text = "D-101" : F.CmbParty.Text = "ABC GASES`5"
             AddItem(F, "LOX", "5")
@@ -73,9 +70,7 @@ Public Class FrmBulkDCTests
                 Assert.ThrowsAny(Of Exception)(Sub() Press(F.TxtRefNo, Keys.Enter))
                 Assert.Equal("Do You Want Save|DC IssueNo : 42", String.Join("|", Box.Messages))
             End Using
-        Finally
-            Directory.Delete(Note)
-        End Try
+        End Sub)
         Assert.Equal("D-101", Rows("select DCNo from GasDC", TranDb).Rows.Cast(Of DataRow).Single()(0))
         Dim Bc = Rows("select DCNo,RefNo,Lok from BControl", TranDb).Rows(0)
         Assert.Equal("42|8|N", Bc(0) & "|" & Val(Bc(1)) & "|" & Bc(2))

@@ -66,19 +66,14 @@ Public Class FrmDepositNewTests
 
     <Fact>
     Public Sub AnUnwritablePrintNoteAfterTheSaveLeavesTheDepositSavedOnce()
-        Dim Note As String = Path.Combine(SKCurDir, "SupSalPrint.txt")
-        If File.Exists(Note) Then File.Delete(Note)
-        Directory.CreateDirectory(Note)
-        Try
+        WithUnwritablePrintNote(Sub()
             Frm.CmdAdd.PerformClick()
             Frm.CmbParty.Text = "RAVI GASES`5" : Frm.CboType.Text = "RECEIPT" : Frm.TxtAmount.Text = "500" : Frm.TxtDepNo.Text = "D-12"
             Using Box As New Dialogs("Yes")
                 Assert.ThrowsAny(Of Exception)(Sub() Press(Frm.TxtDoctor, Keys.Enter))
                 Assert.Equal("Do You Want Save", String.Join("|", Box.Messages))
             End Using
-        Finally
-            Directory.Delete(Note)
-        End Try
+        End Sub)
         Assert.Equal("D-12", Rows("select DepositNo from DepositOutstandings", TranDb).Rows.Cast(Of DataRow).Single()(0))
         Assert.Equal("101|8|N", String.Join("|", Rows("select RefNo,OutStandDepReceiptNo,Lok from BControl", TranDb).Rows(0).ItemArray.Select(Function(V) If(TypeOf V Is String, V, CInt(V)))))
     End Sub

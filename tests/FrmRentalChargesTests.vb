@@ -92,19 +92,14 @@ Public Class FrmRentalChargesTests
 
     <Fact>
     Public Sub AnUnwritablePrintNoteAfterTheSaveLeavesTheBillSavedOnce()
-        Dim Note As String = Path.Combine(SKCurDir, "SupSalPrint.txt")
-        If File.Exists(Note) Then File.Delete(Note)
-        Directory.CreateDirectory(Note)
-        Try
+        WithUnwritablePrintNote(Sub()
             Dim F = Screen()
             Charge(F, "1000")
             Using Box As New Dialogs("Yes")
                 Assert.ThrowsAny(Of Exception)(Sub() Press(F.TxtRemarks2, Keys.Enter))
                 Assert.Equal("Do You Want Save|ReceiptNo : 1", String.Join("|", Box.Messages))
             End Using
-        Finally
-            Directory.Delete(Note)
-        End Try
+        End Sub)
         Assert.Equal(4, Rows("select * from Collection", TranDb).Rows.Count)
         Assert.Equal("1|1|N", String.Join("|", Rows("select RentReceiptNo,RefNo,Lok from BControl", TranDb).Rows(0).ItemArray.Select(Function(V) If(TypeOf V Is String, V, CInt(V)))))
     End Sub

@@ -79,18 +79,13 @@ Public Class FrmRepairChargesTests
 
     <Fact>
     Public Sub AnUnwritablePrintNoteAfterTheSaveLeavesTheBillSavedOnce()
-        Dim Note As String = Path.Combine(SKCurDir, "SupSalPrint.txt")
-        If File.Exists(Note) Then File.Delete(Note)
-        Directory.CreateDirectory(Note)
-        Try
+        WithUnwritablePrintNote(Sub()
             Dim F = Entered()
             Using Box As New Dialogs("Yes")
                 Assert.ThrowsAny(Of Exception)(Sub() Press(F.TxtRemarks, Keys.Enter))
                 Assert.Equal("Do You Want Save|ReceiptNo : 1", String.Join("|", Box.Messages))
             End Using
-        Finally
-            Directory.Delete(Note)
-        End Try
+        End Sub)
         Assert.Equal(4, Rows("select * from Collection", TestEnv.TranDb).Rows.Count)
         Assert.Equal("1 1 N", String.Join(" ", Rows("select RepairNo,RefNo,Lok from BControl", TestEnv.TranDb).Rows(0).ItemArray.Select(Function(V) If(TypeOf V Is String, V, Val(V)))))
     End Sub

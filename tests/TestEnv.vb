@@ -72,6 +72,18 @@ Public Module TestEnv
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl, {New KeyEventArgs(Key)})
     End Sub
 
+    ''' <summary>Runs Act while the print note SupSalPrint.txt cannot be written (a folder of that name stands in SKCurDir).</summary>
+    Public Sub WithUnwritablePrintNote(ByVal Act As Action)
+        Dim Note As String = Path.Combine(RENRIVIK.conset.SKCurDir, "SupSalPrint.txt")
+        If File.Exists(Note) Then File.Delete(Note)
+        Directory.CreateDirectory(Note)
+        Try
+            Act()
+        Finally
+            Directory.Delete(Note)
+        End Try
+    End Sub
+
     ''' <summary>True when MainForm's picture is shown again (its visibility changes) while Act runs.</summary>
     Public Function ShowsMainPicture(ByVal Act As Action) As Boolean
         Dim Shown As Boolean, Mark As EventHandler = Sub() Shown = True
